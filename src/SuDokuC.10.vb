@@ -1,0 +1,726 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Data.SqlServerCe
+Imports System.Drawing.Imaging
+Imports System.Windows.Forms
+Imports System.Drawing.Drawing2D
+
+Partial Public Class SuDokuC
+    Inherits System.Windows.Forms.Form
+
+
+#Region "Declare Public / Private Variables - Global to the Form"
+
+
+
+#End Region
+    ''' <summary>
+    ''' jb is indexed by value and is read after ur runs for a cell.
+    ''' </summary>
+    Private jb() As Boolean
+    ''' <summary>
+    ''' Menu items are kept at fixed indices 1 to 60, so the array needs at least 61 slots.
+    ''' </summary>
+    Private jc() As MenuItem
+    Private ka As SqlCeConnection
+
+    Private mw(,,) As Byte
+    Private mx(,,,) As Byte
+    Private mz(,,) As Byte
+    Private na(,,) As Integer
+    Private nb(,,) As Byte
+    Private ns As Boolean
+
+    Private ok As Integer
+    Private ol As Integer
+    Private om As Integer
+    Private oo As Integer
+
+    Private pc As ImageAttributes
+    Private pd As Bitmap
+    Private pp As Double
+    Private rj As Graphics
+    Private [to] As String
+    Private ug As ProgramFlags
+
+    ''' <summary>
+    ''' Counts the empty cells (na = 0) in a 3x3 box of one face for which jb(value) is False after
+    ''' ur has run for that cell. Filled cells are skipped without calling ur.
+    ''' </summary>
+    Private Function um(ByVal face As Integer, ByVal value As Integer, ByVal box As Integer) As Integer
+        Dim startRow, startCol As Integer
+
+        ' Boxes are numbered down the columns first. Boxes 1 to 3 share columns 1 to 3 and stack
+        ' by row, then 4 to 6 use columns 4 to 6. A box outside 1 to 9 leaves both starts at 0, so
+        ' rows and columns 0 to 2 are scanned.
+        Select Case box
+            Case 1
+                startRow = 1
+                startCol = 1
+            Case 2
+                startRow = 4
+                startCol = 1
+            Case 3
+                startRow = 7
+                startCol = 1
+            Case 4
+                startRow = 1
+                startCol = 4
+            Case 5
+                startRow = 4
+                startCol = 4
+            Case 6
+                startRow = 7
+                startCol = 4
+            Case 7
+                startRow = 1
+                startCol = 7
+            Case 8
+                startRow = 4
+                startCol = 7
+            Case 9
+                startRow = 7
+                startCol = 7
+        End Select
+
+        Dim count As Integer
+        Dim row, col As Integer
+        For row = startRow To startRow + 2
+            For col = startCol To startCol + 2
+                ' ur is called before jb is tested, so jb(value) reflects this cell and not the
+                ' previous one.
+                If na(face, row, col) = 0 Then
+                    ur(face, row, col)
+                    If Not jb(value) Then
+                        count += 1
+                    End If
+                End If
+            Next col
+        Next row
+
+        Return count
+    End Function
+
+    Private Sub xl()
+        ' Load Pencil Menu Items to Array
+        Dim i As Integer
+
+        ' 3) & 4) allow .MenuItems.Add
+
+        For i = 1 To 60
+            jc(i) = New MenuItem
+        Next i
+        jc(2).Text = "Possible Values (10%)"
+        jc(3).Text = "Possible Cells (10%)"
+        jc(4).Text = "Impossible Cells (10%)"
+        jc(5).Text = "Duplicate Box/Row/Col (10%)"
+        jc(6).Text = "Duplicate Values (10%)"
+        jc(36).Text = "Show Candidates (10%)"
+        jc(37).Text = "Calculate Candidates (25%)"
+        jc(43).Text = "Suggest a Technique (35%)"
+        jc(44).Text = "Auto Candidates (75%)"
+        jc(7).Text = "Wrong Values"
+        jc(8).Text = "Suggest a Cell"
+        jc(9).Text = "Suggest a Value"
+        jc(38).Text = "Naked Subset"
+        jc(39).Text = "Hidden Subset"
+        jc(40).Text = "Highlight X-Wings"
+        jc(41).Text = "Highlight Swordfish"
+        jc(42).Text = "Highlight Jellyfish"
+        jc(30).Text = "Highlight Singles"
+        jc(31).Text = "Highlight Hidden Singles"
+        jc(32).Text = "Highlight Twins"
+        jc(33).Text = "Highlight Hidden Twins"
+        jc(34).Text = "Highlight Triplets"
+        jc(35).Text = "Highlight Hidden Triplets"
+        jc(45).Text = "Highlight Quadruplets"
+        jc(46).Text = "Highlight Hidden Quadruplets"
+
+        jc(10).Text = "1 / Red"
+        jc(11).Text = "2 / Orange"
+        jc(12).Text = "3 / Yellow"
+        jc(13).Text = "4 / Green"
+        jc(14).Text = "5 / Blue"
+        jc(15).Text = "6 / Indigo"
+        jc(16).Text = "7 / Violet"
+        jc(17).Text = "8 / Black"
+        jc(18).Text = "9 / White"
+
+        jc(20).Text = "1 / Red"
+        jc(21).Text = "2 / Orange"
+        jc(22).Text = "3 / Yellow"
+        jc(23).Text = "4 / Green"
+        jc(24).Text = "5 / Blue"
+        jc(25).Text = "6 / Indigo"
+        jc(26).Text = "7 / Violet"
+        jc(27).Text = "8 / Black"
+        jc(28).Text = "9 / White"
+
+        ' Items 10 to 18 go under Possible Cells and items 20 to 28 go under Impossible Cells. The
+        ' two sets share labels but have separate handlers.
+        jc(3).MenuItems.Add(jc(10))
+        jc(3).MenuItems.Add(jc(11))
+        jc(3).MenuItems.Add(jc(12))
+        jc(3).MenuItems.Add(jc(13))
+        jc(3).MenuItems.Add(jc(14))
+        jc(3).MenuItems.Add(jc(15))
+        jc(3).MenuItems.Add(jc(16))
+        jc(3).MenuItems.Add(jc(17))
+        jc(3).MenuItems.Add(jc(18))
+
+        jc(4).MenuItems.Add(jc(20))
+        jc(4).MenuItems.Add(jc(21))
+        jc(4).MenuItems.Add(jc(22))
+        jc(4).MenuItems.Add(jc(23))
+        jc(4).MenuItems.Add(jc(24))
+        jc(4).MenuItems.Add(jc(25))
+        jc(4).MenuItems.Add(jc(26))
+        jc(4).MenuItems.Add(jc(27))
+        jc(4).MenuItems.Add(jc(28))
+
+        ' Naked Subset holds the singles, twins, triplets and quadruplets items (30, 32, 34, 45).
+        ' Hidden Subset holds the matching hidden items (31, 33, 35, 46).
+        jc(38).MenuItems.Add(jc(30))
+        jc(38).MenuItems.Add(jc(32))
+        jc(38).MenuItems.Add(jc(34))
+        jc(38).MenuItems.Add(jc(45))
+
+        jc(39).MenuItems.Add(jc(31))
+        jc(39).MenuItems.Add(jc(33))
+        jc(39).MenuItems.Add(jc(35))
+        jc(39).MenuItems.Add(jc(46))
+
+        ' 24) Define Menu item events and associated functions
+        AddHandler jc(2).Click, AddressOf wh
+        AddHandler jc(5).Click, AddressOf xa
+        AddHandler jc(6).Click, AddressOf xr
+        AddHandler jc(7).Click, AddressOf xd
+        AddHandler jc(8).Click, AddressOf xb
+        AddHandler jc(9).Click, AddressOf xc
+        AddHandler jc(36).Click, AddressOf xe
+        AddHandler jc(37).Click, AddressOf aci
+
+        AddHandler jc(30).Click, AddressOf acr
+        AddHandler jc(31).Click, AddressOf xf
+        AddHandler jc(32).Click, AddressOf acp
+        AddHandler jc(33).Click, AddressOf xg
+        AddHandler jc(34).Click, AddressOf acj
+        AddHandler jc(35).Click, AddressOf acl
+        AddHandler jc(45).Click, AddressOf ack
+        AddHandler jc(46).Click, AddressOf acm
+
+        AddHandler jc(40).Click, AddressOf acn
+        AddHandler jc(41).Click, AddressOf aco
+        AddHandler jc(42).Click, AddressOf acq
+        AddHandler jc(43).Click, AddressOf acs
+        AddHandler jc(44).Click, AddressOf agd
+
+        AddHandler jc(10).Click, AddressOf wi
+        AddHandler jc(20).Click, AddressOf wj
+        AddHandler jc(11).Click, AddressOf wk
+        AddHandler jc(21).Click, AddressOf wl
+        AddHandler jc(12).Click, AddressOf wm
+        AddHandler jc(22).Click, AddressOf wn
+        AddHandler jc(13).Click, AddressOf wo
+        AddHandler jc(23).Click, AddressOf wp
+        AddHandler jc(14).Click, AddressOf wq
+        AddHandler jc(24).Click, AddressOf wr
+        AddHandler jc(15).Click, AddressOf ws
+        AddHandler jc(25).Click, AddressOf wt
+        AddHandler jc(16).Click, AddressOf wu
+        AddHandler jc(26).Click, AddressOf wv
+        AddHandler jc(17).Click, AddressOf ww
+        AddHandler jc(27).Click, AddressOf wx
+        AddHandler jc(18).Click, AddressOf wy
+        AddHandler jc(28).Click, AddressOf wz
+    End Sub
+
+#Region "Database Processes"
+
+    Private Sub xh(ByVal sender As Object, ByVal e As EventArgs) Handles mnuResetStatistics.Click
+        ' The flag is raised only while the message box is open. This lets the form tell that it
+        ' lost focus to the box.
+        ug.DeactivateCausedByMessageBox = True
+        Dim response As MsgBoxResult = MsgBox("Are you sure you want to reset all the gameplay statistics ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Reset Stats")
+        ug.DeactivateCausedByMessageBox = False
+        ' Only No returns. Yes goes on to clear every statistic.
+        If response = MsgBoxResult.No Then
+            Return
+        End If
+
+        Cursor.Current = Cursors.WaitCursor
+        ' These UPDATEs have no WHERE clause, so every row of options is changed. Each statement
+        ' goes through agm separately, so a failure partway leaves some columns reset and others
+        ' not.
+        Dim sql As String = "UPDATE options SET atsl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET assl = '0'"
+        agm(sql)
+        ' Minimum columns restart at 100000000 and maximum columns at 0.
+        sql = "UPDATE options SET minssl = '100000000'"
+        agm(sql)
+        sql = "UPDATE options SET maxssl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET mintsl = '100000000'"
+        agm(sql)
+        sql = "UPDATE options SET maxtsl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET atel = '0'"
+        agm(sql)
+        sql = "UPDATE options SET asel = '0'"
+        agm(sql)
+        sql = "UPDATE options SET minsel = '100000000'"
+        agm(sql)
+        sql = "UPDATE options SET maxsel = '0'"
+        agm(sql)
+        sql = "UPDATE options SET mintel = '100000000'"
+        agm(sql)
+        sql = "UPDATE options SET maxtel = '0'"
+        agm(sql)
+        sql = "UPDATE options SET atml = '0'"
+        agm(sql)
+        sql = "UPDATE options SET asml = '0'"
+        agm(sql)
+        sql = "UPDATE options SET minsml = '100000000'"
+        agm(sql)
+        sql = "UPDATE options SET maxsml = '0'"
+        agm(sql)
+        sql = "UPDATE options SET mintml = '100000000'"
+        agm(sql)
+        sql = "UPDATE options SET maxtml = '0'"
+        agm(sql)
+        sql = "UPDATE options SET athl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET ashl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET minshl = '100000000'"
+        agm(sql)
+        sql = "UPDATE options SET maxshl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET minthl = '100000000'"
+        agm(sql)
+        sql = "UPDATE options SET maxthl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET atvhl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET asvhl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET minsvhl = '100000000'"
+        agm(sql)
+        sql = "UPDATE options SET maxsvhl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET mintvhl = '100000000'"
+        agm(sql)
+        sql = "UPDATE options SET maxtvhl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET atmasl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET asmasl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET minsmasl = '100000000'"
+        agm(sql)
+        sql = "UPDATE options SET maxsmasl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET mintmasl = '100000000'"
+        agm(sql)
+        sql = "UPDATE options SET maxtmasl = '0'"
+        agm(sql)
+        sql = "UPDATE options SET opt60 = '0'"
+        ' The in-memory completed-game counts are cleared next to their columns opt60 to opt65, so
+        ' memory and the database agree.
+        ug.GamesCompleted0 = 0
+        agm(sql)
+        sql = "UPDATE options SET opt61 = '0'"
+        ug.GamesCompleted1 = 0
+        agm(sql)
+        sql = "UPDATE options SET opt62 = '0'"
+        ug.GamesCompleted2 = 0
+        agm(sql)
+        sql = "UPDATE options SET opt63 = '0'"
+        ug.GamesCompleted3 = 0
+        agm(sql)
+        sql = "UPDATE options SET opt64 = '0'"
+        ug.GamesCompleted4 = 0
+        agm(sql)
+        sql = "UPDATE options SET opt65 = '0'"
+        ug.GamesCompleted5 = 0
+        agm(sql)
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    Private Sub xm()
+        Dim reader As SqlCeDataReader
+        Dim opt5Values, opt9Values, gameValues, opt13Values As String
+        Dim i As Integer
+        Dim command As SqlCeCommand
+        Dim SQLstring As String
+        Dim pencilValues(9) As String
+
+        SQLstring = "SELECT * FROM options"
+        Dim row, col As Integer
+
+        Try
+            command = New SqlCeCommand(SQLstring, ka)
+            reader = command.ExecuteReader()
+        Catch ex11 As SqlCeException
+            MsgBox("Database failure occured: " + ex11.Message + " is invalid." + SQLstring)
+            Application.Exit()
+        Catch ex109 As Exception
+            MsgBox("The following Error occured: " + ex109.Message + "." + SQLstring)
+            Application.Exit()
+        End Try
+
+        ' Read errors are caught and nothing is reported, so the board is built from whatever
+        ' strings were read before the failure.
+        Try
+            While reader.Read()
+                opt9Values = CStr(reader("Opt9"))
+                gameValues = CStr(reader("Opt10"))
+                opt13Values = CStr(reader("Opt13"))
+                pencilValues(1) = CStr(reader("opt40"))
+                pencilValues(2) = CStr(reader("opt41"))
+                pencilValues(3) = CStr(reader("opt42"))
+                pencilValues(4) = CStr(reader("opt43"))
+                pencilValues(5) = CStr(reader("opt44"))
+                pencilValues(6) = CStr(reader("opt45"))
+                pencilValues(7) = CStr(reader("opt46"))
+                pencilValues(8) = CStr(reader("opt47"))
+                pencilValues(9) = CStr(reader("opt48"))
+                ug.LevelSelected = CInt(reader("opt12"))
+                opt5Values = CStr(reader("opt5"))
+                If CInt(reader("Opt14")) = 1 Then
+                    ns = True
+                Else
+                    ns = False
+                End If
+                If CInt(reader("Opt26")) = 1 Then
+                    ug.UsedAHintInThisGame = True
+                Else
+                    ug.UsedAHintInThisGame = False
+                End If
+                ' Only the first row of options is read. Any later rows are ignored.
+                Exit While
+            End While
+        Catch ex As SqlCeException
+        Catch ex As Exception
+        End Try
+
+        For face As Integer = 0 To 2
+            For row = 1 To 9
+                For col = 1 To 9
+                    ' Each saved string holds 243 one-digit characters, 81 per face, with row
+                    ' varying fastest inside each column: position = row + (col - 1) * 9 + face *
+                    ' 81. For example, face 1, row 2, col 3 reads character 2 + 18 + 81 = 101. xn
+                    ' writes in exactly this order, so both methods must change together.
+                    uk(face, row, col, CInt(Mid(gameValues, row + (col - 1) * 9 + face * 81, 1)))
+                    nb(face, row, col) = CByte(CInt(Mid(opt9Values, row + (col - 1) * 9 + face * 81, 1)))
+                    mz(face, row, col) = CByte(CInt(Mid(opt13Values, row + (col - 1) * 9 + face * 81, 1)))
+                    uj(face, row, col, CByte(CInt(Mid(opt5Values, row + (col - 1) * 9 + face * 81, 1))))
+                    For i = 1 To 9
+                        uj(face, row, col, i, CByte(CInt(Mid(pencilValues(i), row + (col - 1) * 9 + face * 81, 1))))
+                    Next i
+                Next col
+            Next row
+        Next face
+    End Sub
+
+    Private Sub xn()
+        Dim i As Integer
+        Dim SQLstring, opt5Values, opt9Values, gameValues, opt13Values As String
+        Dim pencilValues(9) As String
+        Dim row, col As Integer
+
+        ' Face is the outer loop, then col, then row, which gives the same character order that xm
+        ' reads. Each cell value must be a single digit from 0 to 9. A two-digit value would
+        ' lengthen the string and shift every later cell out of place.
+        For face As Integer = 0 To 2
+            For col = 1 To 9
+                For row = 1 To 9
+                    gameValues &= CStr(na(face, row, col))
+                    opt13Values &= CStr(mz(face, row, col))
+                    opt5Values &= CStr(mw(face, row, col))
+                    opt9Values &= CStr(nb(face, row, col))
+                    For i = 1 To 9
+                        pencilValues(i) = pencilValues(i) & CStr(mx(face, row, col, i))
+                    Next i
+                Next row
+            Next col
+        Next face
+
+        SQLstring = "UPDATE options SET opt9 = '" & opt9Values & "'"
+        agm(SQLstring)
+        SQLstring = "UPDATE options SET opt10 = '" & gameValues & "'"
+        agm(SQLstring)
+        SQLstring = "UPDATE options SET opt13 = '" & opt13Values & "'"
+        agm(SQLstring)
+        SQLstring = "UPDATE options SET opt40 = '" & pencilValues(1) & "'"
+        agm(SQLstring)
+        SQLstring = "UPDATE options SET opt41 = '" & pencilValues(2) & "'"
+        agm(SQLstring)
+        SQLstring = "UPDATE options SET opt42 = '" & pencilValues(3) & "'"
+        agm(SQLstring)
+        SQLstring = "UPDATE options SET opt43 = '" & pencilValues(4) & "'"
+        agm(SQLstring)
+        SQLstring = "UPDATE options SET opt44 = '" & pencilValues(5) & "'"
+        agm(SQLstring)
+        SQLstring = "UPDATE options SET opt45 = '" & pencilValues(6) & "'"
+        agm(SQLstring)
+        SQLstring = "UPDATE options SET opt46 = '" & pencilValues(7) & "'"
+        agm(SQLstring)
+        SQLstring = "UPDATE options SET opt47 = '" & pencilValues(8) & "'"
+        agm(SQLstring)
+        SQLstring = "UPDATE options SET opt48 = '" & pencilValues(9) & "'"
+        agm(SQLstring)
+        SQLstring = "UPDATE options SET opt5 = '" & opt5Values & "'"
+        agm(SQLstring)
+        ' The level is stored as text, as are all option columns. xm reads it back through CInt.
+        SQLstring = "UPDATE OPTIONS SET opt12 = '" & CStr(ug.LevelSelected) & "'"
+        agm(SQLstring)
+
+        ' Opt14, opt15 and opt26 store flags as '1' or '0'. xm treats only 1 as True.
+        If ns Then
+            SQLstring = "UPDATE options SET opt14 = '1'"
+            agm(SQLstring)
+        Else
+            SQLstring = "UPDATE options SET opt14 = '0'"
+            agm(SQLstring)
+        End If
+
+        If ug.GameFinishedSuDokuComplete Then
+            SQLstring = "UPDATE options SET opt15 = '1'"
+            agm(SQLstring)
+        Else
+            SQLstring = "UPDATE options SET opt15 = '0'"
+            agm(SQLstring)
+        End If
+
+        If ug.UsedAHintInThisGame Then
+            SQLstring = "UPDATE options SET opt26 = '1'"
+            agm(SQLstring)
+        Else
+            SQLstring = "UPDATE options SET opt26 = '0'"
+            agm(SQLstring)
+        End If
+    End Sub
+
+#End Region
+
+    ''' <summary>
+    ''' Forces a garbage collection on every tenth call.
+    ''' </summary>
+    Private Sub xo()
+        pp += 1
+        If pp Mod 10 = 0 Then System.GC.Collect()
+    End Sub
+
+    ''' <summary>
+    ''' Returns the origin point of a cell on one of the three cube faces. oo and op are the base
+    ''' position, ok is the step across, ol is the step down, and om is the slant per step. For
+    ''' orientation 1 the cell at row 1, col 1 sits at (oo - 9*ok, op - 9*om), and each later row
+    ''' moves by (+ok, +om). Any other orientation returns the default point (0, 0).
+    ''' </summary>
+    Private Function ahk(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer) As Point
+
+        Select Case (boxOrientation)
+            ' BoxOrientation 1
+            Case 1
+                ahk = New Point(oo - (ok * 9) + (row - 1) * ok, op - (om * 9) + (col - 1) * ol + (row - 1) * om)
+                Return ahk
+                ' BoxOrientation 2
+            Case 2
+                ahk = New Point(oo + ((row - 1) * ok), op - om + (col - 1) * ol - (row - 1) * om)
+                Return ahk
+                ' BoxOrientation 3
+            Case 0
+                ahk = New Point(oo - (ok * 9) + (row - 1) * ok + (col - 1) * ok, op - (om * 2) - (9 - col) * om - (row - 1) * om)
+                Return ahk
+        End Select
+
+    End Function
+
+    ''' <summary>
+    ''' Fills vect(0) to vect(3) with the four corners of a cell outline, so vect needs at least
+    ''' four elements. Faces 1 and 2 are parallelograms with a vertical side of ol, and face 0 is a
+    ''' diamond 2*ok wide and 2*om tall. Any other orientation leaves vect unchanged.
+    ''' </summary>
+    Private Sub uj(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer, ByVal vect() As Point)
+        Dim origin As Point = ahk(boxOrientation, row, col)
+
+        Select Case boxOrientation
+            Case 1
+                vect(0) = origin
+                vect(1) = New Point(origin.X + ok, origin.Y + om)
+                vect(2) = New Point(origin.X + ok, origin.Y + om + ol)
+                vect(3) = New Point(origin.X, origin.Y + ol)
+            Case 2
+                vect(0) = New Point(origin.X, origin.Y + om)
+                vect(1) = New Point(origin.X + ok, origin.Y)
+                vect(2) = New Point(origin.X + ok, origin.Y + ol)
+                vect(3) = New Point(origin.X, origin.Y + om + ol)
+            Case 0
+                vect(0) = New Point(origin.X, origin.Y + om)
+                vect(1) = New Point(origin.X + ok, origin.Y)
+                vect(2) = New Point(origin.X + ok * 2, origin.Y + om)
+                vect(3) = New Point(origin.X + ok, origin.Y + om * 2)
+        End Select
+    End Sub
+
+
+    ''' <summary>
+    ''' Maps a position inside a cell to the screen using the same skew as the outline. (0, 0) and
+    ''' (1, 1) are opposite corners. For example, on face 1, (1, 0) gives origin + (ok, om), which
+    ''' is vect(1). (0.5, 0.5) is the cell centre. Any other orientation returns the default point.
+    ''' </summary>
+    Private Function uj(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer, ByVal xs As Double, ByVal ys As Double) As Point
+        Dim origin As Point = ahk(boxOrientation, row, col)
+
+        Select Case boxOrientation
+            Case 1
+                Return New Point(CInt(origin.X + xs * ok), CInt(origin.Y + ys * ol + xs * om))
+            Case 2
+                Return New Point(CInt(origin.X + xs * ok), CInt(origin.Y + ys * ol + om - xs * om))
+            Case 0
+                Return New Point(CInt(origin.X + xs * ok + ys * ok), CInt(origin.Y + om - xs * om + ys * om))
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' Draws one small candidate marker for candidate 1 to 9 in a 3x3 layout inside the cell. The
+    ''' offsets are fixed pixels that follow each face's slant, and they do not scale with ok, ol
+    ''' and om. A candidate outside 1 to 9 leaves both offsets at 0.
+    ''' </summary>
+    Private Sub uj(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer, ByVal rownumber As Integer, ByVal Change As Boolean)
+        rownumber -= 1
+
+        Dim origin1 As Point
+        Dim xOffset1, yOffset1 As Integer
+        Dim origin2 As Point
+        Dim xOffset2, yOffset2 As Integer
+        Dim origin0 As Point
+        Dim xOffset0, yOffset0 As Integer
+        Dim destRect As Rectangle
+
+        If boxOrientation = 1 Then
+            origin1 = ahk(boxOrientation, row, col)
+            Select Case rownumber
+                Case 0
+                    xOffset1 = 1
+                    yOffset1 = 4
+                Case 1
+                    xOffset1 = 5
+                    yOffset1 = 5
+                Case 2
+                    xOffset1 = 9
+                    yOffset1 = 7
+                Case 3
+                    xOffset1 = 1
+                    yOffset1 = 9
+                Case 4
+                    xOffset1 = 5
+                    yOffset1 = 10
+                Case 5
+                    xOffset1 = 9
+                    yOffset1 = 12
+                Case 6
+                    xOffset1 = 1
+                    yOffset1 = 14
+                Case 7
+                    xOffset1 = 5
+                    yOffset1 = 15
+                Case 8
+                    xOffset1 = 9
+                    yOffset1 = 17
+            End Select
+            ' Change moves the marker 4 pixels lower.
+            If Change Then
+                yOffset1 += 4
+            End If
+            destRect = New Rectangle(origin1.X + xOffset1 + 1, origin1.Y + yOffset1 - 1, 2, 4)
+            ' Face 1 markers come from the 2x4 strip at x = 0 of pd.
+            rj.DrawImage(pd, destRect, 0, 0, 2, 4, GraphicsUnit.Pixel, pc)
+            Return
+        End If
+
+        If boxOrientation = 2 Then
+            origin2 = ahk(boxOrientation, row, col)
+            Select Case rownumber
+                Case 0
+                    xOffset2 = 2
+                    yOffset2 = 1
+                Case 1
+                    xOffset2 = 6
+                    yOffset2 = -1
+                Case 2
+                    xOffset2 = 10
+                    yOffset2 = -2
+                Case 3
+                    xOffset2 = 2
+                    yOffset2 = 6
+                Case 4
+                    xOffset2 = 6
+                    yOffset2 = 4
+                Case 5
+                    xOffset2 = 10
+                    yOffset2 = 3
+                Case 6
+                    xOffset2 = 2
+                    yOffset2 = 11
+                Case 7
+                    xOffset2 = 6
+                    yOffset2 = 9
+                Case 8
+                    xOffset2 = 10
+                    yOffset2 = 8
+            End Select
+            If Change Then
+                yOffset2 += 4
+            End If
+            destRect = New Rectangle(origin2.X + xOffset2, origin2.Y + yOffset2 + 5, 2, 4)
+            ' Face 2 markers come from the 2x4 strip at x = 5 of pd.
+            rj.DrawImage(pd, destRect, 5, 0, 2, 4, GraphicsUnit.Pixel, pc)
+            Return
+        End If
+
+        If boxOrientation = 0 Then
+            origin0 = ahk(boxOrientation, row, col)
+            Select Case rownumber
+                Case 0
+                    xOffset0 = 0
+                    yOffset0 = 0
+                Case 1
+                    xOffset0 = 3
+                    yOffset0 = -1
+                Case 2
+                    xOffset0 = 6
+                    yOffset0 = -3
+                Case 3
+                    xOffset0 = 3
+                    yOffset0 = 1
+                Case 4
+                    xOffset0 = 6
+                    yOffset0 = 0
+                Case 5
+                    xOffset0 = 9
+                    yOffset0 = -1
+                Case 6
+                    xOffset0 = 6
+                    yOffset0 = 3
+                Case 7
+                    xOffset0 = 9
+                    yOffset0 = 2
+                Case 8
+                    xOffset0 = 12
+                    yOffset0 = 1
+            End Select
+            If Change Then
+                yOffset0 += 4
+            End If
+            destRect = New Rectangle(origin0.X + xOffset0 + 6, origin0.Y + yOffset0 + 4, 3, 2)
+            ' Face 0 markers are 3x2 pixels taken from x = 10 of pd.
+            rj.DrawImage(pd, destRect, 10, 0, 3, 2, GraphicsUnit.Pixel, pc)
+            Return
+        End If
+    End Sub
+
+End Class
