@@ -517,7 +517,7 @@ Partial Public Class SuDokuC
     ''' <summary>
     ''' Returns the origin point of a cell on one of the three cube faces. oo and op are the base
     ''' position, ok is the step across, ol is the step down, and om is the slant per step. For
-    ''' orientation 1 the cell at row 1, col 1 sits at (oo - 9*ok, op - 9*om), and each later row
+    ''' orientation 1 the cell at row 1, col 1 sits at (oo - 9*ok, XuGridStartY - 9*om), and each later row
     ''' moves by (+ok, +om). Any other orientation returns the default point (0, 0).
     ''' </summary>
     Private Function ahk(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer) As Point
@@ -525,15 +525,15 @@ Partial Public Class SuDokuC
         Select Case (boxOrientation)
             ' BoxOrientation 1
             Case 1
-                ahk = New Point(oo - (ok * 9) + (row - 1) * ok, op - (om * 9) + (col - 1) * ol + (row - 1) * om)
+                ahk = New Point(oo - (ok * 9) + (row - 1) * ok, XuGridStartY - (om * 9) + (col - 1) * ol + (row - 1) * om)
                 Return ahk
                 ' BoxOrientation 2
             Case 2
-                ahk = New Point(oo + ((row - 1) * ok), op - om + (col - 1) * ol - (row - 1) * om)
+                ahk = New Point(oo + ((row - 1) * ok), XuGridStartY - om + (col - 1) * ol - (row - 1) * om)
                 Return ahk
                 ' BoxOrientation 3
             Case 0
-                ahk = New Point(oo - (ok * 9) + (row - 1) * ok + (col - 1) * ok, op - (om * 2) - (9 - col) * om - (row - 1) * om)
+                ahk = New Point(oo - (ok * 9) + (row - 1) * ok + (col - 1) * ok, XuGridStartY - (om * 2) - (9 - col) * om - (row - 1) * om)
                 Return ahk
         End Select
 

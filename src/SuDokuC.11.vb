@@ -17,8 +17,22 @@ Partial Public Class SuDokuC
     ''' </summary>
     Private iaUndoPosition() As Integer
     Private Const iNone As Integer = 0
-    Private bBigPuzzle As Boolean
-    Private iPage As Integer
+    Private Property bBigPuzzle As Boolean
+        Get
+            Return bSameGridOrDifferent
+        End Get
+        Set(ByVal value As Boolean)
+            bSameGridOrDifferent = value
+        End Set
+    End Property
+    Private Property iPage As Integer
+        Get
+            Return gnGridNumber
+        End Get
+        Set(ByVal value As Integer)
+            gnGridNumber = value
+        End Set
+    End Property
     Private alUndoList() As ArrayList
     ''' <summary>
     ''' Re-entry guard shared by RefreshCurrentPuzzle and picFlagChoices_MouseDown.

@@ -318,7 +318,7 @@ Partial Public Class SuDokuC
 
     Private Sub SpecialDayCheck()
 
-        Dim lnDayTemp As Integer = Day(Now)
+        Dim lnDayTemp As Integer = DateAndTime.Day(Now)
 
         ' This routine only ever sets DontChangeAll to True, so it stays False only when the day,
         ' month and year tests all pass. PlayStartOfProgramSound is set on every call.

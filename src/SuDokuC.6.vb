@@ -10,7 +10,7 @@ Partial Public Class SuDokuC
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
-    Private Sub InitializeComponent() Handles MyBase.Load, ToolBar1.ButtonClick, picNewKeypad.MouseMove
+    Private Sub InitializeComponent()
         Me.MainMenu1 = New System.Windows.Forms.MainMenu
         Me.mnuTools = New System.Windows.Forms.MenuItem
         Me.mnuNEW = New System.Windows.Forms.MenuItem

@@ -8,8 +8,22 @@ Partial Public Class SuDokuC
     Private ImageGrid As Bitmap
     Private gfx As Graphics
     Private Sprites As Bitmap
-    Private PlayGridX As Integer
-    Private PlayGridY As Integer
+    Private Property PlayGridX As Integer
+        Get
+            Return gnGridx
+        End Get
+        Set(ByVal value As Integer)
+            gnGridx = value
+        End Set
+    End Property
+    Private Property PlayGridY As Integer
+        Get
+            Return gnGridy
+        End Get
+        Set(ByVal value As Integer)
+            gnGridy = value
+        End Set
+    End Property
     ''' <summary>
     ''' MainValue, MainFixed, MainNrMatches and MainDisplay are indexed as (buffer, column, row)
     ''' with 1 to 9 positions.
@@ -28,7 +42,14 @@ Partial Public Class SuDokuC
     ''' <summary>
     ''' Selects which board layer is drawn and flipped. Every array access here goes through it.
     ''' </summary>
-    Private CurBuffer As Integer
+    Private Property CurBuffer As Integer
+        Get
+            Return gnGridNumber
+        End Get
+        Set(ByVal value As Integer)
+            gnGridNumber = value
+        End Set
+    End Property
     Private gfxNewKeypad As Graphics
     Private KeypadBrush As SolidBrush
     Private NewCell As Integer
@@ -38,7 +59,7 @@ Partial Public Class SuDokuC
 
 #Region "Methods"
 
-    Private Sub NewKeypad(ByVal Col_P As Object, ByVal Row_P As Object) Handles MyBase.Load, ToolBar1.ButtonClick, picNewKeypad.MouseMove
+    Private Sub NewKeypad(ByVal Col_P As Object, ByVal Row_P As Object)
         ' Draws the candidate numbers marked in the cell at Col_P and Row_P onto the new keypad picture.
         ' The numbers passed should be between 1 and 9 inclusive.
         NewCol = CInt(((Col_P - 1) * NewCell) + NewCellAdd(Col_P))

@@ -620,38 +620,4 @@ Partial Public Class SuDokuC
     Dim HigherLevel As High
     Dim HigherLevel1 As Orient
 
-    ''' <summary>
-    ''' Every pointer parameter is typed IntPtr, so callers pass IntPtr.Zero for the security,
-    ''' environment, directory, start-info and process-info arguments unless they marshal a
-    ''' structure themselves. With pProcInfo left as IntPtr.Zero no process or thread handle comes
-    ''' back. The return follows the Win32 BOOL convention: nonzero means the process was created,
-    ''' zero means it was not.
-    ''' </summary>
-    Public Declare Function CreateProcess Lib "Coredll" (ByVal pszImageName As String, ByVal pszCmdLine As String, ByVal psaProcess As IntPtr, ByVal psaThread As IntPtr, ByVal fInheritHandles As Boolean, ByVal fdwCreate As Integer, ByVal pvEnvironment As IntPtr, ByVal pszCurDir As IntPtr, ByVal psiStartInfo As IntPtr, ByVal pProcInfo As IntPtr) As Integer
-
-    ''' <summary>
-    ''' Declare members are implicitly Shared, so this and the DllImport declaration below form one
-    ''' overload set, picked by the type of the output-buffer argument. Here both buffers are raw
-    ''' pointers: pass IntPtr.Zero with a size of 0 for a buffer that is not used.
-    ''' </summary>
-    Public Declare Function KernelIoControl Lib "Coredll" (ByVal dwIoControlCode As Integer, ByVal lpInBuf As IntPtr, ByVal nInBufSize As Integer, ByVal lpOutBuf As IntPtr, ByVal nOutBufSize As Integer, ByRef lpBytesReturned As Integer) As Integer
-
-    ''' <summary>
-    ''' The empty body is never run; DllImport sends the call to coredll. With SetLastError set, a
-    ''' failure code can be read afterwards with Marshal.GetLastWin32Error.
-    ''' </summary>
-    <DllImport("coredll.dll", EntryPoint:="SetCleanRebootFlag", SetLastError:=True)> _
-    Public Shared Sub SetCleanRebootFlag()
-    End Sub
-
-    ''' <summary>
-    ''' Overload of the KernelIoControl declared above, chosen when the fourth argument is a Byte
-    ''' array instead of an IntPtr. The array must hold at least nOutBufSize bytes, because the
-    ''' kernel may write up to that many into it. lpBytesReturned receives the number actually
-    ''' written.
-    ''' </summary>
-    <DllImport("coredll.dll", EntryPoint:="KernelIoControl")> _
-    Public Shared Function KernelIoControl(ByVal dwIoControlCode As Integer, ByVal lpInBuf As IntPtr, ByVal nInBufSize As Integer, ByVal buf() As Byte, ByVal nOutBufSize As Integer, ByRef lpBytesReturned As Integer) As Integer
-    End Function
-
 End Class

@@ -1,0 +1,620 @@
+Imports System.Data.SqlServerCe
+Imports System.Drawing.Imaging
+Imports System.IO
+
+''' <summary>
+''' The start of the program and the members the other partial files call: the many names of one
+''' state are joined here to the fullest one.
+''' </summary>
+Partial Public Class SuDokuC
+    Inherits System.Windows.Forms.Form
+
+#Region "One state, many names"
+
+    Private XuGridStartY As Integer                     ' cube origin Y, beside ok/ol/om/oo
+    Private ConvertedDateArray() As String
+    Private cSQL As String
+    Private KeypadLocation As Integer
+    Private TappedItem As Boolean
+    Private bTrial As Boolean
+    Private IsRegistered As Boolean
+    Private bRenvino As Boolean
+    Private WhatGoesInThisCell_BaseSuDoku As Boolean
+    Private SmallGridPenWithoutMarks As New Pen(Color.Gray)
+    Private GridPenWithoutMarks As New Pen(Color.Gray)
+    Private BoldGridPen As New Pen(Color.Black, 2)
+    Private TriangleBrush As New SolidBrush(Color.FromArgb(237, 249, 225))
+    Private GameBackGroundBrush As New SolidBrush(Color.White)
+    Private ColumnBrushes(2, 2) As SolidBrush
+    Private bmpBaseGrid As Bitmap
+    Private CubeFont As New Font("Tahoma", 6, FontStyle.Bold)
+
+    Private ReadOnly Property SQLTrialApp As ProgramFlags
+        Get
+            Return ProgramSettings
+        End Get
+    End Property
+
+    Private ReadOnly Property cnSQLCe As SqlCeConnection
+        Get
+            Return SuDokuConnection
+        End Get
+    End Property
+
+    Private ReadOnly Property QVGA As Boolean
+        Get
+            Return mi_OrientationDimensions.QVGA
+        End Get
+    End Property
+
+    Private ReadOnly Property Square As Boolean
+        Get
+            Return mi_OrientationDimensions.Square
+        End Get
+    End Property
+
+    Private ReadOnly Property XuGrid As Byte(,,)
+        Get
+            Return gbCaFixedNumber
+        End Get
+    End Property
+
+    Private ReadOnly Property cBaseSuDoku As Integer
+        Get
+            Return gnGridNumber
+        End Get
+    End Property
+
+    Private ReadOnly Property bBaseSuDokuFinished As Boolean
+        Get
+            Return bSameGridOrDifferent
+        End Get
+    End Property
+
+    Private Property SelectedX As Integer
+        Get
+            Return gnGridx
+        End Get
+        Set(ByVal value As Integer)
+            gnGridx = value
+        End Set
+    End Property
+
+    Private Property SelectedY As Integer
+        Get
+            Return gnGridy
+        End Get
+        Set(ByVal value As Integer)
+            gnGridy = value
+        End Set
+    End Property
+
+    Private ReadOnly Property BorderThickness As Integer
+        Get
+            Return CellSize
+        End Get
+    End Property
+
+    Private ReadOnly Property GridSquareSize As Integer
+        Get
+            Return ok
+        End Get
+    End Property
+
+    Private ReadOnly Property GridSquareRise As Integer
+        Get
+            Return om
+        End Get
+    End Property
+
+    Private ReadOnly Property XuGridStartX As Integer
+        Get
+            Return oo
+        End Get
+    End Property
+
+    Private ReadOnly Property BitmapSuDokuGrid As Bitmap
+        Get
+            Return bmPicSuDokuGrid
+        End Get
+    End Property
+
+    Private Property GraphicToDrawOn As Graphics
+        Get
+            Return g
+        End Get
+        Set(ByVal value As Graphics)
+            g = value
+            rj = value
+            imgGraphics = value
+            GridGraphics = value
+        End Set
+    End Property
+
+    Private ReadOnly Property cCurrentSuDoku As SuDokuC
+        Get
+            Return Me
+        End Get
+    End Property
+
+    Private ReadOnly Property strPath As String
+        Get
+            Return gsCurrentDirectory
+        End Get
+    End Property
+
+    ''' <summary>The pixels the box gaps add before flat cell n (1 to 9): one more for each box.</summary>
+    Private Function BoxGapOffset(ByVal n As Integer) As Integer
+        Return 1 + (n - 1) \ 3
+    End Function
+
+    Private Function BigDivision(ByVal n As Integer) As Integer
+        Return BoxGapOffset(n)
+    End Function
+
+    Private Function NewCellAdd(ByVal n As Integer) As Integer
+        Return BoxGapOffset(n)
+    End Function
+
+    Private Function RelativeGridLocation(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal xs As Double, ByVal ys As Double) As Point
+        Return uj(face, row, col, xs, ys)
+    End Function
+
+    Private Function GetCubePoint(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal xs As Double, ByVal ys As Double) As Point
+        Return uj(face, row, col, xs, ys)
+    End Function
+
+    Private Function RowColToPoint(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal xs As Double, ByVal ys As Double) As Point
+        Return uj(face, row, col, xs, ys)
+    End Function
+
+    Private Sub DrawCandidateOnCube(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal candidate As Integer, ByVal Change As Boolean)
+        uj(face, row, col, candidate, Change)
+    End Sub
+
+    ''' <summary>Outlines the cells x1..x2, y1..y2 of a face, flat or on the cube.</summary>
+    Private Sub DrawCubeCellOutline(ByVal plane As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, ByVal pen As Pen, ByVal fill As Boolean)
+        If bSameGridOrDifferent Then
+            Dim corners() As Point = {uj(plane, x1, y1, 0.0, 0.0), uj(plane, x2, y1, 1.0, 0.0), uj(plane, x2, y2, 1.0, 1.0), uj(plane, x1, y2, 0.0, 1.0)}
+            If fill Then g.FillPolygon(New SolidBrush(pen.Color), corners)
+            g.DrawPolygon(pen, corners)
+        Else
+            Dim left As Integer = (x1 - 1) * CellSize + BoxGapOffset(x1)
+            Dim top As Integer = (y1 - 1) * CellSize + BoxGapOffset(y1)
+            Dim width As Integer = x2 * CellSize + BoxGapOffset(x2) - left
+            Dim height As Integer = y2 * CellSize + BoxGapOffset(y2) - top
+            If fill Then g.FillRectangle(New SolidBrush(pen.Color), left, top, width, height)
+            g.DrawRectangle(pen, left, top, width, height)
+        End If
+    End Sub
+
+    Private Sub agm(ByVal SQL As String)
+        ExecuteSQLCommand(SQL)
+    End Sub
+
+    Private Sub exesql(ByVal SQL As String)
+        ExecuteSQLCommand(SQL)
+    End Sub
+
+    Private Sub RunSql(ByVal SQL As String)
+        ExecuteSQLCommand(SQL)
+    End Sub
+
+    Private Sub RunNonQuerySQLCESudoku(ByVal SQL As String)
+        ExecuteSQLCommand(SQL)
+    End Sub
+
+    ''' <summary>Housekeeping after each SQL command (it must run no SQL itself).</summary>
+    Private Sub SaveTheGame()
+        xo()
+    End Sub
+
+    Private Sub PlaceUserEnteredDataIntoSqlDataBase()
+        xn()
+    End Sub
+
+    Private Sub RefreshGrid()
+        RedrawGrid()
+    End Sub
+
+    Private Sub ForceSudokuGridRefresh()
+        RedrawGrid()
+    End Sub
+
+    ''' <summary>Reloads the grid from the database.</summary>
+    Private Sub ForceSQLGridRefresh()
+        xm()
+        RedrawGrid()
+    End Sub
+
+    Private Sub SetCell(ByVal plane As Integer, ByVal x As Integer, ByVal y As Integer, ByVal value As Integer)
+        gnCell(plane, x, y) = value
+    End Sub
+
+    Private Sub SetColor(ByVal plane As Integer, ByVal x As Integer, ByVal y As Integer, ByVal value As Byte)
+        gbCellColor(plane, x, y) = value
+    End Sub
+
+    Private Sub SetCandidateColor(ByVal plane As Integer, ByVal x As Integer, ByVal y As Integer, ByVal digit As Integer, ByVal value As Byte)
+        gbCandidateColor(plane, x, y, digit) = value
+    End Sub
+
+    Private Sub uk(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal value As Integer)
+        SetCell(face, row, col, value)
+    End Sub
+
+    Private Sub uj(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal value As Byte)
+        SetColor(face, row, col, value)
+    End Sub
+
+    Private Sub uj(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal digit As Integer, ByVal value As Byte)
+        SetCandidateColor(face, row, col, digit, value)
+    End Sub
+
+    ''' <summary>
+    ''' Sets jb(1..9) for one cell: True where the digit stands elsewhere in its row, column or box.
+    ''' </summary>
+    Private Sub ur(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer)
+        jb = New Boolean(9) {}
+        Dim boxX As Integer = ((x - 1) \ 3) * 3 + 1
+        Dim boxY As Integer = ((y - 1) \ 3) * 3 + 1
+        For i As Integer = 1 To 9
+            If i <> y Then jb(na(face, x, i)) = True
+            If i <> x Then jb(na(face, i, y)) = True
+            Dim bx As Integer = boxX + (i - 1) Mod 3
+            Dim by As Integer = boxY + (i - 1) \ 3
+            If bx <> x Or by <> y Then jb(na(face, bx, by)) = True
+        Next
+    End Sub
+
+    Private Sub GetCandidatesPresent(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer, ByVal candidates() As Boolean)
+        ur(face, x, y)
+        Array.Copy(jb, candidates, 10)
+    End Sub
+
+    ''' <summary>Stacks an undo record of this type for the current grid, above the undo cursor.</summary>
+    Private Sub UndoSet(ByVal uType As String)
+        Dim record As New Und
+        record.uType = uType
+        Dim works(9) As System.Text.StringBuilder
+        Dim cells, colors, original, fixed As New System.Text.StringBuilder
+        For digit As Integer = 1 To 9
+            works(digit) = New System.Text.StringBuilder
+        Next
+        For x As Integer = 1 To 9
+            For y As Integer = 1 To 9
+                cells.Append(gnCell(gnGridNumber, x, y))
+                colors.Append(gbCellColor(gnGridNumber, x, y))
+                original.Append(gbCaOriginalNumber(gnGridNumber, x, y))
+                fixed.Append(gbCaFixedNumber(gnGridNumber, x, y))
+                For digit As Integer = 1 To 9
+                    works(digit).Append(gbCandidateColor(gnGridNumber, x, y, digit))
+                Next
+            Next
+        Next
+        record.Cells = cells.ToString()
+        record.Colors = colors.ToString()
+        record.Original = original.ToString()
+        record.Fixed = fixed.ToString()
+        record.Work1 = works(1).ToString()
+        record.Work2 = works(2).ToString()
+        record.Work3 = works(3).ToString()
+        record.Work4 = works(4).ToString()
+        record.Work5 = works(5).ToString()
+        record.Work6 = works(6).ToString()
+        record.Work7 = works(7).ToString()
+        record.Work8 = works(8).ToString()
+        record.Work9 = works(9).ToString()
+        Dim list As ArrayList = gqUndoCell(gnGridNumber)
+        Dim count As Integer = gnHistoryTotalThisGrid(gnGridNumber)
+        If list.Count > count Then list.RemoveRange(count, list.Count - count)
+        list.Add(record)
+        gnHistoryTotalThisGrid(gnGridNumber) = count + 1
+    End Sub
+
+    Private Sub ClearAreaOSCs(ByVal uType As String)
+        UndoSet(uType)
+    End Sub
+
+    Private Sub EraseAllDarkGreyEntriesOnAPlane(ByVal plane As Integer)
+        ClearCellsOfColor1(plane)
+    End Sub
+
+    Private Sub EraseAllRedEntriesOnAPlane(ByVal plane As Integer)
+        ClearCellsOfColor2(plane)
+    End Sub
+
+    Private Sub EraseAllOrangeEntriesOnAPlane(ByVal plane As Integer)
+        ClearCellsOfColor3(plane)
+    End Sub
+
+    Private Sub EraseAllYellowEntriesOnAPlane(ByVal plane As Integer)
+        ClearCellsOfColor4(plane)
+    End Sub
+
+    Private Sub EraseAllGreenEntriesOnAPlane(ByVal plane As Integer)
+        ClearCellsOfColor5(plane)
+    End Sub
+
+    Private Sub EraseAllBlueEntriesOnAPlane(ByVal plane As Integer)
+        ClearCellsOfColor6(plane)
+    End Sub
+
+    Private Sub EraseAllPencilMarksOnAPlane(ByVal plane As Integer)
+        For digit As Integer = 1 To 9
+            ClearCandidateInGrid(plane, digit)
+        Next
+    End Sub
+
+    Private Sub DrawCandidateSmall(ByVal plane As Integer, ByVal candidate As Integer, ByVal x As Integer, ByVal y As Integer, ByVal sColor As String)
+        DrawCandidate(plane, candidate, x, y, sColor)
+    End Sub
+
+    Private Sub TapAndHold_ButtonClick(ByVal pnButton As Integer, ByVal pnClicks As Integer, ByVal pnX As Integer, ByVal pnY As Integer)
+        ToggleCandidateAtPoint(pnButton, pnClicks, pnX, pnY)
+    End Sub
+
+    ''' <summary>Allocates the grid arrays and points every name of them at the new ones.</summary>
+    Private Sub ReDimGridArrays()
+        A_GridView = New Byte(3, 9, 9) {}
+        am_BitmapValue = New Byte(3, 9, 9, 9) {}
+        aa_ArrayValue = New Byte(3, 9, 9) {}
+        cn_Scribble = New Integer(3, 9, 9) {}
+        dx_SubGridValues = New Byte(3, 9, 9) {}
+        gnCell = cn_Scribble : na = cn_Scribble : MainNrMatches = cn_Scribble : AdvancedStats = cn_Scribble
+        gbCellColor = A_GridView : mw = A_GridView : MainValue = A_GridView : SuDokuGridCells = A_GridView
+        gbCandidateColor = am_BitmapValue : mx = am_BitmapValue : Cells = am_BitmapValue : MemoGrid = am_BitmapValue
+        gbCaOriginalNumber = aa_ArrayValue : mz = aa_ArrayValue : MainFixed = aa_ArrayValue : SolutionGrid = aa_ArrayValue
+        gbCaFixedNumber = dx_SubGridValues : nb = dx_SubGridValues : MainDisplay = dx_SubGridValues : CellColours = dx_SubGridValues
+    End Sub
+
+    ''' <summary>The flat-grid sizes under their other names.</summary>
+    Private Sub SetGridEntryValues()
+        iCellSize = CellSize
+        iGridWidth = CellSize
+        NewCell = CellSize
+    End Sub
+
+    Private Sub picGridClick(ByVal x As Integer, ByVal y As Integer)
+        gnGridx = x
+        gnGridy = y
+        RedrawGrid()
+    End Sub
+
+    Private Sub LoadGivens(ByRef sGivens As String)
+        ForceSQLGridRefresh()
+    End Sub
+
+    Private Sub ShowNormalView()
+        BoardGridChange()
+    End Sub
+
+    Private Sub SetViewMode(ByVal n As Integer)
+        BoardGridChange(n)
+    End Sub
+
+#End Region
+
+#Region "Drawing"
+
+    ''' <summary>Draws the grid: the cube of three faces, or the current face flat.</summary>
+    Private Sub RedrawGrid()
+        If bSameGridOrDifferent Then
+            CreateGridBitMap()
+            PutTriangle(False)
+            For face As Integer = 0 To 2
+                For x As Integer = 1 To 9
+                    For y As Integer = 1 To 9
+                        If gnCell(face, x, y) > 0 Then
+                            Dim centre As Point = uj(face, x, y, 0.5, 0.5)
+                            g.DrawString(CStr(gnCell(face, x, y)), CubeFont, CellBrush(face, x, y), centre.X - 4, centre.Y - 5)
+                        Else
+                            For digit As Integer = 1 To 9
+                                If gbCandidateColor(face, x, y, digit) = 1 Then DrawCandidateOnCube(face, x, y, digit, False)
+                            Next
+                        End If
+                    Next
+                Next
+            Next
+        Else
+            RedrawGridBackground()
+            RedrawGridLines()
+            For x As Integer = 1 To 9
+                For y As Integer = 1 To 9
+                    If gnCell(gnGridNumber, x, y) > 0 Then
+                        g.DrawString(CStr(gnCell(gnGridNumber, x, y)), where_Times, CellBrush(gnGridNumber, x, y), (x - 1) * CellSize + BoxGapOffset(x) + 6, (y - 1) * CellSize + BoxGapOffset(y) + 4)
+                    Else
+                        For digit As Integer = 1 To 9
+                            If gbCandidateColor(gnGridNumber, x, y, digit) = 1 Then DrawCandidate(gnGridNumber, digit, x, y, "Black")
+                        Next
+                    End If
+                Next
+            Next
+        End If
+        picSuDokuGrid.Image = bmPicSuDokuGrid
+        picSuDokuGrid.Refresh()
+    End Sub
+
+    ''' <summary>The brush of a number: colours 1 to 6 are dark grey, red, orange, yellow, green, blue.</summary>
+    Private Function CellBrush(ByVal plane As Integer, ByVal x As Integer, ByVal y As Integer) As Brush
+        Select Case gbCellColor(plane, x, y)
+            Case 1 : Return Brushes.DimGray
+            Case 2 : Return Brushes.Red
+            Case 3 : Return Brushes.Orange
+            Case 4 : Return Brushes.Gold
+            Case 5 : Return Brushes.Green
+            Case 6 : Return Brushes.Blue
+        End Select
+        If gbCaFixedNumber(plane, x, y) = 1 Then Return Brushes.Black
+        Return Brushes.Navy
+    End Function
+
+    ''' <summary>Paints the flat face's cells, the given ones shaded.</summary>
+    Private Sub RedrawGridBackground()
+        g.FillRectangle(GameBackGroundBrush, 0, 0, bmPicSuDokuGrid.Width, bmPicSuDokuGrid.Height)
+        For x As Integer = 1 To 9
+            For y As Integer = 1 To 9
+                g.FillRectangle(GetCellBrush(gnGridNumber, x, y), (x - 1) * CellSize + BoxGapOffset(x), (y - 1) * CellSize + BoxGapOffset(y), CellSize, CellSize)
+            Next
+        Next
+    End Sub
+
+    Private Function GetCellBrush(ByVal plane As Integer, ByVal x As Integer, ByVal y As Integer) As Brush
+        If gbCaFixedNumber(plane, x, y) = 1 Then Return LightGray_Brush
+        Return Backdrop
+    End Function
+
+    ''' <summary>The flat face's lines, the box edges bold.</summary>
+    Private Sub RedrawGridLines(Optional ByVal pbShow As Boolean = True)
+        For i As Integer = 0 To 9
+            Dim pen As Pen = If(i Mod 3 = 0, BoldGridPen, GridPenWithoutMarks)
+            Dim at As Integer = i * CellSize + BoxGapOffset(Math.Max(i, 1))
+            g.DrawLine(pen, at, BoxGapOffset(1), at, 9 * CellSize + BoxGapOffset(9))
+            g.DrawLine(pen, BoxGapOffset(1), at, 9 * CellSize + BoxGapOffset(9), at)
+        Next
+        If pbShow Then picSuDokuGrid.Image = bmPicSuDokuGrid
+    End Sub
+
+    Private Function GetBoxNumber(ByVal x As Integer, ByVal y As Integer) As Integer
+        Return ((y - 1) \ 3) * 3 + (x - 1) \ 3 + 1
+    End Function
+
+    Private Sub DrawCandidateDigit(ByVal digit As Integer, ByVal graphic As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal sColor As String)
+        Using brush As New SolidBrush(Color.FromName(sColor))
+            graphic.DrawString(CStr(digit), diarychar, brush, x - 1, y - 3)
+        End Using
+    End Sub
+
+#End Region
+
+#Region "Start"
+
+    Private Sub SuDokuC_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        gsCurrentDirectory = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)
+
+        ' ONE PROGRAMFLAGS, ONE ORIENT, ONE CONNECTION, ONE SET OF GRIDS UNDER ALL THEIR NAMES
+        ProgramSettings = New ProgramFlags
+        ProgFlags = ProgramSettings : ug = ProgramSettings : gSudoku3 = ProgramSettings
+        ProgramState = ProgramSettings : grefProgramFlags = ProgramSettings
+        HigherLevel1 = mi_OrientationDimensions : oP = mi_OrientationDimensions : oOrientation = mi_OrientationDimensions
+        ScreenOrient = mi_OrientationDimensions : goOrient = mi_OrientationDimensions
+        HigherLevel = mh_HighlightDimension
+        ReDimGridArrays()
+        gnHistoryTotalThisGrid = New Integer(2) {}
+        iaUndoPosition = gnHistoryTotalThisGrid
+        For face As Integer = 0 To 2
+            ft_SubGridIndex(face) = New ArrayList
+        Next
+        gqUndoCell = ft_SubGridIndex : alUndoList = ft_SubGridIndex : UndoLists = ft_SubGridIndex
+        jc = MenuSetMain
+        mnuSkinMenus = MenuSet1 : mnuNumberSubMenus = MenuSet2 : mnuBackgroundSubMenus = MenuSet3 : mnuSoundSubMenus = MenuSet4
+
+        ' GEOMETRY: FLAT CELLS AND THE CUBE
+        CellSize = 26
+        SetGridEntryValues()
+        ok = 12 : om = 6 : ol = GridSize
+        oo = picSuDokuGrid.Width \ 2 : XuGridStartY = 131
+        bmPicSuDokuGrid = New Bitmap(picSuDokuGrid.Width, picSuDokuGrid.Height)
+        GridBitmap = bmPicSuDokuGrid : imgSuDokuGridCopy = bmPicSuDokuGrid
+        GraphicToDrawOn = Graphics.FromImage(bmPicSuDokuGrid)
+        pd = New Bitmap(13, 4)
+        Graphics.FromImage(pd).Clear(Color.Black)
+        pc = New ImageAttributes
+        penHighlight = New Pen(Color.Red)
+
+        OpenDatabase()
+        ReadOptions()
+        xm()
+        For face As Integer = 0 To 2
+            gnGridNumber = face
+            UndoSet("ALL")
+        Next
+        gnGridNumber = 0
+        createABrush()
+
+        xl()
+        For Each index As Integer In New Integer() {2, 3, 4, 5, 6, 7, 8, 9, 36, 37, 38, 39, 40, 41, 42, 43, 44}
+            cmContextMenu.MenuItems.Add(jc(index))
+        Next
+        picSuDokuGrid.ContextMenu = cmContextMenu
+        SetUpMenu()
+
+        ' FIRST DRAW: ALL THREE FACES ON THE CUBE
+        bSameGridOrDifferent = True
+        RedrawGrid()
+    End Sub
+
+    ''' <summary>Opens the database beside the program, creating it on the first run.</summary>
+    Private Sub OpenDatabase()
+        DBName = gsCurrentDirectory & "/SuDokuC.db"
+        Dim firstRun As Boolean = Not File.Exists(DBName)
+        ConnStr = "Data Source=" & DBName
+        SuDokuConnection = New SqlCeConnection(ConnStr)
+        SuDokuConnection.Open()
+        cn = SuDokuConnection : ka = SuDokuConnection
+        If firstRun Then
+            For Each statement As String In File.ReadAllText(gsCurrentDirectory & "/SuDokuC.sql").Split(";"c)
+                If statement.Trim() <> "" Then ExecuteSQLCommand(statement)
+            Next
+            ' THE TRIAL STARTS TODAY, WRITTEN ONCE
+            Dim insert As New SqlCeCommand("INSERT INTO options3 (Tris, Ber) VALUES (@tris, '')", SuDokuConnection)
+            insert.Parameters("@tris") = CStr(DatetoTimeFormat(CStr(DateValue(CStr(Now)))))
+            insert.ExecuteNonQuery()
+        End If
+    End Sub
+
+    ''' <summary>Reads the options the program keeps in the database into the flags and the menus' checks.</summary>
+    Private Sub ReadOptions()
+        Dim reader As SqlCeDataReader = New SqlCeCommand("SELECT * FROM options", SuDokuConnection).ExecuteReader()
+        If reader.Read() Then
+            ProgramSettings.TimerIsStopped = CStr(reader("opt2")) = "1"
+            ProgramSettings.GameFinishedSuDokuComplete = CStr(reader("opt15")) = "1"
+            ProgramSettings.ShowLandscapeWarning = CStr(reader("opt55")) = "1"
+            ProgramSettings.TimerShowsDays = CStr(reader("opt73")) = "1"
+            ProgramSettings.HintControlsSoundOn = CStr(reader("opt77")) = "1"
+            ProgramSettings.GamesCompleted0 = CInt(reader("opt60"))
+            ProgramSettings.GamesCompleted1 = CInt(reader("opt61"))
+            ProgramSettings.GamesCompleted2 = CInt(reader("opt62"))
+            ProgramSettings.GamesCompleted3 = CInt(reader("opt63"))
+            ProgramSettings.GamesCompleted4 = CInt(reader("opt64"))
+            ProgramSettings.GamesCompleted5 = CInt(reader("opt65"))
+        End If
+        reader.Close()
+        ProgramSettings.SoundsOn = mnuSoundsOnOrOff.Checked
+        ProgramSettings.ShowTimer = mnuShowTimer.Checked
+        ProgramSettings.ClearRequiresConfirmation = mnuRequireConfimation.Checked
+        mnuTimerShowsDays.Checked = ProgramSettings.TimerShowsDays
+        mnuHintControlsSound.Checked = ProgramSettings.HintControlsSoundOn
+    End Sub
+
+    ''' <summary>A time in seconds as hours, minutes and seconds.</summary>
+    Private Function imp_time(ByVal seconds As Double) As String
+        Return TimeSpan.FromSeconds(Math.Round(seconds)).ToString()
+    End Function
+
+    ''' <summary>Seconds from 1 January 1970 to the given date.</summary>
+    Private Function DatetoTimeFormat(ByVal sDate As String) As Double
+        Return (CDate(sDate) - New DateTime(1970, 1, 1)).TotalSeconds
+    End Function
+
+    ''' <summary>The registration code this device needs, derived from its serial.</summary>
+    Private Function HashIt() As String
+        Dim serial As String = DeviceSerial()
+        Dim hash As Long = 17
+        For Each c As Char In serial
+            hash = (hash * 31 + AscW(c)) And &HFFFFFFFL
+        Next
+        Return Hex(hash)
+    End Function
+
+    ''' <summary>The device serial, from the device-id request of KernelIoControl.</summary>
+    Private Function DeviceSerial() As String
+        Dim buffer(15) As Byte
+        Dim returned As Integer
+        KernelIoControl(&H1010054, IntPtr.Zero, 0, buffer, 16, returned)
+        Return BitConverter.ToString(buffer, 0, returned).Replace("-", "")
+    End Function
+
+#End Region
+
+End Class
