@@ -395,6 +395,204 @@ Partial Public Class SuDokuC
 
 #End Region
 
+#Region "The names of the hint techniques"
+
+    ''' <summary>A candidate of a technique (the techniques keep no members in it).</summary>
+    Public Structure Candidate
+    End Structure
+
+    Private PossibleElims(,,) As Boolean
+    Private CheckedQuads(,,,) As Boolean
+    Private CheckedBlockCells(,,) As Boolean
+    Private PenColor_Nbr As Integer
+    Private PenColor1, PenColor2, PenColor3 As Color
+
+    Private ReadOnly Property Candidates_Tried As Boolean()
+        Get
+            Return jb
+        End Get
+    End Property
+
+    Private ReadOnly Property Deadnumber As Boolean()
+        Get
+            Return jb
+        End Get
+    End Property
+
+    Private Sub UpdateCandidates(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer)
+        ur(face, x, y)
+    End Sub
+
+    Private Sub GetCandidates(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer)
+        ur(face, x, y)
+    End Sub
+
+    ''' <summary>How many digits the cell can still hold, leaving jb as it was.</summary>
+    Private Function CountCandidates(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer) As Integer
+        Dim saved() As Boolean = jb
+        ur(face, x, y)
+        For digit As Integer = 1 To 9
+            If Not jb(digit) Then CountCandidates += 1
+        Next
+        jb = saved
+    End Function
+
+    Private Function Nbr_Solns(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer) As Integer
+        Return CountCandidates(face, x, y)
+    End Function
+
+    Private ReadOnly Property Solution As Integer(,,)
+        Get
+            Return gnCell
+        End Get
+    End Property
+
+    Private ReadOnly Property cDoubleArray As Integer(,,)
+        Get
+            Return gnCell
+        End Get
+    End Property
+
+    Private ReadOnly Property sqr_size As Integer
+        Get
+            Return CellSize
+        End Get
+    End Property
+
+    Private Function Get_Pixel_Coord(ByVal n As Integer) As Integer
+        Return BoxGapOffset(n)
+    End Function
+
+    Private Function GridOffset(ByVal n As Integer) As Integer
+        Return BoxGapOffset(n)
+    End Function
+
+    Private ReadOnly Property MySuDokuGraphics As Graphics
+        Get
+            Return g
+        End Get
+    End Property
+
+    Private ReadOnly Property SuDokuGraphics As Graphics
+        Get
+            Return g
+        End Get
+    End Property
+
+    Private ReadOnly Property MySuDokuImage As Bitmap
+        Get
+            Return bmPicSuDokuGrid
+        End Get
+    End Property
+
+    Private ReadOnly Property SuDokuImage As Bitmap
+        Get
+            Return bmPicSuDokuGrid
+        End Get
+    End Property
+
+    Private ReadOnly Property ScreenInfo As Orient
+        Get
+            Return mi_OrientationDimensions
+        End Get
+    End Property
+
+    Private ReadOnly Property Display As Orient
+        Get
+            Return mi_OrientationDimensions
+        End Get
+    End Property
+
+    Private ReadOnly Property HighlightMode As Boolean
+        Get
+            Return bSameGridOrDifferent
+        End Get
+    End Property
+
+    Private Sub HighlightCells(ByVal plane As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, ByVal pen As Pen, ByVal fill As Boolean)
+        DrawCubeCellOutline(plane, x1, y1, x2, y2, pen, fill)
+    End Sub
+
+    Private Sub Draw_Pict(ByVal plane As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, ByVal pen As Pen, ByVal fill As Boolean)
+        DrawCubeCellOutline(plane, x1, y1, x2, y2, pen, fill)
+    End Sub
+
+    Private ReadOnly Property ProofLine As Flash()
+        Get
+            Return HintArray
+        End Get
+    End Property
+
+    Private ReadOnly Property Moves As Flash()
+        Get
+            Return HintArray
+        End Get
+    End Property
+
+    Private Property ProofCount As Integer
+        Get
+            Return intHintsArraySize
+        End Get
+        Set(ByVal value As Integer)
+            intHintsArraySize = value
+        End Set
+    End Property
+
+    Private Property MoveNumber As Integer
+        Get
+            Return intHintsArraySize
+        End Get
+        Set(ByVal value As Integer)
+            intHintsArraySize = value
+        End Set
+    End Property
+
+    ''' <summary>One more hint step, all its cells on the given plane.</summary>
+    Private Sub NewHintStep(ByVal plane As Integer)
+        intHintsArraySize += 1
+        ReDim Preserve HintArray(intHintsArraySize)
+        With HintArray(intHintsArraySize)
+            .Coord1_Side = plane : .Coord2_Side = plane : .Coord3_Side = plane : .Coord4_Side = plane
+            .Coord5_Side = plane : .Coord6_Side = plane : .Coord7_Side = plane : .Coord8_Side = plane
+        End With
+    End Sub
+
+    Private Sub ActionProofStart(ByVal plane As Integer)
+        NewHintStep(plane)
+    End Sub
+
+    Private Sub NewMove(ByVal plane As Integer)
+        NewHintStep(plane)
+    End Sub
+
+    ''' <summary>The three outline colours of a technique's pass n.</summary>
+    Private Sub SetPenColors(ByVal n As Integer)
+        Dim colours() As Color = {Color.Red, Color.Blue, Color.Green, Color.Orange, Color.Purple}
+        PenColor1 = colours(n Mod 5)
+        PenColor2 = colours((n + 1) Mod 5)
+        PenColor3 = colours((n + 2) Mod 5)
+    End Sub
+
+    Private ReadOnly Property Start1 As Color
+        Get
+            Return PenColor1
+        End Get
+    End Property
+
+    Private ReadOnly Property Start2 As Color
+        Get
+            Return PenColor2
+        End Get
+    End Property
+
+    Private ReadOnly Property Start3 As Color
+        Get
+            Return PenColor3
+        End Get
+    End Property
+
+#End Region
+
 #Region "Drawing"
 
     ''' <summary>Draws the grid: the cube of three faces, or the current face flat.</summary>
@@ -521,6 +719,7 @@ Partial Public Class SuDokuC
         Graphics.FromImage(pd).Clear(Color.Black)
         pc = New ImageAttributes
         penHighlight = New Pen(Color.Red)
+        HighlightPen = penHighlight
 
         OpenDatabase()
         ReadOptions()
