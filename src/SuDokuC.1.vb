@@ -174,18 +174,20 @@ Partial Public Class SuDokuC
 
     ''' <summary>Outlines the cells x1..x2, y1..y2 of a face, flat or on the cube.</summary>
     Private Sub DrawCubeCellOutline(ByVal plane As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, ByVal pen As Pen, ByVal fill As Boolean)
+        Dim fillBrush As New SolidBrush(pen.Color)
         If bSameGridOrDifferent Then
             Dim corners() As Point = {uj(plane, x1, y1, 0.0, 0.0), uj(plane, x2, y1, 1.0, 0.0), uj(plane, x2, y2, 1.0, 1.0), uj(plane, x1, y2, 0.0, 1.0)}
-            If fill Then g.FillPolygon(New SolidBrush(pen.Color), corners)
+            If fill Then g.FillPolygon(fillBrush, corners)
             g.DrawPolygon(pen, corners)
         Else
             Dim left As Integer = (x1 - 1) * CellSize + BoxGapOffset(x1)
             Dim top As Integer = (y1 - 1) * CellSize + BoxGapOffset(y1)
             Dim width As Integer = x2 * CellSize + BoxGapOffset(x2) - left
             Dim height As Integer = y2 * CellSize + BoxGapOffset(y2) - top
-            If fill Then g.FillRectangle(New SolidBrush(pen.Color), left, top, width, height)
+            If fill Then g.FillRectangle(fillBrush, left, top, width, height)
             g.DrawRectangle(pen, left, top, width, height)
         End If
+        fillBrush.Dispose()
     End Sub
 
     Private Sub agm(ByVal SQL As String)
