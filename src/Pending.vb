@@ -13,34 +13,6 @@ Partial Public Class SuDokuC
         Throw New NotImplementedException("Playing the grid: taps, tap-and-hold, keypad entry, undo, solving, clearing and recolouring")
     End Sub
 
-    Private Sub ShowScoreInfo()
-        Throw New NotImplementedException("The clock and the info bar: time, score, pause and resume, info panel options")
-    End Sub
-
-    Private Sub ShowTimeInfo()
-        Throw New NotImplementedException("The clock and the info bar: time, score, pause and resume, info panel options")
-    End Sub
-
-    Private Sub ShowPausedGrid()
-        Throw New NotImplementedException("The clock and the info bar: time, score, pause and resume, info panel options")
-    End Sub
-
-    Private Sub ClearSudokuCellBackgroundAndArrData()
-        Throw New NotImplementedException("The clock and the info bar: time, score, pause and resume, info panel options")
-    End Sub
-
-    Private Sub UpdateStatusDisplay()
-        Throw New NotImplementedException("The clock and the info bar: time, score, pause and resume, info panel options")
-    End Sub
-
-    Private Sub ShowInfo(ByVal text As String)
-        Throw New NotImplementedException("The clock and the info bar: time, score, pause and resume, info panel options")
-    End Sub
-
-    Private Sub UpdateToolbar()
-        Throw New NotImplementedException("The clock and the info bar: time, score, pause and resume, info panel options")
-    End Sub
-
     Private Sub SetCaptions()
         Throw New NotImplementedException("Views and the toolbar: cube and face views, flags, ball of string, navigation")
     End Sub

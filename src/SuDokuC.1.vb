@@ -599,10 +599,12 @@ Partial Public Class SuDokuC
 
     ''' <summary>Draws the grid: the cube of three faces, or the current face flat.</summary>
     Private Sub RedrawGrid()
+        ' WHILE PAUSED THE GRID IS DRAWN WITHOUT ITS CONTENTS
+        Dim paused As Boolean = ProgramSettings.TimerIsStopped
         If bSameGridOrDifferent Then
             CreateGridBitMap()
             PutTriangle(False)
-            For face As Integer = 0 To 2
+            For face As Integer = 0 To If(paused, -1, 2)
                 For x As Integer = 1 To 9
                     For y As Integer = 1 To 9
                         If gnCell(face, x, y) > 0 Then
@@ -619,7 +621,7 @@ Partial Public Class SuDokuC
         Else
             RedrawGridBackground()
             RedrawGridLines()
-            For x As Integer = 1 To 9
+            For x As Integer = 1 To If(paused, 0, 9)
                 For y As Integer = 1 To 9
                     If gnCell(gnGridNumber, x, y) > 0 Then
                         g.DrawString(CStr(gnCell(gnGridNumber, x, y)), where_Times, CellBrush(gnGridNumber, x, y), (x - 1) * CellSize + BoxGapOffset(x) + 6, (y - 1) * CellSize + BoxGapOffset(y) + 4)
@@ -743,6 +745,10 @@ Partial Public Class SuDokuC
         ' FIRST DRAW: ALL THREE FACES ON THE CUBE
         bSameGridOrDifferent = True
         RedrawGrid()
+        picBigPause.Visible = ProgramSettings.TimerIsStopped
+        timSnore.Enabled = ProgramSettings.TimerIsStopped
+        timRandom.Enabled = True
+        UpdateStatusDisplay()
     End Sub
 
     ''' <summary>Opens the database beside the program, creating it on the first run.</summary>

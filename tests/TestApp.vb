@@ -27,12 +27,15 @@ Public Module TestApp
     ''' <summary>Starts the program on the database as it is (a new one when fresh is True).</summary>
     Public Function Start(Optional ByVal fresh As Boolean = True) As SuDokuC
         ' ONE CONNECTION AT A TIME, AS IN THE PROGRAM
-        If LastStarted IsNot Nothing Then GetValue(LastStarted, "SuDokuConnection").Close()
+        If LastStarted IsNot Nothing Then
+            GetValue(LastStarted, "SuDokuConnection").Close()
+            LastStarted.Dispose()
+        End If
         If fresh AndAlso File.Exists(DatabasePath) Then File.Delete(DatabasePath)
         TestMsgBox.Prompts.Clear()
         TestMsgBox.Answers.Clear()
         Dim form As New SuDokuC()
-        GetType(Form).GetMethod("OnLoad", Flags).Invoke(form, {EventArgs.Empty})
+        form.Show()
         LastStarted = form
         Return form
     End Function
@@ -46,6 +49,25 @@ Public Module TestApp
     Public Function Run(ByVal form As SuDokuC, ByVal name As String, ParamArray args() As Object) As Object
         Dim types() As Type = Array.ConvertAll(args, Function(a) a.GetType())
         Return GetType(SuDokuC).GetMethod(name, Flags, Nothing, types, Nothing).Invoke(form, args)
+    End Function
+
+    ''' <summary>Raises a control's event as Windows Forms does, through its protected On… method.</summary>
+    Public Sub Raise(ByVal control As Object, ByVal name As String, ByVal e As EventArgs)
+        control.GetType().GetMethod(name, Flags).Invoke(control, {e})
+    End Sub
+
+    Public Function Tap(ByVal x As Integer, ByVal y As Integer) As MouseEventArgs
+        Return New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
+    End Function
+
+    ''' <summary>A fingerprint of a picture's pixels.</summary>
+    Public Function Fingerprint(ByVal image As Image) As Long
+        Dim picture As New Bitmap(image)
+        For x As Integer = 0 To picture.Width - 1
+            For y As Integer = 0 To picture.Height - 1
+                Fingerprint = (Fingerprint * 31 + picture.GetPixel(x, y).ToArgb()) Mod 1000000007L
+            Next
+        Next
     End Function
 
     ''' <summary>The first value of a column of the options table (or another table).</summary>
