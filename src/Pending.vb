@@ -9,22 +9,6 @@ Partial Public Class SuDokuC
         Throw New NotImplementedException("Playing the grid: taps, tap-and-hold, keypad entry, undo, solving, clearing and recolouring")
     End Function
 
-    Private Sub FlagMake()
-        Throw New NotImplementedException("Playing the grid: taps, tap-and-hold, keypad entry, undo, solving, clearing and recolouring")
-    End Sub
-
-    Private Sub SetCaptions()
-        Throw New NotImplementedException("Views and the toolbar: cube and face views, flags, ball of string, navigation")
-    End Sub
-
-    Private Sub PopulateTapnHold()
-        Throw New NotImplementedException("Views and the toolbar: cube and face views, flags, ball of string, navigation")
-    End Sub
-
-    Private Sub ResetTapnHold()
-        Throw New NotImplementedException("Views and the toolbar: cube and face views, flags, ball of string, navigation")
-    End Sub
-
     Private Sub ChangeSkin(ByVal sender As Object, ByVal e As EventArgs)
         Throw New NotImplementedException("Options and help menus: sounds, entry method, backlight, styles, help, register, statistics")
     End Sub

@@ -309,7 +309,12 @@ Partial Public Class SuDokuC
         record.Work9 = works(9).ToString()
         Dim list As ArrayList = gqUndoCell(gnGridNumber)
         Dim count As Integer = gnHistoryTotalThisGrid(gnGridNumber)
-        If list.Count > count Then list.RemoveRange(count, list.Count - count)
+        If list.Count > count Then
+            ' A FLAG SET AT THE CURSOR STAYS ON THE RECORD THAT TAKES ITS PLACE
+            record.BallOfStringFlagSet = CType(list(count), Und).BallOfStringFlagSet
+            record.BallOfStringFlagColor = CType(list(count), Und).BallOfStringFlagColor
+            list.RemoveRange(count, list.Count - count)
+        End If
         list.Add(record)
         gnHistoryTotalThisGrid(gnGridNumber) = count + 1
     End Sub
@@ -741,6 +746,8 @@ Partial Public Class SuDokuC
         Next
         picSuDokuGrid.ContextMenu = cmContextMenu
         SetUpMenu()
+        DrawPlaceholders()
+        PopulateTapnHold()
 
         ' FIRST DRAW: ALL THREE FACES ON THE CUBE
         bSameGridOrDifferent = True

@@ -1,5 +1,6 @@
 ''' <summary>
-''' The views and the toolbar: what happens before a menu opens.
+''' The views and the toolbar: cube and face views, the ball of string and its flags, navigation,
+''' and what happens before a menu opens.
 ''' </summary>
 Partial Public Class SuDokuC
     Inherits System.Windows.Forms.Form
@@ -11,6 +12,119 @@ Partial Public Class SuDokuC
         picViewMode.Visible = False
         picFlagChoices.Visible = False
         picNewKeypad.Visible = False
+    End Sub
+
+    ''' <summary>The toolbar: undo, the ball of string, its flags, the views, the wizard and the hints.</summary>
+    Private Sub ToolBar1_ButtonClick(ByVal sender As Object, ByVal e As ToolBarButtonClickEventArgs) Handles ToolBar1.ButtonClick
+        If e.Button Is mnuEraser Then
+            UndoMove(True)
+        ElseIf e.Button Is mnuString Then
+            fraBallOfString.Visible = Not fraBallOfString.Visible
+            fraBallOfString.BringToFront()
+            gbTrackBarEventActive = True
+            trkBallOfString.Maximum = gnHistoryTotalThisGrid(gnGridNumber) - 1
+            trkBallOfString.Value = trkBallOfString.Maximum
+            gbTrackBarEventActive = False
+            gBallOfStringFlagDisplay.Clear(Color.White)
+            DrawBallOfStringFlags()
+        ElseIf e.Button Is mnuBOSFlag Then
+            picFlagChoices.Visible = True
+            picFlagChoices.BringToFront()
+        ElseIf e.Button Is mnuViewMode Then
+            ' BACK IN ITS PLACE, IN CASE THE CUBE CHOICE MOVED IT AWAY
+            picViewMode.Top = 199
+            picViewMode.Visible = True
+            picViewMode.BringToFront()
+        End If
+    End Sub
+
+    ''' <summary>The arrow beside the info bar: the next view, cube, face 0, 1, 2, then the cube again.</summary>
+    Private Sub picNavigation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles picNavigation.Click
+        If bSameGridOrDifferent Then
+            SetViewMode(0)
+        ElseIf gnGridNumber = 2 Then
+            ShowNormalView()
+        Else
+            SetViewMode(gnGridNumber + 1)
+        End If
+    End Sub
+
+    ''' <summary>A move of the ball of string's trackbar by the user is shown when it rests.</summary>
+    Private Sub trkBallOfString_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles trkBallOfString.ValueChanged
+        If gbTrackBarEventActive Then Exit Sub
+        TrackingStringChanged = True
+        timBOSTrackChange.Enabled = False
+        timBOSTrackChange.Enabled = True
+    End Sub
+
+    ''' <summary>The grid goes back to the trackbar's undo step, with the flags.</summary>
+    Private Sub timBOSTrackChange_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timBOSTrackChange.Tick
+        timBOSTrackChange.Enabled = False
+        TrackingStringChanged = False
+        Dim stepShown As Integer = trkBallOfString.Value
+        While gnHistoryTotalThisGrid(gnGridNumber) > stepShown + 1
+            UndoMove(False)
+        End While
+        gBallOfStringFlagDisplay.Clear(Color.White)
+        DrawBallOfStringFlags()
+    End Sub
+
+    ''' <summary>The window's caption names the view.</summary>
+    Private Sub SetCaptions()
+        Me.Text = If(bSameGridOrDifferent, "SuDoku³", "SuDoku³ - Face " & gnGridNumber + 1)
+    End Sub
+
+    Private Function TapAndHoldDots() As PictureBox()
+        Return New PictureBox() {picTapAndHold1, picTapAndHold2, picTapAndHold3, picTapAndHold4, picTapAndHold5, picTapAndHold6, picTapAndHold7, picTapAndHold8}
+    End Function
+
+    ''' <summary>The tap-and-hold dots get their colour and wait hidden for the next hold.</summary>
+    Private Sub PopulateTapnHold()
+        For Each dot As PictureBox In TapAndHoldDots()
+            dot.BackColor = Color.Black
+        Next
+        ResetTapnHold()
+    End Sub
+
+    ''' <summary>The hold stops and its dots are hidden.</summary>
+    Private Sub ResetTapnHold()
+        timTapAndHold.Enabled = False
+        For Each dot As PictureBox In TapAndHoldDots()
+            dot.Visible = False
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Plain pictures in place of the missing art: the view and flag pickers, the flags, the arrow,
+    ''' and the toolbar's buttons, named, at the foot of the window as on the device.
+    ''' </summary>
+    Private Sub DrawPlaceholders()
+        Dim flagColours() As Color = {Color.Red, Color.Blue, Color.Green, Color.Gold}
+        Dim viewLabels() As String = {"C", "2", "3", "1"}
+        Dim viewTops() As Integer = {0, 18, 35, 51}
+        BallOfStringButtonImages = New Bitmap(3) {}
+        picFlagChoices.Image = New Bitmap(picFlagChoices.Width, picFlagChoices.Height)
+        picViewMode.Image = New Bitmap(picViewMode.Width, picViewMode.Height)
+        Dim flags As Graphics = Graphics.FromImage(picFlagChoices.Image)
+        Dim views As Graphics = Graphics.FromImage(picViewMode.Image)
+        flags.Clear(Color.White)
+        views.Clear(Color.White)
+        For i As Integer = 0 To 3
+            BallOfStringButtonImages(i) = New Bitmap(6, 6)
+            Graphics.FromImage(BallOfStringButtonImages(i)).Clear(flagColours(i))
+            flags.FillRectangle(New SolidBrush(flagColours(i)), 2, i * 17 + 2, 16, 13)
+            views.DrawRectangle(Pens.Black, 0, viewTops(i), 19, 16)
+            views.DrawString(viewLabels(i), CubeFont, Brushes.Black, 6, viewTops(i) + 3)
+        Next
+        bmBallOfStringFlagDisplay = New Bitmap(picBallOfStringFlagDisplay.Width, picBallOfStringFlagDisplay.Height)
+        gBallOfStringFlagDisplay = Graphics.FromImage(bmBallOfStringFlagDisplay)
+        picNavigation.Image = New Bitmap(picNavigation.Width, picNavigation.Height)
+        Graphics.FromImage(picNavigation.Image).FillPolygon(Brushes.Black, New Point() {New Point(3, 4), New Point(3, 16), New Point(11, 10)})
+        ToolBar1.Dock = DockStyle.Bottom
+        Dim names() As String = {"", "Undo", "String", "Flag", "View", "Wizard", "Hint"}
+        For i As Integer = 1 To 6
+            ToolBar1.Buttons(i).Text = names(i)
+        Next
     End Sub
 
 End Class

@@ -13,4 +13,44 @@ Public Class ViewTests
             Assert.False(form.timFlashHint.Enabled)
         Next
     End Sub
+
+    <Fact>
+    Public Sub EachViewChoiceDrawsThatViewAndTheArrowStepsThroughThem()
+        Dim form As SuDokuC = Start()
+        Dim cube As Long = Fingerprint(form.picSuDokuGrid.Image)
+        Dim seen As New List(Of Long) From {cube}
+        For Each choice As Integer() In {New Integer() {25, 1}, New Integer() {40, 2}, New Integer() {60, 0}}
+            Raise(form.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(form.mnuViewMode))
+            Assert.True(form.picViewMode.Visible)
+            Raise(form.picViewMode, "OnMouseDown", Tap(5, choice(0)))
+            Assert.False(form.picViewMode.Visible)
+            Assert.Equal("SuDoku³ - Face " & choice(1) + 1, form.Text)
+            Assert.DoesNotContain(Fingerprint(form.picSuDokuGrid.Image), seen)
+            seen.Add(Fingerprint(form.picSuDokuGrid.Image))
+        Next
+        Raise(form.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(form.mnuViewMode))
+        Raise(form.picViewMode, "OnMouseDown", Tap(5, 5))
+        Assert.Equal("SuDoku³", form.Text)
+        Assert.Equal(cube, Fingerprint(form.picSuDokuGrid.Image))
+
+        For Each caption As String In {"SuDoku³ - Face 1", "SuDoku³ - Face 2", "SuDoku³ - Face 3", "SuDoku³"}
+            Raise(form.picNavigation, "OnClick", EventArgs.Empty)
+            Assert.Equal(caption, form.Text)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AFlagTapRecordsItsColourAndTheBallOfStringShowsIt()
+        Dim form As SuDokuC = Start()
+        Raise(form.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(form.mnuBOSFlag))
+        Assert.True(form.picFlagChoices.Visible)
+        Raise(form.picFlagChoices, "OnMouseDown", Tap(5, 20))
+        Assert.False(form.picFlagChoices.Visible)
+        Dim atCursor As Und = GetValue(form, "gqUndoCell")(0)(1)
+        Assert.True(atCursor.BallOfStringFlagSet)
+        Assert.Equal(1, atCursor.BallOfStringFlagColor)
+        Raise(form.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(form.mnuString))
+        Assert.True(form.fraBallOfString.Visible)
+        Assert.Equal(Color.Blue.ToArgb(), CType(form.picBallOfStringFlagDisplay.Image, Bitmap).GetPixel(13, 3).ToArgb())
+    End Sub
 End Class
