@@ -1,14 +1,6 @@
 ' Declarations the other issues fill in: each throws, naming the issue that owns it, until then.
 Partial Public Class SuDokuC
 
-    Private Sub LoadKeyPad()
-        Throw New NotImplementedException("Playing the grid: taps, tap-and-hold, keypad entry, undo, solving, clearing and recolouring")
-    End Sub
-
-    Private Function CellNeedsUpdate(ByVal plane As Integer, ByVal x As Integer, ByVal y As Integer) As Boolean
-        Throw New NotImplementedException("Playing the grid: taps, tap-and-hold, keypad entry, undo, solving, clearing and recolouring")
-    End Function
-
     Private Sub ChangeSkin(ByVal sender As Object, ByVal e As EventArgs)
         Throw New NotImplementedException("Options and help menus: sounds, entry method, backlight, styles, help, register, statistics")
     End Sub

@@ -799,6 +799,7 @@ Partial Public Class SuDokuC
         ProgramSettings.ClearRequiresConfirmation = mnuRequireConfimation.Checked
         mnuTimerShowsDays.Checked = ProgramSettings.TimerShowsDays
         mnuHintControlsSound.Checked = ProgramSettings.HintControlsSoundOn
+        mnuTapnHoldFast.Checked = timTapAndHold.Interval = 30
     End Sub
 
     ''' <summary>A time in seconds as hours, minutes and seconds.</summary>

@@ -284,6 +284,7 @@ Partial Public Class SuDokuC
         End If
 
         PlaceUserEnteredDataIntoSqlDataBase()
+        RedrawGrid()
     End Sub
 
     ''' <summary>

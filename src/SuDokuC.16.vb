@@ -119,7 +119,10 @@ Partial Public Class SuDokuC
                 If options < bestOptions Then best = i : bestOptions = options : bestMask = mask
             End If
         Next
-        If best < 0 Then Return 1
+        If best < 0 Then
+            SolvedCells = CType(cells.Clone(), Integer())
+            Return 1
+        End If
         Dim found As Integer = 0
         For d As Integer = 1 To 9
             If (bestMask And (1 << d)) = 0 Then

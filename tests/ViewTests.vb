@@ -53,4 +53,29 @@ Public Class ViewTests
         Assert.True(form.fraBallOfString.Visible)
         Assert.Equal(Color.Blue.ToArgb(), CType(form.picBallOfStringFlagDisplay.Image, Bitmap).GetPixel(13, 3).ToArgb())
     End Sub
+
+    <Fact>
+    Public Sub MovingTheBallOfStringBackShowsTheGridAsItWasAtThatStep()
+        Dim form As SuDokuC = Start()
+        Raise(form.picNavigation, "OnClick", EventArgs.Empty)
+        Dim fixedCells As Byte(,,) = GetValue(form, "gbCaFixedNumber")
+        Dim entered As New List(Of Integer())
+        For x As Integer = 1 To 9
+            If fixedCells(0, x, 1) = 0 Then entered.Add({x, 1})
+        Next
+        For Each target As Integer() In entered.Take(2)
+            Dim at As MouseEventArgs = Tap((target(0) - 1) * 26 + 1 + (target(0) - 1) \ 3 + 13, 14)
+            Raise(form.picSuDokuGrid, "OnMouseDown", at)
+            Raise(form.picSuDokuGrid, "OnMouseUp", at)
+            Raise(form.picNewKeypad, "OnMouseDown", Tap(10, 10))
+            Raise(form.picNewKeypad, "OnMouseUp", Tap(10, 10))
+        Next
+        Raise(form.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(form.mnuString))
+        Assert.Equal(2, form.trkBallOfString.Value)
+        form.trkBallOfString.Value = 1
+        Assert.True(form.timBOSTrackChange.Enabled)
+        Raise(form.timBOSTrackChange, "OnTick", EventArgs.Empty)
+        Dim cells As Integer(,,) = GetValue(form, "gnCell")
+        Assert.Equal({1, 0}, {cells(0, entered(0)(0), 1), cells(0, entered(1)(0), 1)})
+    End Sub
 End Class
