@@ -1,10 +1,6 @@
 ' Declarations the other issues fill in: each throws, naming the issue that owns it, until then.
 Partial Public Class SuDokuC
 
-    Private Sub ChangeSkin(ByVal sender As Object, ByVal e As EventArgs)
-        Throw New NotImplementedException("Options and help menus: sounds, entry method, backlight, styles, help, register, statistics")
-    End Sub
-
     Private Sub CheckAutocompleteCandidates()
         Throw New NotImplementedException("Hint menu, Wizard and hint playback: the 40 items of xl and the flashing steps")
     End Sub

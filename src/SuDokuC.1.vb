@@ -652,6 +652,7 @@ Partial Public Class SuDokuC
             Case 5 : Return Brushes.Green
             Case 6 : Return Brushes.Blue
         End Select
+        If NumberSkin IsNot Nothing Then Return NumberSkin
         If gbCaFixedNumber(plane, x, y) = 1 Then Return Brushes.Black
         Return Brushes.Navy
     End Function
@@ -668,6 +669,7 @@ Partial Public Class SuDokuC
 
     Private Function GetCellBrush(ByVal plane As Integer, ByVal x As Integer, ByVal y As Integer) As Brush
         If gbCaFixedNumber(plane, x, y) = 1 Then Return LightGray_Brush
+        If BackgroundSkin IsNot Nothing Then Return BackgroundSkin
         Return Backdrop
     End Function
 
@@ -756,6 +758,7 @@ Partial Public Class SuDokuC
         timSnore.Enabled = ProgramSettings.TimerIsStopped
         timRandom.Enabled = True
         UpdateStatusDisplay()
+        If SoundOnStartup Then PlaySound.Startup()
     End Sub
 
     ''' <summary>Opens the database beside the program, creating it on the first run.</summary>

@@ -183,6 +183,7 @@ Partial Public Class SuDokuC
 
     Private Sub mnuExitSudoku_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuExitSudoku.Click
         xn()
+        If mnuCloseSound.Checked Then PlaySound.Close()
         Close()
     End Sub
 

@@ -23,4 +23,109 @@ Partial Public Class SuDokuC
         timTapAndHold.Interval = New Integer() {120, 60, 30, 15}(Array.IndexOf(speeds, sender))
     End Sub
 
+    Private NumberSkin As Brush
+    Private BackgroundSkin As Brush
+
+    ''' <summary>Options > Sounds: sounds on or off, and the startup, close, click and eraser sounds.</summary>
+    Private Sub mnuSounds_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSoundsOnOrOff.Click, mnuStartupSound.Click, mnuCloseSound.Click, mnuGridClickSound.Click, mnuUndoSound.Click
+        CType(sender, MenuItem).Checked = Not CType(sender, MenuItem).Checked
+        ProgramSettings.SoundsOn = mnuSoundsOnOrOff.Checked
+        SoundOnStartup = mnuStartupSound.Checked
+        ProgramSettings.GridClickSoundOn = mnuGridClickSound.Checked
+        ProgramSettings.UndoSoundOn = mnuUndoSound.Checked
+    End Sub
+
+    ''' <summary>Options > Advanced > Backlight Always On.</summary>
+    Private Sub mnuBacklightAlwaysOn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuBacklightAlwaysOn.Click
+        mnuBacklightAlwaysOn.Checked = Not mnuBacklightAlwaysOn.Checked
+        Backlight.SetAlwaysOn(mnuBacklightAlwaysOn.Checked)
+    End Sub
+
+    ''' <summary>
+    ''' A style of the Skins folder, chosen from Number Styles or Background Styles: the digits or the
+    ''' cells are painted with its picture, and the grid is drawn again.
+    ''' </summary>
+    Private Sub ChangeSkin(ByVal sender As Object, ByVal e As EventArgs)
+        Dim item As MenuItem = CType(sender, MenuItem)
+        Dim numbers As Boolean = item.Parent Is mnuNumberStyles
+        For Each other As MenuItem In item.Parent.MenuItems
+            other.Checked = other Is item
+        Next
+        Dim skin As New TextureBrush(New Bitmap(gsCurrentDirectory & "/Skins/" & If(numbers, "ForegroundNumbers", "Background") & item.Text & ".gif"))
+        If numbers Then
+            DesiredNumberStyle = item.Text
+            NumberSkin = skin
+        Else
+            NewBackGround = item.Text
+            BackgroundSkin = skin
+        End If
+        RedrawGrid()
+    End Sub
+
+    Private Sub mnuCredits_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCredits.Click
+        ProgramSettings.DeactivateCausedByMessageBox = True
+        MsgBox("Norlarix SuDoku³" & ControlChars.Lf & ControlChars.Cr & "Written for the Pocket PC by Norlarix." & ControlChars.Lf & ControlChars.Cr, MsgBoxStyle.Information, "Credits")
+        ProgramSettings.DeactivateCausedByMessageBox = False
+    End Sub
+
+    ''' <summary>Help > Register: the panel with this device's serial number.</summary>
+    Private Sub mnuRegister_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuRegister.Click
+        lblSerial.Text = DeviceSerial()
+        fraRegister.Visible = True
+        fraRegister.BringToFront()
+    End Sub
+
+    ''' <summary>The code entered must be this device's code: a right one is kept in options3 and ends the trial, a wrong one is refused.</summary>
+    Private Sub btnRegisterOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRegisterOK.Click
+        RegistrationCode = txtRegistrationCode.Text.Trim()
+        ProgramSettings.DeactivateCausedByMessageBox = True
+        If RegistrationCode = HashIt() Then
+            Dim command As New SqlServerCe.SqlCeCommand("UPDATE options3 SET Ber = @code", SuDokuConnection)
+            command.Parameters("@code") = RegistrationCode
+            command.ExecuteNonQuery()
+            bTrial = False
+            createABrush()
+            fraRegister.Visible = False
+            MsgBox("Thank you for registering SuDoku³.", MsgBoxStyle.Information, "Register")
+        Else
+            MsgBox("This registration code is not valid for this device.", MsgBoxStyle.Exclamation, "Register")
+        End If
+        ProgramSettings.DeactivateCausedByMessageBox = False
+    End Sub
+
+    ''' <summary>Menu > Advanced Statistics: the six levels, the last three shown as vstats, vstatm and vstath show the first three.</summary>
+    Private Sub mnuAdvancedStatistics_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuASSimple.Click, mnuASEasy.Click, mnuASMedium.Click, mnuASHard.Click, mnuASVeryHard.Click, mnuASMaster.Click
+        Select Case CType(sender, MenuItem).Index
+            Case 0 : vstats()
+            Case 1 : vstatm()
+            Case 2 : vstath()
+            Case Else : ShowLevelStatistics(CType(sender, MenuItem).Index)
+        End Select
+    End Sub
+
+    ''' <summary>The stored statistics of level 3, 4 or 5, shown as vstats shows level 0.</summary>
+    Private Sub ShowLevelStatistics(ByVal level As Integer)
+        Dim suffix As String = New String() {"sl", "el", "ml", "hl", "vhl", "masl"}(level)
+        Dim title As String = "Advanced Stats: " & New String() {"Simple", "Easy", "Medium", "Hard", "Very Hard", "SuDoku³ Master"}(level) & " Level" & Chr(10) & Chr(13)
+        Dim games As Integer = CInt(CallByName(ProgFlags, "GamesCompleted" & level, CallType.Get))
+        Dim msg As String
+        If games = 0 Then
+            msg = title & "None Available. You have yet to complete a SuDoku³ at this level!" & Chr(10) & Chr(13)
+        Else
+            Dim dr As SqlServerCe.SqlCeDataReader = New SqlServerCe.SqlCeCommand("SELECT * FROM options", cn).ExecuteReader
+            dr.Read()
+            msg = title & Chr(10) & Chr(13) & "Games Played: " & games & Chr(10) & Chr(13) & Chr(10) & Chr(13)
+            msg = msg & "Best Score: " & CDbl(dr.Item("maxs" & suffix)) & Chr(10) & Chr(13)
+            msg = msg & "Worst Score: " & CDbl(dr.Item("mins" & suffix)) & Chr(10) & Chr(13)
+            msg = msg & "Average Score: " & CDbl(dr.Item("as" & suffix)) & Chr(10) & Chr(13) & Chr(10) & Chr(13)
+            msg = msg & "Fastest Time: " & imp_time(CDbl(dr.Item("mint" & suffix))) & Chr(10) & Chr(13)
+            msg = msg & "Slowest Time: " & imp_time(CDbl(dr.Item("maxt" & suffix))) & Chr(10) & Chr(13)
+            msg = msg & "Average Time: " & imp_time(CDbl(dr.Item("at" & suffix))) & Chr(10) & Chr(13)
+            dr.Close()
+        End If
+        ProgFlags.DeactivateCausedByMessageBox = True
+        MsgBox(msg, MsgBoxStyle.Information, "Advanced Statistics")
+        ProgFlags.DeactivateCausedByMessageBox = False
+    End Sub
+
 End Class

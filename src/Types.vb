@@ -83,7 +83,18 @@ End Class
 Public Class HintF
 End Class
 
+''' <summary>The backlight's battery timeout in the device's registry (ControlPanel\Backlight): 0 keeps it on.</summary>
 Public Class Backlight
+    Public Shared Sub SetAlwaysOn(ByVal alwaysOn As Boolean)
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("ControlPanel\Backlight")
+            If alwaysOn Then
+                key.SetValue("SavedBatteryTimeout", key.GetValue("BatteryTimeout", 60))
+                key.SetValue("BatteryTimeout", 0)
+            Else
+                key.SetValue("BatteryTimeout", key.GetValue("SavedBatteryTimeout", 60))
+            End If
+        End Using
+    End Sub
 End Class
 
 ''' <summary>The program's sounds, through System.Media.SoundPlayer, played only while sounds are on.</summary>
@@ -117,5 +128,13 @@ Public Class PlaySound
 
     Public Shared Sub Undo()
         Play("Undo")
+    End Sub
+
+    Public Shared Sub Startup()
+        Play("Startup")
+    End Sub
+
+    Public Shared Sub Close()
+        Play("Close")
     End Sub
 End Class
