@@ -312,7 +312,7 @@ Partial Public Class SuDokuC
 
             ' The interval is zeroed here, as in SetupTimerAndCustomHintVars. The tick sets it
             ' back to 1500 once the step is drawn.
-            timFlashHint.Interval = 0
+            timFlashHint.Interval = 1
             ShowCurrentHint()
 
 
@@ -341,7 +341,7 @@ Partial Public Class SuDokuC
             ' to 6 and then to 1.
             If intPointerNum = intHintsArraySize + 1 Then intPointerNum = 1
 
-            timFlashHint.Interval = 0
+            timFlashHint.Interval = 1
             ShowCurrentHint()
 
             If mnuSoundsOnOrOff.Checked = True Then
@@ -1276,7 +1276,7 @@ Partial Public Class SuDokuC
     ''' </summary>
     Sub SetupTimerAndCustomHintVars()
 
-        timFlashHint.Interval = 0
+        timFlashHint.Interval = 1
         strCustomHint = "PLAY"
         intPointerNum = 0
 

@@ -35,6 +35,11 @@ Partial Public Class SuDokuC
             picViewMode.Top = 199
             picViewMode.Visible = True
             picViewMode.BringToFront()
+        ElseIf e.Button Is mnuWizard Then
+            Dim technique As Integer = SuggestTechnique()
+            If technique >= 0 Then ShowTechnique(technique)
+        ElseIf e.Button Is mnuTHint Then
+            cmContextMenu.Show(picSuDokuGrid, New Point(0, 0))
         End If
     End Sub
 
@@ -95,7 +100,7 @@ Partial Public Class SuDokuC
     End Sub
 
     ''' <summary>
-    ''' Plain pictures in place of the missing art: the view and flag pickers, the flags, the arrow,
+    ''' Plain pictures in place of the missing art: the view and flag pickers, the flags, the arrow, the crosses
     ''' and the toolbar's buttons, named, at the foot of the window as on the device.
     ''' </summary>
     Private Sub DrawPlaceholders()
@@ -120,6 +125,16 @@ Partial Public Class SuDokuC
         gBallOfStringFlagDisplay = Graphics.FromImage(bmBallOfStringFlagDisplay)
         picNavigation.Image = New Bitmap(picNavigation.Width, picNavigation.Height)
         Graphics.FromImage(picNavigation.Image).FillPolygon(Brushes.Black, New Point() {New Point(3, 4), New Point(3, 16), New Point(11, 10)})
+        ' THE CROSSES OF DRAWX, CORNER TO CORNER
+        iaCandidateformat = New Imaging.ImageAttributes
+        bmPenRedCloud = New Bitmap(25, 25)
+        bmPenPurpleCloud = New Bitmap(25, 25)
+        For Each cloud As Bitmap In {bmPenRedCloud, bmPenPurpleCloud}
+            Using cross As Graphics = Graphics.FromImage(cloud), pen As New Pen(If(cloud Is bmPenRedCloud, Color.Red, Color.Purple), 2)
+                cross.DrawLine(pen, 0, 0, 24, 24)
+                cross.DrawLine(pen, 24, 0, 0, 24)
+            End Using
+        Next
         ToolBar1.Dock = DockStyle.Bottom
         Dim names() As String = {"", "Undo", "String", "Flag", "View", "Wizard", "Hint"}
         For i As Integer = 1 To 6

@@ -151,6 +151,7 @@ Partial Public Class SuDokuC
         UndoSet("STANDARD")
         If gnCell(gnGridNumber, gnGridx, gnGridy) = number Then number = 0
         SetCell(gnGridNumber, gnGridx, gnGridy, number)
+        If ProgramSettings.AutocompleteCandidates Then CheckAutocompleteCandidates()
         FlagMake()
         RedrawGrid()
         If Autohide = "1" Then
@@ -214,13 +215,9 @@ Partial Public Class SuDokuC
     ''' <summary>The hidden complete button: each face's solution filled in, and the game finished.</summary>
     Private Sub complete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles complete.Click
         For face As Integer = 0 To 2
-            Dim cells(80) As Integer
+            Dim solution() As Integer = FaceSolution(face)
             For i As Integer = 0 To 80
-                cells(i) = gbCaOriginalNumber(face, i Mod 9 + 1, i \ 9 + 1)
-            Next
-            CountSolutions(cells, 1)
-            For i As Integer = 0 To 80
-                SetCell(face, i Mod 9 + 1, i \ 9 + 1, SolvedCells(i))
+                SetCell(face, i Mod 9 + 1, i \ 9 + 1, solution(i))
             Next
         Next
         FlagMake()

@@ -128,4 +128,245 @@ Partial Public Class SuDokuC
         ProgFlags.DeactivateCausedByMessageBox = False
     End Sub
 
+    ' THE HANDLERS SETUPMENU GIVES THE STYLE ITEMS, ONE FOR EACH PLACE
+    Private Sub mnuNumberStyles1_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles2_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles3_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles4_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles5_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles6_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles7_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles8_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles9_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles10_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles11_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles12_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles13_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles14_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles15_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles16_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles17_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles18_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles19_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles20_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles21_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles22_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles23_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles24_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles25_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles26_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles27_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles28_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles29_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuNumberStyles30_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles1_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles2_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles3_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles4_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles5_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles6_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles7_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles8_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles9_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles10_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles11_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles12_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles13_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles14_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles15_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles16_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles17_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles18_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles19_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles20_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles21_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles22_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles23_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles24_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles25_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles26_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles27_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles28_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles29_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
+    Private Sub mnuBackgroundStyles30_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ChangeSkin(sender, e)
+    End Sub
+
 End Class
