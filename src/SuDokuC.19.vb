@@ -80,8 +80,8 @@ Partial Public Class SuDokuC
             Dim corner As Graphics = Graphics.FromImage(ImageGrid)
             corner.Clear(Color.LightGray)
             corner.DrawString("OK", CubeFont, Brushes.Black, 1, 4)
+            DrawKeypadDigits()
         End If
-        DrawKeypadDigits()
         gfx.Clear(Color.White)
         Keypad()
         picNewKeypad.Image = KeypadBitmap
@@ -229,6 +229,21 @@ Partial Public Class SuDokuC
 
 #Region "Clearing and recolouring"
 
+    ''' <summary>
+    ''' The cells (face, x, y) of the faces in play that hold a number entered (not a given): those
+    ''' of one value, or all of them for 0.
+    ''' </summary>
+    Private Function EnteredCells(ByVal value As Integer) As List(Of Integer())
+        EnteredCells = New List(Of Integer())
+        For face As Integer = 0 To 2
+            For x As Integer = 1 To 9
+                For y As Integer = 1 To 9
+                    If (bSameGridOrDifferent Or face = gnGridNumber) AndAlso gbCaFixedNumber(face, x, y) = 0 AndAlso (value = 0 Or gnCell(face, x, y) = value) Then EnteredCells.Add({face, x, y})
+                Next
+            Next
+        Next
+    End Function
+
     ''' <summary>More Tools > Clear: the numbers entered (never the givens), all of them or those of one value.</summary>
     Private Sub mnuClearNumbers_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuClearAllUserEnteredNumbers.Click, mnuClearAllNumber1s.Click, mnuClearAllNumber2s.Click, mnuClearAllNumber3s.Click, mnuClearAllNumber4s.Click, mnuClearAllNumber5s.Click, mnuClearAllNumber6s.Click, mnuClearAllNumber7s.Click, mnuClearAllNumber8s.Click, mnuClearAllNumber9s.Click
         Dim value As Integer = If(sender Is mnuClearAllUserEnteredNumbers, 0, CType(sender, MenuItem).Index + 1)
@@ -240,12 +255,8 @@ Partial Public Class SuDokuC
             If answer = vbNo Then Exit Sub
         End If
         UndoSet("STANDARD")
-        For face As Integer = 0 To 2
-            For x As Integer = 1 To 9
-                For y As Integer = 1 To 9
-                    If (bSameGridOrDifferent Or face = gnGridNumber) AndAlso gbCaFixedNumber(face, x, y) = 0 AndAlso (value = 0 Or gnCell(face, x, y) = value) Then SetCell(face, x, y, 0)
-                Next
-            Next
+        For Each cell As Integer() In EnteredCells(value)
+            SetCell(cell(0), cell(1), cell(2), 0)
         Next
         FlagMake()
         RedrawGrid()
@@ -273,12 +284,8 @@ Partial Public Class SuDokuC
         Dim item As MenuItem = CType(sender, MenuItem)
         Dim number As Integer = CType(item.Parent, MenuItem).Index + 1
         UndoSet("STANDARD")
-        For face As Integer = 0 To 2
-            For x As Integer = 1 To 9
-                For y As Integer = 1 To 9
-                    If (bSameGridOrDifferent Or face = gnGridNumber) AndAlso gbCaFixedNumber(face, x, y) = 0 AndAlso gnCell(face, x, y) = number Then SetColor(face, x, y, CByte(item.Index + 1))
-                Next
-            Next
+        For Each cell As Integer() In EnteredCells(number)
+            SetColor(cell(0), cell(1), cell(2), CByte(item.Index + 1))
         Next
         FlagMake()
         RedrawGrid()

@@ -12,6 +12,7 @@ Partial Public Class SuDokuC
         HeavyKeypad = If(mnuKeyPadIsHeavy.Checked, "1", "0")
         Autohide = If(mnuAutohideKeypad.Checked, "1", "0")
         OKHidesKeyPad = If(mnuOkAlwaysHidesKeypad.Checked, "1", "0")
+        DrawKeypadDigits()
     End Sub
 
     ''' <summary>The hold's four speeds, one checked: the interval between its dots.</summary>

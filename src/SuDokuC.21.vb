@@ -85,11 +85,12 @@ Partial Public Class SuDokuC
         Dim seen As New HashSet(Of String)
         For unit As Integer = 0 To 26
             Dim cells() As Point = UnitCells(unit)
+            Dim digitsOf() As List(Of Integer) = Array.ConvertAll(cells, Function(c) OpenDigits(face, c.X, c.Y))
             Dim open As List(Of Integer) = Enumerable.Range(0, 9).Where(Function(k) gnCell(face, cells(k).X, cells(k).Y) = 0).ToList()
             For Each subset As List(Of Integer) In Choices(open, size)
-                Dim digits As List(Of Integer) = subset.SelectMany(Function(k) OpenDigits(face, cells(k).X, cells(k).Y)).Distinct().ToList()
+                Dim digits As List(Of Integer) = subset.SelectMany(Function(k) digitsOf(k)).Distinct().ToList()
                 If digits.Count <> size Then Continue For
-                Dim losers As List(Of Integer) = open.Where(Function(k) Not subset.Contains(k) AndAlso OpenDigits(face, cells(k).X, cells(k).Y).Intersect(digits).Any()).ToList()
+                Dim losers As List(Of Integer) = open.Where(Function(k) Not subset.Contains(k) AndAlso digitsOf(k).Intersect(digits).Any()).ToList()
                 If size > 1 And losers.Count = 0 Then Continue For
                 If Not seen.Add(String.Join(";", subset.Select(Function(k) cells(k).ToString()))) Then Continue For
                 If Not showSteps Then Return True
@@ -98,7 +99,7 @@ Partial Public Class SuDokuC
                 Dim n As Integer = 0
                 For Each k As Integer In subset.Concat(losers)
                     n += 1
-                    SetStepCell(n, cells(k).X, cells(k).Y, If(subset.Contains(k), "Blue", "Yellow"), OpenDigits(face, cells(k).X, cells(k).Y).Intersect(digits))
+                    SetStepCell(n, cells(k).X, cells(k).Y, If(subset.Contains(k), "Blue", "Yellow"), digitsOf(k).Intersect(digits))
                 Next
             Next
         Next
@@ -111,16 +112,17 @@ Partial Public Class SuDokuC
     Private Function HiddenSubsets(ByVal face As Integer, ByVal size As Integer, ByVal showSteps As Boolean) As Boolean
         For unit As Integer = 0 To 26
             Dim cells() As Point = UnitCells(unit)
+            Dim digitsOf() As List(Of Integer) = Array.ConvertAll(cells, Function(c) OpenDigits(face, c.X, c.Y))
             Dim open As List(Of Integer) = Enumerable.Range(0, 9).Where(Function(k) gnCell(face, cells(k).X, cells(k).Y) = 0).ToList()
-            Dim unitDigits As List(Of Integer) = open.SelectMany(Function(k) OpenDigits(face, cells(k).X, cells(k).Y)).Distinct().OrderBy(Function(d) d).ToList()
+            Dim unitDigits As List(Of Integer) = open.SelectMany(Function(k) digitsOf(k)).Distinct().OrderBy(Function(d) d).ToList()
             For Each digits As List(Of Integer) In Choices(unitDigits, size)
-                Dim places As List(Of Integer) = open.Where(Function(k) OpenDigits(face, cells(k).X, cells(k).Y).Intersect(digits).Any()).ToList()
-                If places.Count <> size OrElse Not places.Any(Function(k) OpenDigits(face, cells(k).X, cells(k).Y).Except(digits).Any()) Then Continue For
+                Dim places As List(Of Integer) = open.Where(Function(k) digitsOf(k).Intersect(digits).Any()).ToList()
+                If places.Count <> size OrElse Not places.Any(Function(k) digitsOf(k).Except(digits).Any()) Then Continue For
                 If Not showSteps Then Return True
                 HiddenSubsets = True
                 NewHintStep(face)
                 For n As Integer = 1 To places.Count
-                    SetStepCell(n, cells(places(n - 1)).X, cells(places(n - 1)).Y, "Green", OpenDigits(face, cells(places(n - 1)).X, cells(places(n - 1)).Y).Intersect(digits))
+                    SetStepCell(n, cells(places(n - 1)).X, cells(places(n - 1)).Y, "Green", digitsOf(places(n - 1)).Intersect(digits))
                 Next
             Next
         Next
@@ -274,8 +276,9 @@ Partial Public Class SuDokuC
         Dim fewest As Integer = 10
         For x As Integer = 1 To 9
             For y As Integer = 1 To 9
-                If gnCell(gnGridNumber, x, y) = 0 AndAlso OpenDigits(gnGridNumber, x, y).Count < fewest Then
-                    fewest = OpenDigits(gnGridNumber, x, y).Count
+                Dim open As Integer = OpenDigits(gnGridNumber, x, y).Count
+                If gnCell(gnGridNumber, x, y) = 0 AndAlso open < fewest Then
+                    fewest = open
                     SuggestedCell = New Point(x, y)
                 End If
             Next
