@@ -28,6 +28,7 @@ Partial Public Class SuDokuC
     Private ColumnBrushes(2, 2) As SolidBrush
     Private bmpBaseGrid As Bitmap
     Private CubeFont As New Font("Tahoma", 6, FontStyle.Bold)
+    Private CandidateFont As New Font("Tahoma", 7, FontStyle.Bold, GraphicsUnit.Pixel)
 
     Private ReadOnly Property SQLTrialApp As ProgramFlags
         Get
@@ -558,6 +559,8 @@ Partial Public Class SuDokuC
     Private Sub NewHintStep(ByVal plane As Integer)
         intHintsArraySize += 1
         ReDim Preserve HintArray(intHintsArraySize)
+        ' A STEP STARTS EMPTY, WHATEVER AN EARLIER HINT LEFT IN ITS PLACE
+        HintArray(intHintsArraySize) = New Flash
         With HintArray(intHintsArraySize)
             .Coord1_Side = plane : .Coord2_Side = plane : .Coord3_Side = plane : .Coord4_Side = plane
             .Coord5_Side = plane : .Coord6_Side = plane : .Coord7_Side = plane : .Coord8_Side = plane
@@ -626,20 +629,25 @@ Partial Public Class SuDokuC
         Else
             RedrawGridBackground()
             RedrawGridLines()
-            For x As Integer = 1 To If(paused, 0, 9)
-                For y As Integer = 1 To 9
-                    If gnCell(gnGridNumber, x, y) > 0 Then
-                        g.DrawString(CStr(gnCell(gnGridNumber, x, y)), where_Times, CellBrush(gnGridNumber, x, y), (x - 1) * CellSize + BoxGapOffset(x) + 6, (y - 1) * CellSize + BoxGapOffset(y) + 4)
-                    Else
-                        For digit As Integer = 1 To 9
-                            If gbCandidateColor(gnGridNumber, x, y, digit) = 1 Then DrawCandidate(gnGridNumber, digit, x, y, "Black")
-                        Next
-                    End If
-                Next
-            Next
+            If Not paused Then DrawFlatContents(True)
         End If
         picSuDokuGrid.Image = bmPicSuDokuGrid
         picSuDokuGrid.Refresh()
+    End Sub
+
+    ''' <summary>The numbers of the face shown flat and, with marks, the candidate marks of its empty cells.</summary>
+    Private Sub DrawFlatContents(ByVal marks As Boolean)
+        For x As Integer = 1 To 9
+            For y As Integer = 1 To 9
+                If gnCell(gnGridNumber, x, y) > 0 Then
+                    g.DrawString(CStr(gnCell(gnGridNumber, x, y)), where_Times, CellBrush(gnGridNumber, x, y), (x - 1) * CellSize + BoxGapOffset(x) + 6, (y - 1) * CellSize + BoxGapOffset(y) + 4)
+                ElseIf marks Then
+                    For digit As Integer = 1 To 9
+                        If gbCandidateColor(gnGridNumber, x, y, digit) = 1 Then DrawCandidate(gnGridNumber, digit, x, y, "Black")
+                    Next
+                End If
+            Next
+        Next
     End Sub
 
     ''' <summary>The brush of a number: colours 1 to 6 are dark grey, red, orange, yellow, green, blue.</summary>
@@ -690,7 +698,7 @@ Partial Public Class SuDokuC
 
     Private Sub DrawCandidateDigit(ByVal digit As Integer, ByVal graphic As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal sColor As String)
         Using brush As New SolidBrush(Color.FromName(sColor))
-            graphic.DrawString(CStr(digit), diarychar, brush, x - 1, y - 3)
+            graphic.DrawString(CStr(digit), CandidateFont, brush, x - 1, y - 1)
         End Using
     End Sub
 
@@ -735,11 +743,7 @@ Partial Public Class SuDokuC
         OpenDatabase()
         ReadOptions()
         xm()
-        For face As Integer = 0 To 2
-            gnGridNumber = face
-            UndoSet("ALL")
-        Next
-        gnGridNumber = 0
+        RestartUndoHistory()
         createABrush()
 
         xl()
@@ -775,7 +779,7 @@ Partial Public Class SuDokuC
             Next
             ' THE TRIAL STARTS TODAY, WRITTEN ONCE
             Dim insert As New SqlCeCommand("INSERT INTO options3 (Tris, Ber) VALUES (@tris, '')", SuDokuConnection)
-            insert.Parameters("@tris") = CStr(DatetoTimeFormat(CStr(DateValue(CStr(Now)))))
+            insert.Parameters.AddWithValue("@tris", CStr(DatetoTimeFormat(CStr(DateValue(CStr(Now))))))
             insert.ExecuteNonQuery()
         End If
     End Sub
@@ -789,6 +793,7 @@ Partial Public Class SuDokuC
             ProgramSettings.ShowLandscapeWarning = CStr(reader("opt55")) = "1"
             ProgramSettings.TimerShowsDays = CStr(reader("opt73")) = "1"
             ProgramSettings.HintControlsSoundOn = CStr(reader("opt77")) = "1"
+            SoundOnStartup = CStr(reader("opt78")) = "1"
             ProgramSettings.GamesCompleted0 = CInt(reader("opt60"))
             ProgramSettings.GamesCompleted1 = CInt(reader("opt61"))
             ProgramSettings.GamesCompleted2 = CInt(reader("opt62"))
@@ -803,6 +808,9 @@ Partial Public Class SuDokuC
         mnuTimerShowsDays.Checked = ProgramSettings.TimerShowsDays
         mnuHintControlsSound.Checked = ProgramSettings.HintControlsSoundOn
         mnuTapnHoldFast.Checked = timTapAndHold.Interval = 30
+        mnuStartupSound.Checked = SoundOnStartup
+        mnuBacklightAlwaysOn.Checked = Backlight.IsAlwaysOn()
+        mnuSymANDAsym.Checked = True
     End Sub
 
     ''' <summary>A time in seconds as hours, minutes and seconds.</summary>
@@ -827,9 +835,10 @@ Partial Public Class SuDokuC
 
     ''' <summary>The device serial, from the device-id request of KernelIoControl.</summary>
     Private Function DeviceSerial() As String
-        Dim buffer(15) As Byte
+        ' FOUR BYTES: THE EIGHT DIGITS LBLSERIAL IS MADE FOR
+        Dim buffer(3) As Byte
         Dim returned As Integer
-        KernelIoControl(&H1010054, IntPtr.Zero, 0, buffer, 16, returned)
+        KernelIoControl(&H1010054, IntPtr.Zero, 0, buffer, 4, returned)
         Return BitConverter.ToString(buffer, 0, returned).Replace("-", "")
     End Function
 

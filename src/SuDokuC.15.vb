@@ -238,6 +238,9 @@ Partial Public Class SuDokuC
         ' REIMPLEMENT AUTO-COMPLETE CANDIDATES
         If grefProgramFlags.AutocompleteCandidates = True Then CheckAutocompleteCandidates()
 
+        ' SAVE THE GAME AS IT NOW IS
+        FlagMake()
+
         ' REREFRESH GRID
         RefreshGrid()
         gbTrackBarEventActive = True
@@ -776,6 +779,9 @@ Partial Public Class SuDokuC
 
         ' MAKE FLAG CHOICES PICTURE BOX INVISIBLE
         picFlagChoices.Visible = False
+
+        ' THE KEYPAD BELONGS TO A CELL OF THE VIEW BEING LEFT
+        picNewKeypad.Visible = False
 
         ' ENABLE OR DISABLE THE GRID
         picSuDokuGrid.Enabled = bSameGridOrDifferent Or Not grefProgramFlags.GameFinishedSuDokuComplete

@@ -9,7 +9,7 @@ Partial Public Class SuDokuC
     Private PuzzleRandom As New Random()
     ''' <summary>The givens each face keeps at least, from Simple (0) to SuDoku Master (5).</summary>
     Private ReadOnly GivensAtLevel() As Integer = {38, 34, 31, 28, 25, 17}
-    ''' <summary>The option columns of a saved game, as xn writes them.</summary>
+    ''' <summary>The option columns of a saved game, as xn writes them: thirteen of 243 digits, then four of one.</summary>
     Private ReadOnly GameColumns() As String = {"opt5", "opt9", "opt10", "opt13", "opt40", "opt41", "opt42", "opt43", "opt44", "opt45", "opt46", "opt47", "opt48", "opt12", "opt14", "opt15", "opt26"}
 
     Private Sub mnuLevel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSimple.Click, mnuEasy.Click, mnuMedium.Click, mnuHard.Click, mnuVeryHard.Click, mnuSuDokuMaster.Click
@@ -30,54 +30,70 @@ Partial Public Class SuDokuC
         Dim symmetric As Boolean = mnuAlwaysSymmetrical.Checked OrElse (Not mnuAlwaysAsymmetrical.Checked AndAlso PuzzleRandom.Next(2) = 0)
         ReDimGridArrays()
         For face As Integer = 0 To 2
-            Dim cells() As Integer = MakePuzzle(GivensAtLevel(level), symmetric)
+            Dim cells() As Integer = MakePuzzle(level, symmetric)
             For i As Integer = 0 To 80
                 Dim x As Integer = i Mod 9 + 1, y As Integer = i \ 9 + 1
                 gnCell(face, x, y) = cells(i)
                 gbCaOriginalNumber(face, x, y) = CByte(cells(i))
                 gbCaFixedNumber(face, x, y) = CByte(If(cells(i) > 0, 1, 0))
             Next
-            gqUndoCell(face).Clear()
-            gnHistoryTotalThisGrid(face) = 0
-            gnGridNumber = face
-            UndoSet("ALL")
         Next
-        gnGridNumber = 0
+        RestartUndoHistory()
         intHintsArraySize = 0
         ProgramSettings.GameFinishedSuDokuComplete = False
         ProgramSettings.UsedAHintInThisGame = False
         Secs = 0 : Mins = 0 : Hours = 0 : Days = 0
         StartTime = Now
         xn()
-        RedrawGrid()
+        BoardGridChangeHandler()
+    End Sub
+
+    ''' <summary>The undo history of each face starts afresh from the grid as it is: one ALL record.</summary>
+    Private Sub RestartUndoHistory()
+        Dim shown As Integer = gnGridNumber
+        For face As Integer = 0 To 2
+            gqUndoCell(face).Clear()
+            gnHistoryTotalThisGrid(face) = 0
+            gnGridNumber = face
+            UndoSet("ALL")
+        Next
+        gnGridNumber = shown
     End Sub
 
     ''' <summary>
     ''' A full grid shuffled from the pattern, emptied cell by cell (with the opposite cell when
-    ''' symmetric) while one solution remains, down to the givens asked for.
+    ''' symmetric) while one solution remains, down to the level's givens. Where a pass stops above
+    ''' them it is tried again and the sparser kept: up to ten passes, and more until the face has
+    ''' no more givens than the easier level's, so a harder level never gives more.
     ''' </summary>
-    Private Function MakePuzzle(ByVal givens As Integer, ByVal symmetric As Boolean) As Integer()
-        Dim digits() As Integer = Shuffled(9)
-        Dim rows() As Integer = ShuffledLines(), cols() As Integer = ShuffledLines()
-        Dim cells(80) As Integer
-        For i As Integer = 0 To 80
-            Dim r As Integer = rows(i \ 9), c As Integer = cols(i Mod 9)
-            cells(i) = digits((r * 3 + r \ 3 + c) Mod 9) + 1
-        Next
-        Dim left As Integer = 81
-        For Each i As Integer In Shuffled(81)
-            If left <= givens Then Exit For
-            Dim pair As Integer = If(symmetric, 80 - i, i)
-            If cells(i) = 0 OrElse (pair <> i AndAlso left - 2 < givens) Then Continue For
-            Dim kept() As Integer = {cells(i), cells(pair)}
-            cells(i) = 0 : cells(pair) = 0
-            If CountSolutions(CType(cells.Clone(), Integer()), 2) = 1 Then
-                left -= If(pair = i, 1, 2)
-            Else
-                cells(i) = kept(0) : cells(pair) = kept(1)
-            End If
-        Next
-        Return cells
+    Private Function MakePuzzle(ByVal level As Integer, ByVal symmetric As Boolean) As Integer()
+        Dim givens As Integer = GivensAtLevel(level), easier As Integer = GivensAtLevel(Math.Max(level - 1, 0))
+        Dim best() As Integer = Nothing, fewest As Integer = 82, passes As Integer = 0
+        Do
+            Dim digits() As Integer = Shuffled(9)
+            Dim rows() As Integer = ShuffledLines(), cols() As Integer = ShuffledLines()
+            Dim cells(80) As Integer
+            For i As Integer = 0 To 80
+                Dim r As Integer = rows(i \ 9), c As Integer = cols(i Mod 9)
+                cells(i) = digits((r * 3 + r \ 3 + c) Mod 9) + 1
+            Next
+            Dim left As Integer = 81
+            For Each i As Integer In Shuffled(81)
+                If left <= givens Then Exit For
+                Dim pair As Integer = If(symmetric, 80 - i, i)
+                If cells(i) = 0 OrElse (pair <> i AndAlso left - 2 < givens) Then Continue For
+                Dim kept() As Integer = {cells(i), cells(pair)}
+                cells(i) = 0 : cells(pair) = 0
+                If CountSolutions(CType(cells.Clone(), Integer()), 2) = 1 Then
+                    left -= If(pair = i, 1, 2)
+                Else
+                    cells(i) = kept(0) : cells(pair) = kept(1)
+                End If
+            Next
+            If left < fewest Then best = cells : fewest = left
+            passes += 1
+        Loop Until fewest <= givens OrElse (passes >= 10 AndAlso fewest <= easier)
+        Return best
     End Function
 
     Private Function Shuffled(ByVal count As Integer) As Integer()
@@ -167,7 +183,7 @@ Partial Public Class SuDokuC
             Dim parts() As String = line.Split("="c)
             If parts.Length = 2 AndAlso Array.IndexOf(GameColumns, parts(0)) >= 0 AndAlso parts(1) <> "" AndAlso parts(1).Trim("0123456789".ToCharArray()) = "" Then values(parts(0)) = parts(1)
         Next
-        If values.Count <> GameColumns.Length OrElse values("opt10").Length <> 243 Then
+        If values.Count <> GameColumns.Length OrElse Enumerable.Range(0, GameColumns.Length).Any(Function(k) values(GameColumns(k)).Length <> If(k < 13, 243, 1)) Then
             ProgramSettings.DeactivateCausedByMessageBox = True
             MsgBox("This is not a SuDoku³ file.", MsgBoxStyle.Exclamation, "Load")
             ProgramSettings.DeactivateCausedByMessageBox = False
@@ -175,10 +191,14 @@ Partial Public Class SuDokuC
         End If
         For Each column As String In GameColumns
             Dim update As New SqlServerCe.SqlCeCommand("UPDATE options SET " & column & " = @value", SuDokuConnection)
-            update.Parameters("@value") = values(column)
+            update.Parameters.AddWithValue("@value", values(column))
             update.ExecuteNonQuery()
         Next
-        ForceSQLGridRefresh()
+        xm()
+        ' THE LOADED GAME'S OWN STATE: FINISHED OR NOT, AND AN UNDO HISTORY OF ITS OWN
+        ProgramSettings.GameFinishedSuDokuComplete = values("opt15") = "1"
+        RestartUndoHistory()
+        BoardGridChangeHandler()
     End Sub
 
     Private Sub mnuExitSudoku_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuExitSudoku.Click

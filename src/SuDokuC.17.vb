@@ -5,13 +5,14 @@
 Partial Public Class SuDokuC
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>Before a menu opens, the pop-ups close and hint flashing stops.</summary>
-    Private Sub mnuTools_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuTools.Click, mnuHelpMain.Click
+    ''' <summary>Before a menu opens (a menu with items raises Popup), the pop-ups close and hint flashing stops.</summary>
+    Private Sub mnuTools_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuTools.Click, mnuHelpMain.Click, mnuTools.Popup, mnuHelpMain.Popup
         timFlashHint.Enabled = False
         timRandom.Enabled = True
         picViewMode.Visible = False
         picFlagChoices.Visible = False
         picNewKeypad.Visible = False
+        fraRegister.Visible = False
     End Sub
 
     ''' <summary>The toolbar: undo, the ball of string, its flags, the views, the wizard and the hints.</summary>

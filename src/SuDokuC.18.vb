@@ -12,20 +12,27 @@ Partial Public Class SuDokuC
         If Secs = 60 Then Secs = 0 : Mins += 1
         If Mins = 60 Then Mins = 0 : Hours += 1
         If Hours = 24 Then Hours = 0 : Days += 1
-        ' THE SCORE IS THE TIME IN SECONDS, RATED AGAINST THE TIME LEVELS
-        GameScore = ((Days * 24 + Hours) * 60 + Mins) * 60 + Secs
-        RatingOfSuDokuNow = 1
-        For Each level As Double In New Double() {TimeLevel1, TimeLevel2, TimeLevel3, TimeLevel4, TimeLevel5}
-            If GameScore > level Then RatingOfSuDokuNow += 1
-        Next
         UpdateStatusDisplay()
     End Sub
+
+    ''' <summary>The time on this game in seconds.</summary>
+    Private Function GameSeconds() As Double
+        Return ((Days * 24 + Hours) * 60 + Mins) * 60 + Secs
+    End Function
 
     ''' <summary>
     ''' Draws the info bar: the hint controls while a hint is loaded, else the timer button and the
     ''' time (Timertxt), and the score and rating (SuDokuStatText) in HTMLColorCode.
     ''' </summary>
     Private Sub UpdateStatusDisplay()
+        ' THE SCORE FALLS FROM TIMELEVEL5 AS THE SECONDS PASS, SO THE FASTEST GAME SCORES BEST; THE
+        ' RATING (1 QUICK, 6 SLOW) COUNTS THE TIME LEVELS PASSED
+        Dim seconds As Double = GameSeconds()
+        GameScore = Math.Max(0, TimeLevel5 - seconds)
+        RatingOfSuDokuNow = 1
+        For Each level As Double In New Double() {TimeLevel1, TimeLevel2, TimeLevel3, TimeLevel4, TimeLevel5}
+            If seconds > level Then RatingOfSuDokuNow += 1
+        Next
         If info Is Nothing Then
             info = New Bitmap(picInfo.Width, picInfo.Height)
             InfoGraphics = Graphics.FromImage(info)
@@ -55,13 +62,15 @@ Partial Public Class SuDokuC
                 Else
                     Timertxt = Days * 24 + Hours & ":" & Format(Mins, "00") & ":" & Format(Secs, "00")
                 End If
-                InfoGraphics.DrawString(Timertxt, CubeFont, Brushes.Black, 24, 5)
+                ' THE TIME ENDS AT THE BAR'S RIGHT END, IN ITS TAP ZONE (205 ON)
+                InfoGraphics.DrawString(Timertxt, CubeFont, Brushes.Black, info.Width - InfoGraphics.MeasureString(Timertxt, CubeFont).Width, 10)
             End If
             If ProgramSettings.ShowScore Then
-                SuDokuStatText = "Score " & GameScore & "  Rating " & RatingOfSuDokuNow
+                SuDokuStatText = "Score " & GameScore & vbLf & "Rating " & RatingOfSuDokuNow
                 If mnuColorCodeGameScore.Checked Then HTMLColorCode = New String() {"Green", "Green", "Orange", "Orange", "Red", "Red"}(RatingOfSuDokuNow - 1)
                 Using brush As New SolidBrush(Color.FromName(HTMLColorCode))
-                    InfoGraphics.DrawString(SuDokuStatText, CubeFont, brush, 100, 5)
+                    ' FROM THE SCORE'S TAP ZONE (120 TO 140) ON, IN TWO LINES
+                    InfoGraphics.DrawString(SuDokuStatText, CubeFont, brush, 120, 0)
                 End Using
             ElseIf InfoString <> "" Then
                 InfoGraphics.DrawString(InfoString, CubeFont, Brushes.Black, 100, 5)
@@ -115,7 +124,11 @@ Partial Public Class SuDokuC
 
     ''' <summary>Tapping the pause picture is the timer button's tap: the game resumes.</summary>
     Private Sub picBigPause_Click(ByVal sender As Object, ByVal e As EventArgs) Handles picBigPause.Click
+        ' THE TIMER BUTTON COUNTS ONLY WHILE THE TIMER IS SHOWN; THE PAUSE PICTURE RESUMES WHATEVER THE BAR SHOWS
+        Dim timerShown As Boolean = ProgramSettings.ShowTimer
+        ProgramSettings.ShowTimer = True
         picSuDokuGrid_MouseUp(3, 3)
+        ProgramSettings.ShowTimer = timerShown
         UpdateStatusDisplay()
     End Sub
 

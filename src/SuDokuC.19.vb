@@ -23,11 +23,18 @@ Partial Public Class SuDokuC
 
     ''' <summary>The pen goes down on the grid: its point is noted and, with tap-n-hold on, the hold starts.</summary>
     Private Sub picSuDokuGrid_PenDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picSuDokuGrid.MouseDown
+        ' THE RIGHT BUTTON ONLY OPENS THE GRID'S MENU
+        If e.Button = MouseButtons.Right Then Exit Sub
         Xp = e.X
         Yp = e.Y
         TapNhold = False
         If ProgramSettings.TapAndHoldOn And Not bSameGridOrDifferent Then
             ResetTapnHold()
+            ' THE DOTS IN A ROW BESIDE THE PEN: ABOVE IT, OR BELOW IT ON THE TOP ROW
+            Dim dots() As PictureBox = TapAndHoldDots()
+            For i As Integer = 0 To 7
+                dots(i).Location = New Point(picSuDokuGrid.Left + Math.Min(Math.Max(e.X - 32, 0), picSuDokuGrid.Width - 64) + i * 8, picSuDokuGrid.Top + If(e.Y >= 16, e.Y - 16, e.Y + 10))
+            Next
             timTapAndHold.Enabled = True
         End If
     End Sub
@@ -48,6 +55,7 @@ Partial Public Class SuDokuC
 
     ''' <summary>The pen comes up: a tap, unless a hold has run. On the cube the face under the pen opens flat.</summary>
     Private Sub picSuDokuGrid_PenUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picSuDokuGrid.MouseUp
+        If e.Button = MouseButtons.Right Then Exit Sub
         ResetTapnHold()
         If TapNhold Then
             TapNhold = False
@@ -167,7 +175,11 @@ Partial Public Class SuDokuC
         Next
         picSuDokuGrid.Refresh()
         timHighlight.Enabled = number > 0
-        If PuzzleSolved() Then timSolvedIt.Enabled = True
+        If PuzzleSolved() Then
+            ' THE GAME IS OVER: NO KEYPAD IS LEFT OVER IT
+            picNewKeypad.Visible = False
+            timSolvedIt.Enabled = True
+        End If
     End Sub
 
     ''' <summary>The timed highlight of the number entered ends.</summary>
@@ -203,9 +215,9 @@ Partial Public Class SuDokuC
         Dim games As Integer = CInt(CallByName(ProgramSettings, "GamesCompleted" & level, CallType.Get)) + 1
         CallByName(ProgramSettings, "GamesCompleted" & level, CallType.Let, games)
         Dim command As New SqlCeCommand("UPDATE options SET opt6" & level & " = @games", SuDokuConnection)
-        command.Parameters("@games") = CStr(games)
+        command.Parameters.AddWithValue("@games", CStr(games))
         command.ExecuteNonQuery()
-        trecstats(level, GameScore, GameScore)
+        trecstats(level, GameSeconds(), GameScore)
         xn()
         ProgramSettings.DeactivateCausedByMessageBox = True
         MsgBox("Congratulations! You have solved this SuDoku³.", MsgBoxStyle.Information, "SuDoku³")

@@ -34,6 +34,10 @@ Partial Public Class SuDokuC
         SoundOnStartup = mnuStartupSound.Checked
         ProgramSettings.GridClickSoundOn = mnuGridClickSound.Checked
         ProgramSettings.UndoSoundOn = mnuUndoSound.Checked
+        ' THE STARTUP SOUND IS KEPT FOR THE NEXT START (OPT78)
+        Dim command As New SqlServerCe.SqlCeCommand("UPDATE options SET opt78 = @on", SuDokuConnection)
+        command.Parameters.AddWithValue("@on", If(SoundOnStartup, "1", "0"))
+        command.ExecuteNonQuery()
     End Sub
 
     ''' <summary>Options > Advanced > Backlight Always On.</summary>
@@ -65,13 +69,15 @@ Partial Public Class SuDokuC
 
     Private Sub mnuCredits_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCredits.Click
         ProgramSettings.DeactivateCausedByMessageBox = True
-        MsgBox("Norlarix SuDoku³" & ControlChars.Lf & ControlChars.Cr & "Written for the Pocket PC by Norlarix." & ControlChars.Lf & ControlChars.Cr, MsgBoxStyle.Information, "Credits")
+        MsgBox("SuDoku³" & ControlChars.Lf & ControlChars.Cr & "A SuDoku on the three faces of a cube, written for the Pocket PC." & ControlChars.Lf & ControlChars.Cr, MsgBoxStyle.Information, "Credits")
         ProgramSettings.DeactivateCausedByMessageBox = False
     End Sub
 
     ''' <summary>Help > Register: the panel with this device's serial number.</summary>
     Private Sub mnuRegister_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuRegister.Click
         lblSerial.Text = DeviceSerial()
+        ' AT THE SCREEN'S LEFT, OVER THE GRID
+        fraRegister.Location = New Point(0, 0)
         fraRegister.Visible = True
         fraRegister.BringToFront()
     End Sub
@@ -82,7 +88,7 @@ Partial Public Class SuDokuC
         ProgramSettings.DeactivateCausedByMessageBox = True
         If RegistrationCode = HashIt() Then
             Dim command As New SqlServerCe.SqlCeCommand("UPDATE options3 SET Ber = @code", SuDokuConnection)
-            command.Parameters("@code") = RegistrationCode
+            command.Parameters.AddWithValue("@code", RegistrationCode)
             command.ExecuteNonQuery()
             bTrial = False
             createABrush()

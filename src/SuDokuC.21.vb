@@ -178,12 +178,16 @@ Partial Public Class SuDokuC
         End Select
     End Function
 
-    ''' <summary>A hint was used in this game; a hint that finds nothing says so.</summary>
+    ''' <summary>A hint was used in this game (kept in opt26); a hint that finds nothing says so and the bar shows the clock.</summary>
     Private Sub HintResult(ByVal found As Boolean, ByVal what As String)
         ProgramSettings.UsedAHintInThisGame = True
+        ExecuteSQLCommand("UPDATE options SET opt26 = '1'")
         picSuDokuGrid.Image = bmPicSuDokuGrid
         picSuDokuGrid.Refresh()
         If found Then Exit Sub
+        timFlashHint.Enabled = False
+        strCustomHint = "STOP"
+        ShowCurrentHint()
         ProgramSettings.DeactivateCausedByMessageBox = True
         MsgBox("No " & what & " found on this face.", MsgBoxStyle.Information, "Hint")
         ProgramSettings.DeactivateCausedByMessageBox = False
@@ -299,7 +303,9 @@ Partial Public Class SuDokuC
 
     ''' <summary>Possible Values: the selected cell's row, column, box and open digits.</summary>
     Private Sub wh(ByVal sender As Object, ByVal e As EventArgs)
+        picNewKeypad.Visible = False
         HighlightCell(gnGridx, gnGridy)
+        DrawFlatContents(False)
         HintResult(True, "")
     End Sub
 

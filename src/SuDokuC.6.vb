@@ -1072,7 +1072,7 @@ Partial Public Class SuDokuC
         'picSuDokuGrid
         '
         Me.picSuDokuGrid.Location = New System.Drawing.Point(2, 2)
-        Me.picSuDokuGrid.Size = New System.Drawing.Size(238, 236)
+        Me.picSuDokuGrid.Size = New System.Drawing.Size(238, 238)
         '
         'picSplash
         '
@@ -1108,7 +1108,7 @@ Partial Public Class SuDokuC
         'btnRegisterOK
         '
         Me.btnRegisterOK.Location = New System.Drawing.Point(84, 151)
-        Me.btnRegisterOK.Size = New System.Drawing.Size(74, 18)
+        Me.btnRegisterOK.Size = New System.Drawing.Size(74, 24)
         Me.btnRegisterOK.Text = "OK"
         '
         'txtRegistrationCode

@@ -31,6 +31,7 @@ Partial Public Class SuDokuC
         End If
         ' An open keypad is cleared by redrawing the grid before this tap is handled.
         If picNewKeypad.Visible = True Then
+            picNewKeypad.Visible = False
             RedrawGrid()
         End If
         If SQLTrialApp.GridNeedsARefresh = True Then

@@ -95,6 +95,11 @@ Public Class Backlight
             End If
         End Using
     End Sub
+
+    ''' <summary>True while the battery timeout is 0.</summary>
+    Public Shared Function IsAlwaysOn() As Boolean
+        Return Object.Equals(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\ControlPanel\Backlight", "BatteryTimeout", Nothing), 0)
+    End Function
 End Class
 
 ''' <summary>The program's sounds, through System.Media.SoundPlayer, played only while sounds are on.</summary>

@@ -17,18 +17,18 @@ Public Class GameTests
     End Function
 
     <Fact>
-    Public Sub NewSimpleAndMasterPuzzlesHaveOneSolutionOnEachFaceAndMasterFewerGivens()
+    Public Sub EachLevelFromSimpleToMasterHasOneSolutionOnEachFaceAndNoMoreGivensThanTheEasierAndLeavesNoKeypad()
         Dim form As SuDokuC = Start()
-        form.mnuSimple.PerformClick()
-        Dim simple As Integer = Givens(Face(form, 0))
-        For plane As Integer = 0 To 2
-            Assert.Equal(1, Run(form, "CountSolutions", Face(form, plane), 2))
-        Next
-        Assert.Equal("0", Stored(form, "SELECT opt12 FROM options"))
-        form.mnuSuDokuMaster.PerformClick()
-        For plane As Integer = 0 To 2
-            Assert.Equal(1, Run(form, "CountSolutions", Face(form, plane), 2))
-            Assert.True(Givens(Face(form, plane)) < simple)
+        Dim easier() As Integer = {81, 81, 81}
+        For Each level As MenuItem In {form.mnuSimple, form.mnuEasy, form.mnuMedium, form.mnuHard, form.mnuVeryHard, form.mnuSuDokuMaster}
+            form.picNewKeypad.Visible = True
+            level.PerformClick()
+            Assert.False(form.picNewKeypad.Visible)
+            For plane As Integer = 0 To 2
+                Assert.Equal(1, Run(form, "CountSolutions", Face(form, plane), 2))
+                Assert.True(Givens(Face(form, plane)) <= easier(plane))
+                easier(plane) = Givens(Face(form, plane))
+            Next
         Next
         Assert.Equal("5", Stored(form, "SELECT opt12 FROM options"))
         Assert.Equal(1, GetValue(form, "gnHistoryTotalThisGrid")(0))
@@ -38,6 +38,7 @@ Public Class GameTests
     <Fact>
     Public Sub AlwaysSymmetricalGivesSymmetricGivensAndOnlyOneChoiceIsChecked()
         Dim form As SuDokuC = Start()
+        Assert.True(form.mnuSymANDAsym.Checked)
         form.mnuAlwaysSymmetrical.PerformClick()
         Assert.True(form.mnuAlwaysSymmetrical.Checked)
         Assert.False(form.mnuSymANDAsym.Checked Or form.mnuAlwaysAsymmetrical.Checked)
@@ -51,20 +52,35 @@ Public Class GameTests
     End Sub
 
     <Fact>
-    Public Sub SaveThenLoadGivesBackTheGameAndAnotherFileIsRefused()
+    Public Sub SaveThenLoadGivesBackTheGameWithItsOwnStateAndAnotherOrCutFileIsRefused()
         Dim form As SuDokuC = Start()
         Dim file As String = Path.GetTempFileName()
         Run(form, "SetCell", 2, 5, 5, 9)
         Run(form, "SaveGameFile", file)
         Dim saved() As Integer = Face(form, 2)
         form.mnuEasy.PerformClick()
+        Raise(form.complete, "OnClick", EventArgs.Empty)
+        Raise(form.timSolvedIt, "OnTick", EventArgs.Empty)
         Run(form, "LoadGameFile", file)
         Assert.Equal(saved, Face(form, 2))
         Assert.Equal(9, GetValue(form, "gnCell")(2, 5, 5))
-        IO.File.WriteAllText(file, "not a game")
-        Run(form, "LoadGameFile", file)
-        Assert.Equal("This is not a SuDoku³ file.", TestMsgBox.Prompts.Last())
-        Assert.Equal(saved, Face(form, 2))
+        ' THE LOADED GAME TAKES TAPS AND HAS NOTHING TO UNDO
+        Raise(form.picNavigation, "OnClick", EventArgs.Empty)
+        Dim open As Integer = Array.FindIndex(Face(form, 0), Function(v) v = 0)
+        Dim at As MouseEventArgs = Tap((open Mod 9) * 26 + 1 + (open Mod 9) \ 3 + 13, (open \ 9) * 26 + 1 + (open \ 9) \ 3 + 13)
+        Raise(form.picSuDokuGrid, "OnMouseDown", at)
+        Raise(form.picSuDokuGrid, "OnMouseUp", at)
+        Assert.True(form.picNewKeypad.Visible)
+        Raise(form.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(form.mnuEraser))
+        Assert.Equal("Nothing to undo.", TestMsgBox.Prompts.Last())
+
+        Dim lines() As String = IO.File.ReadAllLines(file)
+        For Each other As String In {"not a game", String.Join(vbLf, lines.Select(Function(line) If(line.StartsWith("opt9="), line.Substring(0, 105), line)))}
+            IO.File.WriteAllText(file, other)
+            Run(form, "LoadGameFile", file)
+            Assert.Equal("This is not a SuDoku³ file.", TestMsgBox.Prompts.Last())
+            Assert.Equal(saved, Face(form, 2))
+        Next
     End Sub
 
     <Fact>

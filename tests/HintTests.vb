@@ -73,16 +73,33 @@ Public Class HintTests
     End Sub
 
     <Fact>
-    Public Sub AnXWingRecordsItsCornersInPlaybackOrderAndATechniqueThatFindsNothingSaysSo()
+    Public Sub AnXWingAfterNakedTwinsRecordsOnlyItsCornersInPlaybackOrderAndATechniqueThatFindsNothingSaysSoAndShowsTheClock()
         Dim form As SuDokuC = StartOn(XWingPosition)
+        ' THE TWINS' FIRST STEP HAS EIGHT CELLS: NONE OF THEM STAYS IN THE X-WING'S
+        Choose(form, 32)
+        Assert.Equal(8, Cells(Steps(form)(0)).Length)
         Choose(form, 40)
         Assert.Equal({"1,1:1", "5,1:1", "1,5:1", "5,5:1"}, Cells(Steps(form)(0)))
         Assert.True(Steps(form)(0).IsAnXWing)
+        Assert.Equal("", GetValue(form, "Timertxt"))
 
-        form = StartOn(".........", ".........", ".........", ".........", ".........", ".........", ".........", ".........", ".........")
-        Choose(form, 40)
-        Assert.Equal("No X-Wings found on this face.", TestMsgBox.Prompts.Last())
+        Choose(form, 41)
+        Assert.Equal("No Swordfish found on this face.", TestMsgBox.Prompts.Last())
         Assert.False(form.timFlashHint.Enabled)
+        Assert.NotEqual("", GetValue(form, "Timertxt"))
+    End Sub
+
+    <Fact>
+    Public Sub PossibleValuesOfTheSelectedCellLeaveTheNumbersAndCloseTheKeypad()
+        Dim form As SuDokuC = StartOn(XWingPosition)
+        ' CELL (1,2) SELECTED WITH A TAP, WHICH OPENS THE KEYPAD; CELL (6,5) HOLDS A 6
+        Raise(form.picSuDokuGrid, "OnMouseDown", Tap(14, 40))
+        Raise(form.picSuDokuGrid, "OnMouseUp", Tap(14, 40))
+        Assert.True(form.picNewKeypad.Visible)
+        Choose(form, 2)
+        Assert.False(form.picNewKeypad.Visible)
+        Dim grid As Bitmap = form.picSuDokuGrid.Image
+        Assert.True(Enumerable.Range(0, 26 * 26).Any(Function(i) grid.GetPixel(132 + i Mod 26, 106 + i \ 26).R < 100))
     End Sub
 
     <Fact>
@@ -142,5 +159,6 @@ Public Class HintTests
         Raise(form.picInfo, "OnMouseDown", Tap(50, 10))
         Assert.False(form.timFlashHint.Enabled)
         Assert.NotEqual("", GetValue(form, "Timertxt"))
+        Assert.Equal("1", Stored(form, "SELECT opt26 FROM options"))
     End Sub
 End Class

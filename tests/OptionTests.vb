@@ -27,16 +27,24 @@ Public Class OptionTests
         Assert.True(form.mnuTapnHoldSlow.Checked)
         Assert.False(form.mnuTapnHoldFast.Checked)
         Assert.Equal(120, form.timTapAndHold.Interval)
+        ' THE STARTUP SOUND IS KEPT OVER A RESTART, AND EACH SOUND SHIPS
+        form = Start(False)
+        Assert.True(form.mnuStartupSound.Checked And GetValue(form, "SoundOnStartup"))
+        For Each sound As String In {"ClickGrid", "MenuPop", "TickTock", "ClickItem", "Undo", "Startup", "Close"}
+            Assert.True(File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Sounds", sound & ".wav")))
+        Next
     End Sub
 
     <Fact>
     Public Sub BacklightAlwaysOnSetsTheTimeoutToNoneAndBack()
-        Dim form As SuDokuC = Start()
         Dim key As String = "HKEY_CURRENT_USER\ControlPanel\Backlight"
         Microsoft.Win32.Registry.SetValue(key, "BatteryTimeout", 30)
+        Dim form As SuDokuC = Start()
         form.mnuBacklightAlwaysOn.PerformClick()
         Assert.True(form.mnuBacklightAlwaysOn.Checked)
         Assert.Equal(0, Microsoft.Win32.Registry.GetValue(key, "BatteryTimeout", Nothing))
+        form = Start(False)
+        Assert.True(form.mnuBacklightAlwaysOn.Checked)
         form.mnuBacklightAlwaysOn.PerformClick()
         Assert.Equal(30, Microsoft.Win32.Registry.GetValue(key, "BatteryTimeout", Nothing))
     End Sub
@@ -65,7 +73,7 @@ Public Class OptionTests
     End Sub
 
     <Fact>
-    Public Sub HelpHandsThePagesPathToCreateProcessAndThePageIsThere()
+    Public Sub HelpHandsThePagesPathToCreateProcessAndCreditsNameTheProgram()
         Dim form As SuDokuC = Start()
         Dim errors As New StringWriter()
         Dim was As TextWriter = Console.Error
@@ -78,6 +86,8 @@ Public Class OptionTests
         Dim page As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "\indexUK.htm"
         Assert.Equal("CreateProcess iexplore " & page, errors.ToString().Trim())
         Assert.True(File.Exists(page.Replace("\", "/")))
+        form.mnuCredits.PerformClick()
+        Assert.StartsWith("SuDoku³" & ControlChars.Lf, TestMsgBox.Prompts.Last())
     End Sub
 
     <Fact>
@@ -85,7 +95,9 @@ Public Class OptionTests
         Dim form As SuDokuC = Start()
         form.mnuRegister.PerformClick()
         Assert.True(form.fraRegister.Visible)
+        Assert.Equal(New Point(0, 0), form.fraRegister.Location)
         Assert.NotEqual("00000000", form.lblSerial.Text)
+        Assert.Equal(8, form.lblSerial.Text.Length)
         form.txtRegistrationCode.Text = "WRONG"
         form.btnRegisterOK.PerformClick()
         Assert.Equal("This registration code is not valid for this device.", TestMsgBox.Prompts.Last())
@@ -96,12 +108,21 @@ Public Class OptionTests
     <Fact>
     Public Sub StatisticsOfALevelWithAGameAndOfOneWithNoneAndResetPutsThemBack()
         Dim form As SuDokuC = Start()
-        form.mnuHard.PerformClick()
-        Raise(form.complete, "OnClick", EventArgs.Empty)
-        Raise(form.timSolvedIt, "OnTick", EventArgs.Empty)
+        ' A GAME OF NO TIME, THEN ONE OF FIVE SECONDS: THE FASTER SCORES BEST
+        For Each seconds As Integer In {0, 5}
+            form.mnuHard.PerformClick()
+            For i As Integer = 1 To seconds
+                Raise(form.timRandom, "OnTick", EventArgs.Empty)
+            Next
+            Raise(form.complete, "OnClick", EventArgs.Empty)
+            Raise(form.timSolvedIt, "OnTick", EventArgs.Empty)
+        Next
         form.mnuASHard.PerformClick()
-        Assert.Contains("Games Played: 1", TestMsgBox.Prompts.Last())
+        Assert.Contains("Games Played: 2", TestMsgBox.Prompts.Last())
+        Assert.Contains("Best Score: 2000000", TestMsgBox.Prompts.Last())
+        Assert.Contains("Worst Score: 1999995", TestMsgBox.Prompts.Last())
         Assert.Contains("Fastest Time: 00:00:00", TestMsgBox.Prompts.Last())
+        Assert.Contains("Slowest Time: 00:00:05", TestMsgBox.Prompts.Last())
         form.mnuASVeryHard.PerformClick()
         Assert.Contains("None Available", TestMsgBox.Prompts.Last())
         form.mnuASSimple.PerformClick()

@@ -43,6 +43,9 @@ Public Class PlayTests
         Assert.True(form.timHighlight.Enabled)
         Raise(form.timHighlight, "OnTick", EventArgs.Empty)
         Assert.False(form.timHighlight.Enabled)
+        ' A CHANGE OF VIEW LEAVES NO KEYPAD
+        Raise(form.picNavigation, "OnClick", EventArgs.Empty)
+        Assert.False(form.picNewKeypad.Visible)
 
         form = Start(False)
         Assert.Equal(2, Cell(form, 0, target(0), target(1)))
@@ -54,6 +57,12 @@ Public Class PlayTests
         Raise(form.picNavigation, "OnClick", EventArgs.Empty)
         Dim given() As Integer = FindCell(form, True, 1, 1)
         TapCell(form, given(0), given(1))
+        Assert.False(form.picNewKeypad.Visible)
+        ' THE RIGHT BUTTON ONLY OPENS THE MENU
+        Dim open() As Integer = FindCell(form, False, 1, 1)
+        Dim rightButton As New MouseEventArgs(MouseButtons.Right, 1, (open(0) - 1) * 26 + 14, (open(1) - 1) * 26 + 14, 0)
+        Raise(form.picSuDokuGrid, "OnMouseDown", rightButton)
+        Raise(form.picSuDokuGrid, "OnMouseUp", rightButton)
         Assert.False(form.picNewKeypad.Visible)
 
         Dim reset As New System.Data.SqlServerCe.SqlCeCommand("UPDATE options3 SET Tris = '0'", GetValue(form, "SuDokuConnection"))
@@ -72,17 +81,24 @@ Public Class PlayTests
         form.mnuTapNHold.PerformClick()
         Raise(form.picNavigation, "OnClick", EventArgs.Empty)
         Dim target() As Integer = FindCell(form, False, 1, 1)
+        Dim other() As Integer = FindCell(form, False, 4, 4)
+        TapCell(form, other(0), other(1))
+        Assert.True(form.picNewKeypad.Visible)
         ' THE MIDDLE OF THE CELL IS CANDIDATE 5
         Dim at As MouseEventArgs = Tap((target(0) - 1) * 26 + 1 + 13, (target(1) - 1) * 26 + 1 + 13)
         Raise(form.picSuDokuGrid, "OnMouseDown", at)
         For i As Integer = 1 To 9
             Raise(form.timTapAndHold, "OnTick", EventArgs.Empty)
+            If i = 1 Then Assert.True(form.picSuDokuGrid.Bounds.Contains(form.picTapAndHold1.Bounds))
         Next
         Raise(form.picSuDokuGrid, "OnMouseUp", at)
         Assert.Equal(CByte(1), GetValue(form, "gbCandidateColor")(0, target(0), target(1), 5))
         Assert.False(form.picNewKeypad.Visible Or form.picTapAndHold8.Visible)
 
         Raise(form.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(form.mnuEraser))
+        Assert.Equal(CByte(0), GetValue(form, "gbCandidateColor")(0, target(0), target(1), 5))
+        ' THE UNDO IS KEPT OVER A RESTART
+        form = Start(False)
         Assert.Equal(CByte(0), GetValue(form, "gbCandidateColor")(0, target(0), target(1), 5))
         Raise(form.ToolBar1, "OnButtonClick", New ToolBarButtonClickEventArgs(form.mnuEraser))
         Assert.Equal("Nothing to undo.", TestMsgBox.Prompts.Last())
@@ -102,6 +118,7 @@ Public Class PlayTests
         Assert.False(form.timSolvedIt.Enabled)
         KeypadTap(form, right)
         Assert.True(form.timSolvedIt.Enabled)
+        Assert.False(form.picNewKeypad.Visible)
 
         Raise(form.timSolvedIt, "OnTick", EventArgs.Empty)
         Assert.Equal("Congratulations! You have solved this SuDoku³.", TestMsgBox.Prompts.Last())

@@ -7,9 +7,10 @@ Public Class ViewTests
         For Each menu As MenuItem In {form.mnuTools, form.mnuHelpMain}
             form.picViewMode.Visible = True
             form.picNewKeypad.Visible = True
+            form.fraRegister.Visible = True
             form.timFlashHint.Enabled = True
-            menu.PerformClick()
-            Assert.False(form.picViewMode.Visible Or form.picNewKeypad.Visible)
+            Raise(menu, "OnPopup", EventArgs.Empty)
+            Assert.False(form.picViewMode.Visible Or form.picNewKeypad.Visible Or form.fraRegister.Visible)
             Assert.False(form.timFlashHint.Enabled)
         Next
     End Sub
@@ -25,6 +26,8 @@ Public Class ViewTests
             Raise(form.picViewMode, "OnMouseDown", Tap(5, choice(0)))
             Assert.False(form.picViewMode.Visible)
             Assert.Equal("SuDoku³ - Face " & choice(1) + 1, form.Text)
+            ' THE BOTTOM LINE IS IN THE PICTURE
+            Assert.Equal(Color.Black.ToArgb(), CType(form.picSuDokuGrid.Image, Bitmap).GetPixel(100, form.picSuDokuGrid.Height - 1).ToArgb())
             Assert.DoesNotContain(Fingerprint(form.picSuDokuGrid.Image), seen)
             seen.Add(Fingerprint(form.picSuDokuGrid.Image))
         Next

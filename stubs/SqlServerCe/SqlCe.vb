@@ -37,7 +37,7 @@ Namespace System.Data.SqlServerCe
         Public Property CommandText As String
         Public Property Connection As SqlCeConnection
         Public Property CommandType As CommandType = CommandType.Text
-        Public ReadOnly Parameters As New Collections.Generic.Dictionary(Of String, Object)
+        Public ReadOnly Parameters As New SqlCeParameterCollection
 
         Public Sub New()
         End Sub
@@ -49,7 +49,7 @@ Namespace System.Data.SqlServerCe
 
         Private Function Make() As SqliteCommand
             Dim command As New SqliteCommand(CommandText, Connection.Inner)
-            For Each p In Parameters
+            For Each p In Parameters.Values
                 command.Parameters.AddWithValue(p.Key, p.Value)
             Next
             Return command
@@ -74,6 +74,14 @@ Namespace System.Data.SqlServerCe
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
+    End Class
+
+    Public Class SqlCeParameterCollection
+        Friend ReadOnly Values As New Collections.Generic.Dictionary(Of String, Object)
+
+        Public Sub AddWithValue(ByVal parameterName As String, ByVal value As Object)
+            Values(parameterName) = value
         End Sub
     End Class
 
