@@ -108,6 +108,9 @@ Public Class PlaySound
 
     Private Shared Sub Play(ByVal name As String)
         Dim path As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Sounds", name & ".wav")
+        ' UNDER MONO A PLAYER THAT FINDS NO SOUND DEVICE NEVER ENDS (ITS THREAD SPINS): ON UNIX A SOUND
+        ' PLAYS ONLY WHERE THERE IS ONE
+        If Environment.OSVersion.Platform = PlatformID.Unix AndAlso Not Directory.Exists("/dev/snd") Then Exit Sub
         If SoundsOn AndAlso File.Exists(path) Then
             Using player As New System.Media.SoundPlayer(path)
                 player.Play()
