@@ -366,13 +366,15 @@ Partial Public Class SuDokuC
         Catch ex11 As SqlCeException
             MsgBox("Database failure occured: " + ex11.Message + " is invalid." + SQLstring)
             Application.Exit()
+            Exit Sub
         Catch ex109 As Exception
             MsgBox("The following Error occured: " + ex109.Message + "." + SQLstring)
             Application.Exit()
+            Exit Sub
         End Try
 
-        ' Read errors are caught and nothing is reported, so the board is built from whatever
-        ' strings were read before the failure.
+        ' Read errors are reported like the errors above, and the board is not built from
+        ' strings that were not read.
         Try
             While reader.Read()
                 opt9Values = CStr(reader("Opt9"))
@@ -403,8 +405,16 @@ Partial Public Class SuDokuC
                 Exit While
             End While
         Catch ex As SqlCeException
+            MsgBox("Database failure occured: " + ex.Message + " is invalid." + SQLstring)
+            Application.Exit()
+            Exit Sub
         Catch ex As Exception
+            MsgBox("The following Error occured: " + ex.Message + "." + SQLstring)
+            Application.Exit()
+            Exit Sub
         End Try
+        reader.Close()
+        command.Dispose()
 
         For face As Integer = 0 To 2
             For row = 1 To 9

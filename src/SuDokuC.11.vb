@@ -167,6 +167,7 @@ Partial Public Class SuDokuC
             g.FillRectangle(brHighlight, iLeft + iCellSize, iTop - 18, 14, 155)
             g.FillRectangle(brHighlight, iLeft + iCellSize * 2, iTop - 18, 14, 155)
         End If
+        brHighlight.Dispose()
 
         ' Grid lines are redrawn after all bands so the highlight never covers them. They come
         ' before the cell so the cell fill and outline sit on top.

@@ -1631,6 +1631,7 @@ Partial Public Class SuDokuC
 ' Both early exits jump here with True already set as the return value and the cursor already
 ' restored.
 RowDone1:
+        Start1Color.Dispose() : Start2Color.Dispose() : Start3Color.Dispose()
     End Function
 #End Region
 

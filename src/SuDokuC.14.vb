@@ -422,6 +422,7 @@ Partial Public Class SuDokuC
 																				' remaining rows, columns and boxes.
 																				If ShowSteps = False Then
 																					Cursor.Current = Cursors.Default
+																					HighlightPen.Dispose() : SecondPen.Dispose() : ThirdPen.Dispose()
 																					Return True
 																				End If
 
@@ -1173,6 +1174,7 @@ Partial Public Class SuDokuC
 																				' untouched.
 																				If ShowSteps = False Then
 																					Cursor.Current = Cursors.Default
+																					HighlightPen.Dispose() : SecondPen.Dispose() : ThirdPen.Dispose()
 																					Return True
 																				End If
 
@@ -1937,6 +1939,7 @@ Partial Public Class SuDokuC
 																						' untouched.
 																						If ShowSteps = False Then
 																							Cursor.Current = Cursors.Default
+																							HighlightPen.Dispose() : SecondPen.Dispose() : ThirdPen.Dispose()
 																							Return True
 																						End If
 
@@ -2359,6 +2362,7 @@ Partial Public Class SuDokuC
 		' Reached only when steps are shown or no quad was found. The cursor is restored here just
 		' as on each early return.
 		Cursor.Current = Cursors.Default
+		HighlightPen.Dispose() : SecondPen.Dispose() : ThirdPen.Dispose()
 
 		' True when at least one move was recorded in any row, column or box. Without steps,
 		' reaching this point means none was found.

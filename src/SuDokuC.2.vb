@@ -86,7 +86,7 @@ Partial Public Class SuDokuC
     ''' </summary>
     Dim draw_red As New SolidBrush(Color.FromArgb(CType(CType(215, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)))
     Dim draw_green As New SolidBrush(Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(215, Byte), Integer), CType(CType(0, Byte), Integer)))
-    Dim draw_gold As New SolidBrush(Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(215, Byte), Integer), CType(CType(0, Byte), Integer)))
+    Dim draw_gold As New SolidBrush(Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(215, Byte), Integer), CType(CType(0, Byte), Integer)))
     Dim draw_black As New SolidBrush(Color.Black)
     Dim draw_second As New SolidBrush(Color.Black)
     Dim draw_wagnon As New SolidBrush(Color.FromArgb(CType(CType(100, Byte), Integer), CType(CType(100, Byte), Integer), CType(CType(100, Byte), Integer)))

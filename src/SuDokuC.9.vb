@@ -123,6 +123,8 @@ Partial Public Class SuDokuC
         Catch ex As Exception
             MsgBox("Process Statistics Error:" & ex.Message)
         End Try
+        dr.Close()
+        cmd.Dispose()
         ' If the read failed or the table had no row, maxs, mins, maxt, mint and the averages are
         ' all still 0. The comparisons below then run against 0.
         Select Case diff
@@ -345,6 +347,7 @@ Partial Public Class SuDokuC
         Catch ex As Exception
             'do nothing
         End Try
+        dr.Close()
 
         Dim msg As String
         msg = ""
@@ -416,6 +419,7 @@ Partial Public Class SuDokuC
         Catch ex As Exception
             'do nothing
         End Try
+        dr.Close()
 
         Dim msg As String
         msg = ""
@@ -480,6 +484,7 @@ Partial Public Class SuDokuC
         Catch ex As Exception
             'do nothing
         End Try
+        dr.Close()
 
         Dim msg As String
         msg = ""

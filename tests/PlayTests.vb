@@ -43,6 +43,11 @@ Public Class PlayTests
         Assert.True(form.timHighlight.Enabled)
         Raise(form.timHighlight, "OnTick", EventArgs.Empty)
         Assert.False(form.timHighlight.Enabled)
+        ' A DRAGGABLE KEYPAD FOLLOWS THE PEN
+        form.mnuKeypadIsDragable.PerformClick()
+        Raise(form.picNewKeypad, "OnMouseDown", Tap(30, 30))
+        Raise(form.picNewKeypad, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 35, 32, 0))
+        Assert.Equal(New Point(85, 82), form.picNewKeypad.Location)
         ' A CHANGE OF VIEW LEAVES NO KEYPAD
         Raise(form.picNavigation, "OnClick", EventArgs.Empty)
         Assert.False(form.picNewKeypad.Visible)
