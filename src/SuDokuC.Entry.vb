@@ -9,9 +9,9 @@ Partial Public Class SuDokuC
 
     Private SolvedCells() As Integer
 
-    ''' <summary>A change of the grid is kept: the game is saved as xn saves it.</summary>
+    ''' <summary>A change of the grid is kept: the game is saved as SaveGameToDatabase saves it.</summary>
     Private Sub FlagMake()
-        xn()
+        SaveGameToDatabase()
     End Sub
 
     ''' <summary>A linked undo record is brought up to date only where the player writes (not the givens).</summary>
@@ -61,7 +61,7 @@ Partial Public Class SuDokuC
             TapNhold = False
         ElseIf bSameGridOrDifferent Then
             For face As Integer = 0 To 2
-                If PointInPolygon(New Point() {uj(face, 1, 1, 0.0, 0.0), uj(face, 9, 1, 1.0, 0.0), uj(face, 9, 9, 1.0, 1.0), uj(face, 1, 9, 0.0, 1.0)}, e.X, e.Y) Then
+                If PointInPolygon(New Point() {GetCubePoint(face, 1, 1, 0.0, 0.0), GetCubePoint(face, 9, 1, 1.0, 0.0), GetCubePoint(face, 9, 9, 1.0, 1.0), GetCubePoint(face, 1, 9, 0.0, 1.0)}, e.X, e.Y) Then
                     SetViewMode(face)
                     Exit For
                 End If
@@ -199,8 +199,8 @@ Partial Public Class SuDokuC
             For x As Integer = 1 To 9
                 For y As Integer = 1 To 9
                     If gnCell(face, x, y) = 0 Then Return False
-                    ur(face, x, y)
-                    If jb(gnCell(face, x, y)) Then Return False
+                    UpdateCandidates(face, x, y)
+                    If Deadnumber(gnCell(face, x, y)) Then Return False
                 Next
             Next
         Next
@@ -218,7 +218,7 @@ Partial Public Class SuDokuC
         command.Parameters.AddWithValue("@games", CStr(games))
         command.ExecuteNonQuery()
         trecstats(level, GameSeconds(), GameScore)
-        xn()
+        SaveGameToDatabase()
         ProgramSettings.DeactivateCausedByMessageBox = True
         MsgBox("Congratulations! You have solved this SuDoku³.", MsgBoxStyle.Information, "SuDoku³")
         ProgramSettings.DeactivateCausedByMessageBox = False

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The hint menu (xl) and the Wizard on the current face, the techniques that record their steps,
+''' The hint menu (LoadHintMenu) and the Wizard on the current face, the techniques that record their steps,
 ''' and the playback of the steps on the grid.
 ''' </summary>
 Partial Public Class SuDokuC
@@ -13,9 +13,9 @@ Partial Public Class SuDokuC
     Private Function OpenDigits(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer) As List(Of Integer)
         OpenDigits = New List(Of Integer)
         If gnCell(face, x, y) > 0 Then Exit Function
-        ur(face, x, y)
+        UpdateCandidates(face, x, y)
         For digit As Integer = 1 To 9
-            If Not jb(digit) Then OpenDigits.Add(digit)
+            If Not Deadnumber(digit) Then OpenDigits.Add(digit)
         Next
     End Function
 
@@ -235,14 +235,14 @@ Partial Public Class SuDokuC
         Dim found As Boolean
         RedrawGrid()
         For box As Integer = 1 To 9
-            If possible AndAlso um(face, digit, box) > 0 Then found = True
+            If possible AndAlso CountPossibleCellsInBox(face, digit, box) > 0 Then found = True
         Next
         For x As Integer = 1 To 9
             For y As Integer = 1 To 9
                 If gnCell(face, x, y) = 0 Then
-                    ur(face, x, y)
-                    If possible And Not jb(digit) Then DrawCubeCellOutline(face, x, y, x, y, penHighlight, False)
-                    If Not possible And jb(digit) Then
+                    UpdateCandidates(face, x, y)
+                    If possible And Not Deadnumber(digit) Then DrawCubeCellOutline(face, x, y, x, y, penHighlight, False)
+                    If Not possible And Deadnumber(digit) Then
                         DrawX(face, x, y, "Red")
                         found = True
                     End If

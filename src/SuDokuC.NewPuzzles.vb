@@ -9,7 +9,7 @@ Partial Public Class SuDokuC
     Private PuzzleRandom As New Random()
     ''' <summary>The givens each face keeps at least, from Simple (0) to SuDoku Master (5).</summary>
     Private ReadOnly GivensAtLevel() As Integer = {38, 34, 31, 28, 25, 17}
-    ''' <summary>The option columns of a saved game, as xn writes them: thirteen of 243 digits, then four of one.</summary>
+    ''' <summary>The option columns of a saved game, as SaveGameToDatabase writes them: thirteen of 243 digits, then four of one.</summary>
     Private ReadOnly GameColumns() As String = {"opt5", "opt9", "opt10", "opt13", "opt40", "opt41", "opt42", "opt43", "opt44", "opt45", "opt46", "opt47", "opt48", "opt12", "opt14", "opt15", "opt26"}
 
     Private Sub mnuLevel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSimple.Click, mnuEasy.Click, mnuMedium.Click, mnuHard.Click, mnuVeryHard.Click, mnuSuDokuMaster.Click
@@ -44,7 +44,7 @@ Partial Public Class SuDokuC
         ProgramSettings.UsedAHintInThisGame = False
         Secs = 0 : Mins = 0 : Hours = 0 : Days = 0
         StartTime = Now
-        xn()
+        SaveGameToDatabase()
         BoardGridChangeHandler()
     End Sub
 
@@ -163,9 +163,9 @@ Partial Public Class SuDokuC
         If dialog.ShowDialog() = DialogResult.OK Then LoadGameFile(dialog.FileName)
     End Sub
 
-    ''' <summary>Writes the game to the file, one "column=value" line for each string xn stores.</summary>
+    ''' <summary>Writes the game to the file, one "column=value" line for each string SaveGameToDatabase stores.</summary>
     Private Sub SaveGameFile(ByVal fileName As String)
-        xn()
+        SaveGameToDatabase()
         Dim reader As SqlServerCe.SqlCeDataReader = New SqlServerCe.SqlCeCommand("SELECT " & String.Join(", ", GameColumns) & " FROM options", SuDokuConnection).ExecuteReader()
         reader.Read()
         Dim lines As New List(Of String)
@@ -194,7 +194,7 @@ Partial Public Class SuDokuC
             update.Parameters.AddWithValue("@value", values(column))
             update.ExecuteNonQuery()
         Next
-        xm()
+        LoadGameFromDatabase()
         ' THE LOADED GAME'S OWN STATE: FINISHED OR NOT, AND AN UNDO HISTORY OF ITS OWN
         ProgramSettings.GameFinishedSuDokuComplete = values("opt15") = "1"
         RestartUndoHistory()
@@ -202,7 +202,7 @@ Partial Public Class SuDokuC
     End Sub
 
     Private Sub mnuExitSudoku_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuExitSudoku.Click
-        xn()
+        SaveGameToDatabase()
         If mnuCloseSound.Checked Then PlaySound.Close()
         Close()
     End Sub

@@ -16,9 +16,9 @@ Partial Public Class SuDokuC
 
 #End Region
     ''' <summary>
-    ''' jb is indexed by value and is read after ur runs for a cell.
+    ''' Deadnumber is indexed by value and is read after UpdateCandidates runs for a cell.
     ''' </summary>
-    Private jb() As Boolean
+    Private Deadnumber() As Boolean
     ''' <summary>
     ''' Menu items are kept at fixed indices 1 to 60, so the array needs at least 61 slots.
     ''' </summary>
@@ -45,10 +45,10 @@ Partial Public Class SuDokuC
     Private ug As ProgramFlags
 
     ''' <summary>
-    ''' Counts the empty cells (na = 0) in a 3x3 box of one face for which jb(value) is False after
-    ''' ur has run for that cell. Filled cells are skipped without calling ur.
+    ''' Counts the empty cells (na = 0) in a 3x3 box of one face for which Deadnumber(value) is False after
+    ''' UpdateCandidates has run for that cell. Filled cells are skipped without calling UpdateCandidates.
     ''' </summary>
-    Private Function um(ByVal face As Integer, ByVal value As Integer, ByVal box As Integer) As Integer
+    Private Function CountPossibleCellsInBox(ByVal face As Integer, ByVal value As Integer, ByVal box As Integer) As Integer
         Dim startRow, startCol As Integer
 
         ' Boxes are numbered down the columns first. Boxes 1 to 3 share columns 1 to 3 and stack
@@ -88,11 +88,11 @@ Partial Public Class SuDokuC
         Dim row, col As Integer
         For row = startRow To startRow + 2
             For col = startCol To startCol + 2
-                ' ur is called before jb is tested, so jb(value) reflects this cell and not the
+                ' UpdateCandidates is called before Deadnumber is tested, so Deadnumber(value) reflects this cell and not the
                 ' previous one.
                 If na(face, row, col) = 0 Then
-                    ur(face, row, col)
-                    If Not jb(value) Then
+                    UpdateCandidates(face, row, col)
+                    If Not Deadnumber(value) Then
                         count += 1
                     End If
                 End If
@@ -102,11 +102,9 @@ Partial Public Class SuDokuC
         Return count
     End Function
 
-    Private Sub xl()
+    Private Sub LoadHintMenu()
         ' Load Pencil Menu Items to Array
         Dim i As Integer
-
-        ' 3) & 4) allow .MenuItems.Add
 
         For i = 1 To 60
             jc(i) = New MenuItem
@@ -191,7 +189,7 @@ Partial Public Class SuDokuC
         jc(39).MenuItems.Add(jc(35))
         jc(39).MenuItems.Add(jc(46))
 
-        ' 24) Define Menu item events and associated functions
+        ' Define Menu item events and associated functions
         AddHandler jc(2).Click, AddressOf wh
         AddHandler jc(5).Click, AddressOf xa
         AddHandler jc(6).Click, AddressOf xr
@@ -238,7 +236,7 @@ Partial Public Class SuDokuC
 
 #Region "Database Processes"
 
-    Private Sub xh(ByVal sender As Object, ByVal e As EventArgs) Handles mnuResetStatistics.Click
+    Private Sub mnuResetStatistics_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuResetStatistics.Click
         ' The flag is raised only while the message box is open. This lets the form tell that it
         ' lost focus to the box.
         ug.DeactivateCausedByMessageBox = True
@@ -251,105 +249,105 @@ Partial Public Class SuDokuC
 
         Cursor.Current = Cursors.WaitCursor
         ' These UPDATEs have no WHERE clause, so every row of options is changed. Each statement
-        ' goes through agm separately, so a failure partway leaves some columns reset and others
+        ' goes through ExecuteSQLCommand separately, so a failure partway leaves some columns reset and others
         ' not.
         Dim sql As String = "UPDATE options SET atsl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET assl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         ' Minimum columns restart at 100000000 and maximum columns at 0.
         sql = "UPDATE options SET minssl = '100000000'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET maxssl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET mintsl = '100000000'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET maxtsl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET atel = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET asel = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET minsel = '100000000'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET maxsel = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET mintel = '100000000'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET maxtel = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET atml = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET asml = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET minsml = '100000000'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET maxsml = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET mintml = '100000000'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET maxtml = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET athl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET ashl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET minshl = '100000000'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET maxshl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET minthl = '100000000'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET maxthl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET atvhl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET asvhl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET minsvhl = '100000000'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET maxsvhl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET mintvhl = '100000000'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET maxtvhl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET atmasl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET asmasl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET minsmasl = '100000000'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET maxsmasl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET mintmasl = '100000000'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET maxtmasl = '0'"
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET opt60 = '0'"
         ' The in-memory completed-game counts are cleared next to their columns opt60 to opt65, so
         ' memory and the database agree.
         ug.GamesCompleted0 = 0
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET opt61 = '0'"
         ug.GamesCompleted1 = 0
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET opt62 = '0'"
         ug.GamesCompleted2 = 0
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET opt63 = '0'"
         ug.GamesCompleted3 = 0
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET opt64 = '0'"
         ug.GamesCompleted4 = 0
-        agm(sql)
+        ExecuteSQLCommand(sql)
         sql = "UPDATE options SET opt65 = '0'"
         ug.GamesCompleted5 = 0
-        agm(sql)
+        ExecuteSQLCommand(sql)
         Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub xm()
+    Private Sub LoadGameFromDatabase()
         Dim reader As SqlCeDataReader
         Dim opt5Values, opt9Values, gameValues, opt13Values As String
         Dim i As Integer
@@ -421,27 +419,27 @@ Partial Public Class SuDokuC
                 For col = 1 To 9
                     ' Each saved string holds 243 one-digit characters, 81 per face, with row
                     ' varying fastest inside each column: position = row + (col - 1) * 9 + face *
-                    ' 81. For example, face 1, row 2, col 3 reads character 2 + 18 + 81 = 101. xn
+                    ' 81. For example, face 1, row 2, col 3 reads character 2 + 18 + 81 = 101. SaveGameToDatabase
                     ' writes in exactly this order, so both methods must change together.
-                    uk(face, row, col, CInt(Mid(gameValues, row + (col - 1) * 9 + face * 81, 1)))
+                    SetCell(face, row, col, CInt(Mid(gameValues, row + (col - 1) * 9 + face * 81, 1)))
                     nb(face, row, col) = CByte(CInt(Mid(opt9Values, row + (col - 1) * 9 + face * 81, 1)))
                     mz(face, row, col) = CByte(CInt(Mid(opt13Values, row + (col - 1) * 9 + face * 81, 1)))
-                    uj(face, row, col, CByte(CInt(Mid(opt5Values, row + (col - 1) * 9 + face * 81, 1))))
+                    SetColor(face, row, col, CByte(CInt(Mid(opt5Values, row + (col - 1) * 9 + face * 81, 1))))
                     For i = 1 To 9
-                        uj(face, row, col, i, CByte(CInt(Mid(pencilValues(i), row + (col - 1) * 9 + face * 81, 1))))
+                        SetCandidateColor(face, row, col, i, CByte(CInt(Mid(pencilValues(i), row + (col - 1) * 9 + face * 81, 1))))
                     Next i
                 Next col
             Next row
         Next face
     End Sub
 
-    Private Sub xn()
+    Private Sub SaveGameToDatabase()
         Dim i As Integer
         Dim SQLstring, opt5Values, opt9Values, gameValues, opt13Values As String
         Dim pencilValues(9) As String
         Dim row, col As Integer
 
-        ' Face is the outer loop, then col, then row, which gives the same character order that xm
+        ' Face is the outer loop, then col, then row, which gives the same character order that LoadGameFromDatabase
         ' reads. Each cell value must be a single digit from 0 to 9. A two-digit value would
         ' lengthen the string and shift every later cell out of place.
         For face As Integer = 0 To 2
@@ -459,58 +457,58 @@ Partial Public Class SuDokuC
         Next face
 
         SQLstring = "UPDATE options SET opt9 = '" & opt9Values & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
         SQLstring = "UPDATE options SET opt10 = '" & gameValues & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
         SQLstring = "UPDATE options SET opt13 = '" & opt13Values & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
         SQLstring = "UPDATE options SET opt40 = '" & pencilValues(1) & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
         SQLstring = "UPDATE options SET opt41 = '" & pencilValues(2) & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
         SQLstring = "UPDATE options SET opt42 = '" & pencilValues(3) & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
         SQLstring = "UPDATE options SET opt43 = '" & pencilValues(4) & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
         SQLstring = "UPDATE options SET opt44 = '" & pencilValues(5) & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
         SQLstring = "UPDATE options SET opt45 = '" & pencilValues(6) & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
         SQLstring = "UPDATE options SET opt46 = '" & pencilValues(7) & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
         SQLstring = "UPDATE options SET opt47 = '" & pencilValues(8) & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
         SQLstring = "UPDATE options SET opt48 = '" & pencilValues(9) & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
         SQLstring = "UPDATE options SET opt5 = '" & opt5Values & "'"
-        agm(SQLstring)
-        ' The level is stored as text, as are all option columns. xm reads it back through CInt.
+        ExecuteSQLCommand(SQLstring)
+        ' The level is stored as text, as are all option columns. LoadGameFromDatabase reads it back through CInt.
         SQLstring = "UPDATE OPTIONS SET opt12 = '" & CStr(ug.LevelSelected) & "'"
-        agm(SQLstring)
+        ExecuteSQLCommand(SQLstring)
 
-        ' Opt14, opt15 and opt26 store flags as '1' or '0'. xm treats only 1 as True.
+        ' Opt14, opt15 and opt26 store flags as '1' or '0'. LoadGameFromDatabase treats only 1 as True.
         If ns Then
             SQLstring = "UPDATE options SET opt14 = '1'"
-            agm(SQLstring)
+            ExecuteSQLCommand(SQLstring)
         Else
             SQLstring = "UPDATE options SET opt14 = '0'"
-            agm(SQLstring)
+            ExecuteSQLCommand(SQLstring)
         End If
 
         If ug.GameFinishedSuDokuComplete Then
             SQLstring = "UPDATE options SET opt15 = '1'"
-            agm(SQLstring)
+            ExecuteSQLCommand(SQLstring)
         Else
             SQLstring = "UPDATE options SET opt15 = '0'"
-            agm(SQLstring)
+            ExecuteSQLCommand(SQLstring)
         End If
 
         If ug.UsedAHintInThisGame Then
             SQLstring = "UPDATE options SET opt26 = '1'"
-            agm(SQLstring)
+            ExecuteSQLCommand(SQLstring)
         Else
             SQLstring = "UPDATE options SET opt26 = '0'"
-            agm(SQLstring)
+            ExecuteSQLCommand(SQLstring)
         End If
     End Sub
 
@@ -519,7 +517,7 @@ Partial Public Class SuDokuC
     ''' <summary>
     ''' Forces a garbage collection on every tenth call.
     ''' </summary>
-    Private Sub xo()
+    Private Sub CollectGarbage()
         pp += 1
         If pp Mod 10 = 0 Then System.GC.Collect()
     End Sub
@@ -530,21 +528,21 @@ Partial Public Class SuDokuC
     ''' orientation 1 the cell at row 1, col 1 sits at (oo - 9*ok, XuGridStartY - 9*om), and each later row
     ''' moves by (+ok, +om). Any other orientation returns the default point (0, 0).
     ''' </summary>
-    Private Function ahk(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer) As Point
+    Private Function CubeCellOrigin(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer) As Point
 
         Select Case (boxOrientation)
             ' BoxOrientation 1
             Case 1
-                ahk = New Point(oo - (ok * 9) + (row - 1) * ok, XuGridStartY - (om * 9) + (col - 1) * ol + (row - 1) * om)
-                Return ahk
+                CubeCellOrigin = New Point(oo - (ok * 9) + (row - 1) * ok, XuGridStartY - (om * 9) + (col - 1) * ol + (row - 1) * om)
+                Return CubeCellOrigin
                 ' BoxOrientation 2
             Case 2
-                ahk = New Point(oo + ((row - 1) * ok), XuGridStartY - om + (col - 1) * ol - (row - 1) * om)
-                Return ahk
+                CubeCellOrigin = New Point(oo + ((row - 1) * ok), XuGridStartY - om + (col - 1) * ol - (row - 1) * om)
+                Return CubeCellOrigin
                 ' BoxOrientation 3
             Case 0
-                ahk = New Point(oo - (ok * 9) + (row - 1) * ok + (col - 1) * ok, XuGridStartY - (om * 2) - (9 - col) * om - (row - 1) * om)
-                Return ahk
+                CubeCellOrigin = New Point(oo - (ok * 9) + (row - 1) * ok + (col - 1) * ok, XuGridStartY - (om * 2) - (9 - col) * om - (row - 1) * om)
+                Return CubeCellOrigin
         End Select
 
     End Function
@@ -554,8 +552,8 @@ Partial Public Class SuDokuC
     ''' four elements. Faces 1 and 2 are parallelograms with a vertical side of ol, and face 0 is a
     ''' diamond 2*ok wide and 2*om tall. Any other orientation leaves vect unchanged.
     ''' </summary>
-    Private Sub uj(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer, ByVal vect() As Point)
-        Dim origin As Point = ahk(boxOrientation, row, col)
+    Private Sub CubeCellOutline(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer, ByVal vect() As Point)
+        Dim origin As Point = CubeCellOrigin(boxOrientation, row, col)
 
         Select Case boxOrientation
             Case 1
@@ -582,8 +580,8 @@ Partial Public Class SuDokuC
     ''' (1, 1) are opposite corners. For example, on face 1, (1, 0) gives origin + (ok, om), which
     ''' is vect(1). (0.5, 0.5) is the cell centre. Any other orientation returns the default point.
     ''' </summary>
-    Private Function uj(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer, ByVal xs As Double, ByVal ys As Double) As Point
-        Dim origin As Point = ahk(boxOrientation, row, col)
+    Private Function GetCubePoint(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer, ByVal xs As Double, ByVal ys As Double) As Point
+        Dim origin As Point = CubeCellOrigin(boxOrientation, row, col)
 
         Select Case boxOrientation
             Case 1
@@ -600,7 +598,7 @@ Partial Public Class SuDokuC
     ''' offsets are fixed pixels that follow each face's slant, and they do not scale with ok, ol
     ''' and om. A candidate outside 1 to 9 leaves both offsets at 0.
     ''' </summary>
-    Private Sub uj(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer, ByVal rownumber As Integer, ByVal Change As Boolean)
+    Private Sub DrawCandidateOnCube(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer, ByVal rownumber As Integer, ByVal Change As Boolean)
         rownumber -= 1
 
         Dim origin1 As Point
@@ -612,7 +610,7 @@ Partial Public Class SuDokuC
         Dim destRect As Rectangle
 
         If boxOrientation = 1 Then
-            origin1 = ahk(boxOrientation, row, col)
+            origin1 = CubeCellOrigin(boxOrientation, row, col)
             Select Case rownumber
                 Case 0
                     xOffset1 = 1
@@ -653,7 +651,7 @@ Partial Public Class SuDokuC
         End If
 
         If boxOrientation = 2 Then
-            origin2 = ahk(boxOrientation, row, col)
+            origin2 = CubeCellOrigin(boxOrientation, row, col)
             Select Case rownumber
                 Case 0
                     xOffset2 = 2
@@ -693,7 +691,7 @@ Partial Public Class SuDokuC
         End If
 
         If boxOrientation = 0 Then
-            origin0 = ahk(boxOrientation, row, col)
+            origin0 = CubeCellOrigin(boxOrientation, row, col)
             Select Case rownumber
                 Case 0
                     xOffset0 = 0

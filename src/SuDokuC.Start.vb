@@ -158,26 +158,18 @@ Partial Public Class SuDokuC
     End Function
 
     Private Function RelativeGridLocation(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal xs As Double, ByVal ys As Double) As Point
-        Return uj(face, row, col, xs, ys)
-    End Function
-
-    Private Function GetCubePoint(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal xs As Double, ByVal ys As Double) As Point
-        Return uj(face, row, col, xs, ys)
+        Return GetCubePoint(face, row, col, xs, ys)
     End Function
 
     Private Function RowColToPoint(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal xs As Double, ByVal ys As Double) As Point
-        Return uj(face, row, col, xs, ys)
+        Return GetCubePoint(face, row, col, xs, ys)
     End Function
-
-    Private Sub DrawCandidateOnCube(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal candidate As Integer, ByVal Change As Boolean)
-        uj(face, row, col, candidate, Change)
-    End Sub
 
     ''' <summary>Outlines the cells x1..x2, y1..y2 of a face, flat or on the cube.</summary>
     Private Sub DrawCubeCellOutline(ByVal plane As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, ByVal pen As Pen, ByVal fill As Boolean)
         Dim fillBrush As New SolidBrush(pen.Color)
         If bSameGridOrDifferent Then
-            Dim corners() As Point = {uj(plane, x1, y1, 0.0, 0.0), uj(plane, x2, y1, 1.0, 0.0), uj(plane, x2, y2, 1.0, 1.0), uj(plane, x1, y2, 0.0, 1.0)}
+            Dim corners() As Point = {GetCubePoint(plane, x1, y1, 0.0, 0.0), GetCubePoint(plane, x2, y1, 1.0, 0.0), GetCubePoint(plane, x2, y2, 1.0, 1.0), GetCubePoint(plane, x1, y2, 0.0, 1.0)}
             If fill Then g.FillPolygon(fillBrush, corners)
             g.DrawPolygon(pen, corners)
         Else
@@ -189,10 +181,6 @@ Partial Public Class SuDokuC
             g.DrawRectangle(pen, left, top, width, height)
         End If
         fillBrush.Dispose()
-    End Sub
-
-    Private Sub agm(ByVal SQL As String)
-        ExecuteSQLCommand(SQL)
     End Sub
 
     Private Sub exesql(ByVal SQL As String)
@@ -207,13 +195,8 @@ Partial Public Class SuDokuC
         ExecuteSQLCommand(SQL)
     End Sub
 
-    ''' <summary>Housekeeping after each SQL command (it must run no SQL itself).</summary>
-    Private Sub SaveTheGame()
-        xo()
-    End Sub
-
     Private Sub PlaceUserEnteredDataIntoSqlDataBase()
-        xn()
+        SaveGameToDatabase()
     End Sub
 
     Private Sub RefreshGrid()
@@ -226,7 +209,7 @@ Partial Public Class SuDokuC
 
     ''' <summary>Reloads the grid from the database.</summary>
     Private Sub ForceSQLGridRefresh()
-        xm()
+        LoadGameFromDatabase()
         RedrawGrid()
     End Sub
 
@@ -242,37 +225,25 @@ Partial Public Class SuDokuC
         gbCandidateColor(plane, x, y, digit) = value
     End Sub
 
-    Private Sub uk(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal value As Integer)
-        SetCell(face, row, col, value)
-    End Sub
-
-    Private Sub uj(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal value As Byte)
-        SetColor(face, row, col, value)
-    End Sub
-
-    Private Sub uj(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal digit As Integer, ByVal value As Byte)
-        SetCandidateColor(face, row, col, digit, value)
-    End Sub
-
     ''' <summary>
-    ''' Sets jb(1..9) for one cell: True where the digit stands elsewhere in its row, column or box.
+    ''' Sets Deadnumber(1..9) for one cell: True where the digit stands elsewhere in its row, column or box.
     ''' </summary>
-    Private Sub ur(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer)
-        jb = New Boolean(9) {}
+    Private Sub UpdateCandidates(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer)
+        Deadnumber = New Boolean(9) {}
         Dim boxX As Integer = ((x - 1) \ 3) * 3 + 1
         Dim boxY As Integer = ((y - 1) \ 3) * 3 + 1
         For i As Integer = 1 To 9
-            If i <> y Then jb(na(face, x, i)) = True
-            If i <> x Then jb(na(face, i, y)) = True
+            If i <> y Then Deadnumber(na(face, x, i)) = True
+            If i <> x Then Deadnumber(na(face, i, y)) = True
             Dim bx As Integer = boxX + (i - 1) Mod 3
             Dim by As Integer = boxY + (i - 1) \ 3
-            If bx <> x Or by <> y Then jb(na(face, bx, by)) = True
+            If bx <> x Or by <> y Then Deadnumber(na(face, bx, by)) = True
         Next
     End Sub
 
     Private Sub GetCandidatesPresent(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer, ByVal candidates() As Boolean)
-        ur(face, x, y)
-        Array.Copy(jb, candidates, 10)
+        UpdateCandidates(face, x, y)
+        Array.Copy(Deadnumber, candidates, 10)
     End Sub
 
     ''' <summary>Stacks an undo record of this type for the current grid, above the undo cursor.</summary>
@@ -417,32 +388,22 @@ Partial Public Class SuDokuC
 
     Private ReadOnly Property Candidates_Tried As Boolean()
         Get
-            Return jb
+            Return Deadnumber
         End Get
     End Property
-
-    Private ReadOnly Property Deadnumber As Boolean()
-        Get
-            Return jb
-        End Get
-    End Property
-
-    Private Sub UpdateCandidates(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer)
-        ur(face, x, y)
-    End Sub
 
     Private Sub GetCandidates(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer)
-        ur(face, x, y)
+        UpdateCandidates(face, x, y)
     End Sub
 
-    ''' <summary>How many digits the cell can still hold, leaving jb as it was.</summary>
+    ''' <summary>How many digits the cell can still hold, leaving Deadnumber as it was.</summary>
     Private Function CountCandidates(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer) As Integer
-        Dim saved() As Boolean = jb
-        ur(face, x, y)
+        Dim saved() As Boolean = Deadnumber
+        UpdateCandidates(face, x, y)
         For digit As Integer = 1 To 9
-            If Not jb(digit) Then CountCandidates += 1
+            If Not Deadnumber(digit) Then CountCandidates += 1
         Next
-        jb = saved
+        Deadnumber = saved
     End Function
 
     Private Function Nbr_Solns(ByVal face As Integer, ByVal x As Integer, ByVal y As Integer) As Integer
@@ -616,7 +577,7 @@ Partial Public Class SuDokuC
                 For x As Integer = 1 To 9
                     For y As Integer = 1 To 9
                         If gnCell(face, x, y) > 0 Then
-                            Dim centre As Point = uj(face, x, y, 0.5, 0.5)
+                            Dim centre As Point = GetCubePoint(face, x, y, 0.5, 0.5)
                             g.DrawString(CStr(gnCell(face, x, y)), CubeFont, CellBrush(face, x, y), centre.X - 4, centre.Y - 5)
                         Else
                             For digit As Integer = 1 To 9
@@ -742,11 +703,11 @@ Partial Public Class SuDokuC
 
         OpenDatabase()
         ReadOptions()
-        xm()
+        LoadGameFromDatabase()
         RestartUndoHistory()
         createABrush()
 
-        xl()
+        LoadHintMenu()
         For Each index As Integer In New Integer() {2, 3, 4, 5, 6, 7, 8, 9, 36, 37, 38, 39, 40, 41, 42, 43, 44}
             cmContextMenu.MenuItems.Add(jc(index))
         Next

@@ -389,10 +389,10 @@ Partial Public Class SuDokuC
             MsgBox("ExecuteSQLCommand:The following Error occured: " & exp.Message)
             MsgBox("ExecuteSQLCommand:SQL: " & SQL)
         End Try
-        ' SaveTheGame runs after every command, including one that failed and was reported.
+        ' CollectGarbage runs after every command, including one that failed and was reported.
         Insertsqlce.Dispose()
         Insertsqlce = Nothing
-        SaveTheGame()
+        CollectGarbage()
 
     End Sub
 

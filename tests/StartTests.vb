@@ -47,7 +47,7 @@ Public Class StartTests
         Run(form, "SetCell", 1, 2, 3, 7)
         Run(form, "SetColor", 1, 2, 3, CByte(2))
         Run(form, "SetCandidateColor", 2, 4, 5, 6, CByte(1))
-        Run(form, "xn")
+        Run(form, "SaveGameToDatabase")
         form = Start(fresh:=False)
         Assert.Equal(7, GetValue(form, "gnCell")(1, 2, 3))
         Assert.Equal(CByte(2), GetValue(form, "gbCellColor")(1, 2, 3))
