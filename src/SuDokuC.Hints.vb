@@ -373,9 +373,9 @@ Partial Public Class SuDokuC
 
     ''' <summary>Auto Candidates: while checked, the marks are kept current.</summary>
     Private Sub agd(ByVal sender As Object, ByVal e As EventArgs)
-        jc(44).Checked = Not jc(44).Checked
-        ProgramSettings.AutocompleteCandidates = jc(44).Checked
-        If jc(44).Checked Then
+        MenuSetMain(44).Checked = Not MenuSetMain(44).Checked
+        ProgramSettings.AutocompleteCandidates = MenuSetMain(44).Checked
+        If MenuSetMain(44).Checked Then
             CheckAutocompleteCandidates()
             FlagMake()
             RedrawGrid()

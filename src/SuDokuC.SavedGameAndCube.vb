@@ -19,33 +19,14 @@ Partial Public Class SuDokuC
     ''' Deadnumber is indexed by value and is read after UpdateCandidates runs for a cell.
     ''' </summary>
     Private Deadnumber() As Boolean
-    ''' <summary>
-    ''' Menu items are kept at fixed indices 1 to 60, so the array needs at least 61 slots.
-    ''' </summary>
-    Private jc() As MenuItem
-    Private ka As SqlCeConnection
-
-    Private mw(,,) As Byte
-    Private mx(,,,) As Byte
-    Private mz(,,) As Byte
-    Private na(,,) As Integer
-    Private nb(,,) As Byte
     Private ns As Boolean
 
-    Private ok As Integer
-    Private ol As Integer
-    Private om As Integer
-    Private oo As Integer
-
-    Private pc As ImageAttributes
-    Private pd As Bitmap
-    Private pp As Double
-    Private rj As Graphics
-    Private [to] As String
-    Private ug As ProgramFlags
+    Private MarkerAttributes As ImageAttributes
+    Private MarkerStrip As Bitmap
+    Private CollectGarbageCalls As Double
 
     ''' <summary>
-    ''' Counts the empty cells (na = 0) in a 3x3 box of one face for which Deadnumber(value) is False after
+    ''' Counts the empty cells (gnCell = 0) in a 3x3 box of one face for which Deadnumber(value) is False after
     ''' UpdateCandidates has run for that cell. Filled cells are skipped without calling UpdateCandidates.
     ''' </summary>
     Private Function CountPossibleCellsInBox(ByVal face As Integer, ByVal value As Integer, ByVal box As Integer) As Integer
@@ -90,7 +71,7 @@ Partial Public Class SuDokuC
             For col = startCol To startCol + 2
                 ' UpdateCandidates is called before Deadnumber is tested, so Deadnumber(value) reflects this cell and not the
                 ' previous one.
-                If na(face, row, col) = 0 Then
+                If gnCell(face, row, col) = 0 Then
                     UpdateCandidates(face, row, col)
                     If Not Deadnumber(value) Then
                         count += 1
@@ -107,131 +88,131 @@ Partial Public Class SuDokuC
         Dim i As Integer
 
         For i = 1 To 60
-            jc(i) = New MenuItem
+            MenuSetMain(i) = New MenuItem
         Next i
-        jc(2).Text = "Possible Values (10%)"
-        jc(3).Text = "Possible Cells (10%)"
-        jc(4).Text = "Impossible Cells (10%)"
-        jc(5).Text = "Duplicate Box/Row/Col (10%)"
-        jc(6).Text = "Duplicate Values (10%)"
-        jc(36).Text = "Show Candidates (10%)"
-        jc(37).Text = "Calculate Candidates (25%)"
-        jc(43).Text = "Suggest a Technique (35%)"
-        jc(44).Text = "Auto Candidates (75%)"
-        jc(7).Text = "Wrong Values"
-        jc(8).Text = "Suggest a Cell"
-        jc(9).Text = "Suggest a Value"
-        jc(38).Text = "Naked Subset"
-        jc(39).Text = "Hidden Subset"
-        jc(40).Text = "Highlight X-Wings"
-        jc(41).Text = "Highlight Swordfish"
-        jc(42).Text = "Highlight Jellyfish"
-        jc(30).Text = "Highlight Singles"
-        jc(31).Text = "Highlight Hidden Singles"
-        jc(32).Text = "Highlight Twins"
-        jc(33).Text = "Highlight Hidden Twins"
-        jc(34).Text = "Highlight Triplets"
-        jc(35).Text = "Highlight Hidden Triplets"
-        jc(45).Text = "Highlight Quadruplets"
-        jc(46).Text = "Highlight Hidden Quadruplets"
+        MenuSetMain(2).Text = "Possible Values (10%)"
+        MenuSetMain(3).Text = "Possible Cells (10%)"
+        MenuSetMain(4).Text = "Impossible Cells (10%)"
+        MenuSetMain(5).Text = "Duplicate Box/Row/Col (10%)"
+        MenuSetMain(6).Text = "Duplicate Values (10%)"
+        MenuSetMain(36).Text = "Show Candidates (10%)"
+        MenuSetMain(37).Text = "Calculate Candidates (25%)"
+        MenuSetMain(43).Text = "Suggest a Technique (35%)"
+        MenuSetMain(44).Text = "Auto Candidates (75%)"
+        MenuSetMain(7).Text = "Wrong Values"
+        MenuSetMain(8).Text = "Suggest a Cell"
+        MenuSetMain(9).Text = "Suggest a Value"
+        MenuSetMain(38).Text = "Naked Subset"
+        MenuSetMain(39).Text = "Hidden Subset"
+        MenuSetMain(40).Text = "Highlight X-Wings"
+        MenuSetMain(41).Text = "Highlight Swordfish"
+        MenuSetMain(42).Text = "Highlight Jellyfish"
+        MenuSetMain(30).Text = "Highlight Singles"
+        MenuSetMain(31).Text = "Highlight Hidden Singles"
+        MenuSetMain(32).Text = "Highlight Twins"
+        MenuSetMain(33).Text = "Highlight Hidden Twins"
+        MenuSetMain(34).Text = "Highlight Triplets"
+        MenuSetMain(35).Text = "Highlight Hidden Triplets"
+        MenuSetMain(45).Text = "Highlight Quadruplets"
+        MenuSetMain(46).Text = "Highlight Hidden Quadruplets"
 
-        jc(10).Text = "1 / Red"
-        jc(11).Text = "2 / Orange"
-        jc(12).Text = "3 / Yellow"
-        jc(13).Text = "4 / Green"
-        jc(14).Text = "5 / Blue"
-        jc(15).Text = "6 / Indigo"
-        jc(16).Text = "7 / Violet"
-        jc(17).Text = "8 / Black"
-        jc(18).Text = "9 / White"
+        MenuSetMain(10).Text = "1 / Red"
+        MenuSetMain(11).Text = "2 / Orange"
+        MenuSetMain(12).Text = "3 / Yellow"
+        MenuSetMain(13).Text = "4 / Green"
+        MenuSetMain(14).Text = "5 / Blue"
+        MenuSetMain(15).Text = "6 / Indigo"
+        MenuSetMain(16).Text = "7 / Violet"
+        MenuSetMain(17).Text = "8 / Black"
+        MenuSetMain(18).Text = "9 / White"
 
-        jc(20).Text = "1 / Red"
-        jc(21).Text = "2 / Orange"
-        jc(22).Text = "3 / Yellow"
-        jc(23).Text = "4 / Green"
-        jc(24).Text = "5 / Blue"
-        jc(25).Text = "6 / Indigo"
-        jc(26).Text = "7 / Violet"
-        jc(27).Text = "8 / Black"
-        jc(28).Text = "9 / White"
+        MenuSetMain(20).Text = "1 / Red"
+        MenuSetMain(21).Text = "2 / Orange"
+        MenuSetMain(22).Text = "3 / Yellow"
+        MenuSetMain(23).Text = "4 / Green"
+        MenuSetMain(24).Text = "5 / Blue"
+        MenuSetMain(25).Text = "6 / Indigo"
+        MenuSetMain(26).Text = "7 / Violet"
+        MenuSetMain(27).Text = "8 / Black"
+        MenuSetMain(28).Text = "9 / White"
 
         ' Items 10 to 18 go under Possible Cells and items 20 to 28 go under Impossible Cells. The
         ' two sets share labels but have separate handlers.
-        jc(3).MenuItems.Add(jc(10))
-        jc(3).MenuItems.Add(jc(11))
-        jc(3).MenuItems.Add(jc(12))
-        jc(3).MenuItems.Add(jc(13))
-        jc(3).MenuItems.Add(jc(14))
-        jc(3).MenuItems.Add(jc(15))
-        jc(3).MenuItems.Add(jc(16))
-        jc(3).MenuItems.Add(jc(17))
-        jc(3).MenuItems.Add(jc(18))
+        MenuSetMain(3).MenuItems.Add(MenuSetMain(10))
+        MenuSetMain(3).MenuItems.Add(MenuSetMain(11))
+        MenuSetMain(3).MenuItems.Add(MenuSetMain(12))
+        MenuSetMain(3).MenuItems.Add(MenuSetMain(13))
+        MenuSetMain(3).MenuItems.Add(MenuSetMain(14))
+        MenuSetMain(3).MenuItems.Add(MenuSetMain(15))
+        MenuSetMain(3).MenuItems.Add(MenuSetMain(16))
+        MenuSetMain(3).MenuItems.Add(MenuSetMain(17))
+        MenuSetMain(3).MenuItems.Add(MenuSetMain(18))
 
-        jc(4).MenuItems.Add(jc(20))
-        jc(4).MenuItems.Add(jc(21))
-        jc(4).MenuItems.Add(jc(22))
-        jc(4).MenuItems.Add(jc(23))
-        jc(4).MenuItems.Add(jc(24))
-        jc(4).MenuItems.Add(jc(25))
-        jc(4).MenuItems.Add(jc(26))
-        jc(4).MenuItems.Add(jc(27))
-        jc(4).MenuItems.Add(jc(28))
+        MenuSetMain(4).MenuItems.Add(MenuSetMain(20))
+        MenuSetMain(4).MenuItems.Add(MenuSetMain(21))
+        MenuSetMain(4).MenuItems.Add(MenuSetMain(22))
+        MenuSetMain(4).MenuItems.Add(MenuSetMain(23))
+        MenuSetMain(4).MenuItems.Add(MenuSetMain(24))
+        MenuSetMain(4).MenuItems.Add(MenuSetMain(25))
+        MenuSetMain(4).MenuItems.Add(MenuSetMain(26))
+        MenuSetMain(4).MenuItems.Add(MenuSetMain(27))
+        MenuSetMain(4).MenuItems.Add(MenuSetMain(28))
 
         ' Naked Subset holds the singles, twins, triplets and quadruplets items (30, 32, 34, 45).
         ' Hidden Subset holds the matching hidden items (31, 33, 35, 46).
-        jc(38).MenuItems.Add(jc(30))
-        jc(38).MenuItems.Add(jc(32))
-        jc(38).MenuItems.Add(jc(34))
-        jc(38).MenuItems.Add(jc(45))
+        MenuSetMain(38).MenuItems.Add(MenuSetMain(30))
+        MenuSetMain(38).MenuItems.Add(MenuSetMain(32))
+        MenuSetMain(38).MenuItems.Add(MenuSetMain(34))
+        MenuSetMain(38).MenuItems.Add(MenuSetMain(45))
 
-        jc(39).MenuItems.Add(jc(31))
-        jc(39).MenuItems.Add(jc(33))
-        jc(39).MenuItems.Add(jc(35))
-        jc(39).MenuItems.Add(jc(46))
+        MenuSetMain(39).MenuItems.Add(MenuSetMain(31))
+        MenuSetMain(39).MenuItems.Add(MenuSetMain(33))
+        MenuSetMain(39).MenuItems.Add(MenuSetMain(35))
+        MenuSetMain(39).MenuItems.Add(MenuSetMain(46))
 
         ' Define Menu item events and associated functions
-        AddHandler jc(2).Click, AddressOf wh
-        AddHandler jc(5).Click, AddressOf xa
-        AddHandler jc(6).Click, AddressOf xr
-        AddHandler jc(7).Click, AddressOf xd
-        AddHandler jc(8).Click, AddressOf xb
-        AddHandler jc(9).Click, AddressOf xc
-        AddHandler jc(36).Click, AddressOf xe
-        AddHandler jc(37).Click, AddressOf aci
+        AddHandler MenuSetMain(2).Click, AddressOf wh
+        AddHandler MenuSetMain(5).Click, AddressOf xa
+        AddHandler MenuSetMain(6).Click, AddressOf xr
+        AddHandler MenuSetMain(7).Click, AddressOf xd
+        AddHandler MenuSetMain(8).Click, AddressOf xb
+        AddHandler MenuSetMain(9).Click, AddressOf xc
+        AddHandler MenuSetMain(36).Click, AddressOf xe
+        AddHandler MenuSetMain(37).Click, AddressOf aci
 
-        AddHandler jc(30).Click, AddressOf acr
-        AddHandler jc(31).Click, AddressOf xf
-        AddHandler jc(32).Click, AddressOf acp
-        AddHandler jc(33).Click, AddressOf xg
-        AddHandler jc(34).Click, AddressOf acj
-        AddHandler jc(35).Click, AddressOf acl
-        AddHandler jc(45).Click, AddressOf ack
-        AddHandler jc(46).Click, AddressOf acm
+        AddHandler MenuSetMain(30).Click, AddressOf acr
+        AddHandler MenuSetMain(31).Click, AddressOf xf
+        AddHandler MenuSetMain(32).Click, AddressOf acp
+        AddHandler MenuSetMain(33).Click, AddressOf xg
+        AddHandler MenuSetMain(34).Click, AddressOf acj
+        AddHandler MenuSetMain(35).Click, AddressOf acl
+        AddHandler MenuSetMain(45).Click, AddressOf ack
+        AddHandler MenuSetMain(46).Click, AddressOf acm
 
-        AddHandler jc(40).Click, AddressOf acn
-        AddHandler jc(41).Click, AddressOf aco
-        AddHandler jc(42).Click, AddressOf acq
-        AddHandler jc(43).Click, AddressOf acs
-        AddHandler jc(44).Click, AddressOf agd
+        AddHandler MenuSetMain(40).Click, AddressOf acn
+        AddHandler MenuSetMain(41).Click, AddressOf aco
+        AddHandler MenuSetMain(42).Click, AddressOf acq
+        AddHandler MenuSetMain(43).Click, AddressOf acs
+        AddHandler MenuSetMain(44).Click, AddressOf agd
 
-        AddHandler jc(10).Click, AddressOf wi
-        AddHandler jc(20).Click, AddressOf wj
-        AddHandler jc(11).Click, AddressOf wk
-        AddHandler jc(21).Click, AddressOf wl
-        AddHandler jc(12).Click, AddressOf wm
-        AddHandler jc(22).Click, AddressOf wn
-        AddHandler jc(13).Click, AddressOf wo
-        AddHandler jc(23).Click, AddressOf wp
-        AddHandler jc(14).Click, AddressOf wq
-        AddHandler jc(24).Click, AddressOf wr
-        AddHandler jc(15).Click, AddressOf ws
-        AddHandler jc(25).Click, AddressOf wt
-        AddHandler jc(16).Click, AddressOf wu
-        AddHandler jc(26).Click, AddressOf wv
-        AddHandler jc(17).Click, AddressOf ww
-        AddHandler jc(27).Click, AddressOf wx
-        AddHandler jc(18).Click, AddressOf wy
-        AddHandler jc(28).Click, AddressOf wz
+        AddHandler MenuSetMain(10).Click, AddressOf wi
+        AddHandler MenuSetMain(20).Click, AddressOf wj
+        AddHandler MenuSetMain(11).Click, AddressOf wk
+        AddHandler MenuSetMain(21).Click, AddressOf wl
+        AddHandler MenuSetMain(12).Click, AddressOf wm
+        AddHandler MenuSetMain(22).Click, AddressOf wn
+        AddHandler MenuSetMain(13).Click, AddressOf wo
+        AddHandler MenuSetMain(23).Click, AddressOf wp
+        AddHandler MenuSetMain(14).Click, AddressOf wq
+        AddHandler MenuSetMain(24).Click, AddressOf wr
+        AddHandler MenuSetMain(15).Click, AddressOf ws
+        AddHandler MenuSetMain(25).Click, AddressOf wt
+        AddHandler MenuSetMain(16).Click, AddressOf wu
+        AddHandler MenuSetMain(26).Click, AddressOf wv
+        AddHandler MenuSetMain(17).Click, AddressOf ww
+        AddHandler MenuSetMain(27).Click, AddressOf wx
+        AddHandler MenuSetMain(18).Click, AddressOf wy
+        AddHandler MenuSetMain(28).Click, AddressOf wz
     End Sub
 
 #Region "Database Processes"
@@ -239,9 +220,9 @@ Partial Public Class SuDokuC
     Private Sub mnuResetStatistics_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuResetStatistics.Click
         ' The flag is raised only while the message box is open. This lets the form tell that it
         ' lost focus to the box.
-        ug.DeactivateCausedByMessageBox = True
+        ProgramSettings.DeactivateCausedByMessageBox = True
         Dim response As MsgBoxResult = MsgBox("Are you sure you want to reset all the gameplay statistics ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Reset Stats")
-        ug.DeactivateCausedByMessageBox = False
+        ProgramSettings.DeactivateCausedByMessageBox = False
         ' Only No returns. Yes goes on to clear every statistic.
         If response = MsgBoxResult.No Then
             Return
@@ -327,22 +308,22 @@ Partial Public Class SuDokuC
         sql = "UPDATE options SET opt60 = '0'"
         ' The in-memory completed-game counts are cleared next to their columns opt60 to opt65, so
         ' memory and the database agree.
-        ug.GamesCompleted0 = 0
+        ProgramSettings.GamesCompleted0 = 0
         ExecuteSQLCommand(sql)
         sql = "UPDATE options SET opt61 = '0'"
-        ug.GamesCompleted1 = 0
+        ProgramSettings.GamesCompleted1 = 0
         ExecuteSQLCommand(sql)
         sql = "UPDATE options SET opt62 = '0'"
-        ug.GamesCompleted2 = 0
+        ProgramSettings.GamesCompleted2 = 0
         ExecuteSQLCommand(sql)
         sql = "UPDATE options SET opt63 = '0'"
-        ug.GamesCompleted3 = 0
+        ProgramSettings.GamesCompleted3 = 0
         ExecuteSQLCommand(sql)
         sql = "UPDATE options SET opt64 = '0'"
-        ug.GamesCompleted4 = 0
+        ProgramSettings.GamesCompleted4 = 0
         ExecuteSQLCommand(sql)
         sql = "UPDATE options SET opt65 = '0'"
-        ug.GamesCompleted5 = 0
+        ProgramSettings.GamesCompleted5 = 0
         ExecuteSQLCommand(sql)
         Cursor.Current = Cursors.Default
     End Sub
@@ -359,7 +340,7 @@ Partial Public Class SuDokuC
         Dim row, col As Integer
 
         Try
-            command = New SqlCeCommand(SQLstring, ka)
+            command = New SqlCeCommand(SQLstring, SuDokuConnection)
             reader = command.ExecuteReader()
         Catch ex11 As SqlCeException
             MsgBox("Database failure occured: " + ex11.Message + " is invalid." + SQLstring)
@@ -387,7 +368,7 @@ Partial Public Class SuDokuC
                 pencilValues(7) = CStr(reader("opt46"))
                 pencilValues(8) = CStr(reader("opt47"))
                 pencilValues(9) = CStr(reader("opt48"))
-                ug.LevelSelected = CInt(reader("opt12"))
+                ProgramSettings.LevelSelected = CInt(reader("opt12"))
                 opt5Values = CStr(reader("opt5"))
                 If CInt(reader("Opt14")) = 1 Then
                     ns = True
@@ -395,9 +376,9 @@ Partial Public Class SuDokuC
                     ns = False
                 End If
                 If CInt(reader("Opt26")) = 1 Then
-                    ug.UsedAHintInThisGame = True
+                    ProgramSettings.UsedAHintInThisGame = True
                 Else
-                    ug.UsedAHintInThisGame = False
+                    ProgramSettings.UsedAHintInThisGame = False
                 End If
                 ' Only the first row of options is read. Any later rows are ignored.
                 Exit While
@@ -422,8 +403,8 @@ Partial Public Class SuDokuC
                     ' 81. For example, face 1, row 2, col 3 reads character 2 + 18 + 81 = 101. SaveGameToDatabase
                     ' writes in exactly this order, so both methods must change together.
                     SetCell(face, row, col, CInt(Mid(gameValues, row + (col - 1) * 9 + face * 81, 1)))
-                    nb(face, row, col) = CByte(CInt(Mid(opt9Values, row + (col - 1) * 9 + face * 81, 1)))
-                    mz(face, row, col) = CByte(CInt(Mid(opt13Values, row + (col - 1) * 9 + face * 81, 1)))
+                    gbCaFixedNumber(face, row, col) = CByte(CInt(Mid(opt9Values, row + (col - 1) * 9 + face * 81, 1)))
+                    gbCaOriginalNumber(face, row, col) = CByte(CInt(Mid(opt13Values, row + (col - 1) * 9 + face * 81, 1)))
                     SetColor(face, row, col, CByte(CInt(Mid(opt5Values, row + (col - 1) * 9 + face * 81, 1))))
                     For i = 1 To 9
                         SetCandidateColor(face, row, col, i, CByte(CInt(Mid(pencilValues(i), row + (col - 1) * 9 + face * 81, 1))))
@@ -445,12 +426,12 @@ Partial Public Class SuDokuC
         For face As Integer = 0 To 2
             For col = 1 To 9
                 For row = 1 To 9
-                    gameValues &= CStr(na(face, row, col))
-                    opt13Values &= CStr(mz(face, row, col))
-                    opt5Values &= CStr(mw(face, row, col))
-                    opt9Values &= CStr(nb(face, row, col))
+                    gameValues &= CStr(gnCell(face, row, col))
+                    opt13Values &= CStr(gbCaOriginalNumber(face, row, col))
+                    opt5Values &= CStr(gbCellColor(face, row, col))
+                    opt9Values &= CStr(gbCaFixedNumber(face, row, col))
                     For i = 1 To 9
-                        pencilValues(i) = pencilValues(i) & CStr(mx(face, row, col, i))
+                        pencilValues(i) = pencilValues(i) & CStr(gbCandidateColor(face, row, col, i))
                     Next i
                 Next row
             Next col
@@ -483,7 +464,7 @@ Partial Public Class SuDokuC
         SQLstring = "UPDATE options SET opt5 = '" & opt5Values & "'"
         ExecuteSQLCommand(SQLstring)
         ' The level is stored as text, as are all option columns. LoadGameFromDatabase reads it back through CInt.
-        SQLstring = "UPDATE OPTIONS SET opt12 = '" & CStr(ug.LevelSelected) & "'"
+        SQLstring = "UPDATE OPTIONS SET opt12 = '" & CStr(ProgramSettings.LevelSelected) & "'"
         ExecuteSQLCommand(SQLstring)
 
         ' Opt14, opt15 and opt26 store flags as '1' or '0'. LoadGameFromDatabase treats only 1 as True.
@@ -495,7 +476,7 @@ Partial Public Class SuDokuC
             ExecuteSQLCommand(SQLstring)
         End If
 
-        If ug.GameFinishedSuDokuComplete Then
+        If ProgramSettings.GameFinishedSuDokuComplete Then
             SQLstring = "UPDATE options SET opt15 = '1'"
             ExecuteSQLCommand(SQLstring)
         Else
@@ -503,7 +484,7 @@ Partial Public Class SuDokuC
             ExecuteSQLCommand(SQLstring)
         End If
 
-        If ug.UsedAHintInThisGame Then
+        If ProgramSettings.UsedAHintInThisGame Then
             SQLstring = "UPDATE options SET opt26 = '1'"
             ExecuteSQLCommand(SQLstring)
         Else
@@ -518,30 +499,30 @@ Partial Public Class SuDokuC
     ''' Forces a garbage collection on every tenth call.
     ''' </summary>
     Private Sub CollectGarbage()
-        pp += 1
-        If pp Mod 10 = 0 Then System.GC.Collect()
+        CollectGarbageCalls += 1
+        If CollectGarbageCalls Mod 10 = 0 Then System.GC.Collect()
     End Sub
 
     ''' <summary>
-    ''' Returns the origin point of a cell on one of the three cube faces. oo and op are the base
-    ''' position, ok is the step across, ol is the step down, and om is the slant per step. For
-    ''' orientation 1 the cell at row 1, col 1 sits at (oo - 9*ok, XuGridStartY - 9*om), and each later row
-    ''' moves by (+ok, +om). Any other orientation returns the default point (0, 0).
+    ''' Returns the origin point of a cell on one of the three cube faces. XuGridStartX and XuGridStartY are the base
+    ''' position, GridSquareSize is the step across, GridSize is the step down, and GridSquareRise is the slant per step. For
+    ''' orientation 1 the cell at row 1, col 1 sits at (XuGridStartX - 9*GridSquareSize, XuGridStartY - 9*GridSquareRise), and each later row
+    ''' moves by (+GridSquareSize, +GridSquareRise). Any other orientation returns the default point (0, 0).
     ''' </summary>
     Private Function CubeCellOrigin(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer) As Point
 
         Select Case (boxOrientation)
             ' BoxOrientation 1
             Case 1
-                CubeCellOrigin = New Point(oo - (ok * 9) + (row - 1) * ok, XuGridStartY - (om * 9) + (col - 1) * ol + (row - 1) * om)
+                CubeCellOrigin = New Point(XuGridStartX - (GridSquareSize * 9) + (row - 1) * GridSquareSize, XuGridStartY - (GridSquareRise * 9) + (col - 1) * GridSize + (row - 1) * GridSquareRise)
                 Return CubeCellOrigin
                 ' BoxOrientation 2
             Case 2
-                CubeCellOrigin = New Point(oo + ((row - 1) * ok), XuGridStartY - om + (col - 1) * ol - (row - 1) * om)
+                CubeCellOrigin = New Point(XuGridStartX + ((row - 1) * GridSquareSize), XuGridStartY - GridSquareRise + (col - 1) * GridSize - (row - 1) * GridSquareRise)
                 Return CubeCellOrigin
                 ' BoxOrientation 3
             Case 0
-                CubeCellOrigin = New Point(oo - (ok * 9) + (row - 1) * ok + (col - 1) * ok, XuGridStartY - (om * 2) - (9 - col) * om - (row - 1) * om)
+                CubeCellOrigin = New Point(XuGridStartX - (GridSquareSize * 9) + (row - 1) * GridSquareSize + (col - 1) * GridSquareSize, XuGridStartY - (GridSquareRise * 2) - (9 - col) * GridSquareRise - (row - 1) * GridSquareRise)
                 Return CubeCellOrigin
         End Select
 
@@ -549,8 +530,8 @@ Partial Public Class SuDokuC
 
     ''' <summary>
     ''' Fills vect(0) to vect(3) with the four corners of a cell outline, so vect needs at least
-    ''' four elements. Faces 1 and 2 are parallelograms with a vertical side of ol, and face 0 is a
-    ''' diamond 2*ok wide and 2*om tall. Any other orientation leaves vect unchanged.
+    ''' four elements. Faces 1 and 2 are parallelograms with a vertical side of GridSize, and face 0 is a
+    ''' diamond 2*GridSquareSize wide and 2*GridSquareRise tall. Any other orientation leaves vect unchanged.
     ''' </summary>
     Private Sub CubeCellOutline(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer, ByVal vect() As Point)
         Dim origin As Point = CubeCellOrigin(boxOrientation, row, col)
@@ -558,26 +539,26 @@ Partial Public Class SuDokuC
         Select Case boxOrientation
             Case 1
                 vect(0) = origin
-                vect(1) = New Point(origin.X + ok, origin.Y + om)
-                vect(2) = New Point(origin.X + ok, origin.Y + om + ol)
-                vect(3) = New Point(origin.X, origin.Y + ol)
+                vect(1) = New Point(origin.X + GridSquareSize, origin.Y + GridSquareRise)
+                vect(2) = New Point(origin.X + GridSquareSize, origin.Y + GridSquareRise + GridSize)
+                vect(3) = New Point(origin.X, origin.Y + GridSize)
             Case 2
-                vect(0) = New Point(origin.X, origin.Y + om)
-                vect(1) = New Point(origin.X + ok, origin.Y)
-                vect(2) = New Point(origin.X + ok, origin.Y + ol)
-                vect(3) = New Point(origin.X, origin.Y + om + ol)
+                vect(0) = New Point(origin.X, origin.Y + GridSquareRise)
+                vect(1) = New Point(origin.X + GridSquareSize, origin.Y)
+                vect(2) = New Point(origin.X + GridSquareSize, origin.Y + GridSize)
+                vect(3) = New Point(origin.X, origin.Y + GridSquareRise + GridSize)
             Case 0
-                vect(0) = New Point(origin.X, origin.Y + om)
-                vect(1) = New Point(origin.X + ok, origin.Y)
-                vect(2) = New Point(origin.X + ok * 2, origin.Y + om)
-                vect(3) = New Point(origin.X + ok, origin.Y + om * 2)
+                vect(0) = New Point(origin.X, origin.Y + GridSquareRise)
+                vect(1) = New Point(origin.X + GridSquareSize, origin.Y)
+                vect(2) = New Point(origin.X + GridSquareSize * 2, origin.Y + GridSquareRise)
+                vect(3) = New Point(origin.X + GridSquareSize, origin.Y + GridSquareRise * 2)
         End Select
     End Sub
 
 
     ''' <summary>
     ''' Maps a position inside a cell to the screen using the same skew as the outline. (0, 0) and
-    ''' (1, 1) are opposite corners. For example, on face 1, (1, 0) gives origin + (ok, om), which
+    ''' (1, 1) are opposite corners. For example, on face 1, (1, 0) gives origin + (GridSquareSize, GridSquareRise), which
     ''' is vect(1). (0.5, 0.5) is the cell centre. Any other orientation returns the default point.
     ''' </summary>
     Private Function GetCubePoint(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer, ByVal xs As Double, ByVal ys As Double) As Point
@@ -585,18 +566,18 @@ Partial Public Class SuDokuC
 
         Select Case boxOrientation
             Case 1
-                Return New Point(CInt(origin.X + xs * ok), CInt(origin.Y + ys * ol + xs * om))
+                Return New Point(CInt(origin.X + xs * GridSquareSize), CInt(origin.Y + ys * GridSize + xs * GridSquareRise))
             Case 2
-                Return New Point(CInt(origin.X + xs * ok), CInt(origin.Y + ys * ol + om - xs * om))
+                Return New Point(CInt(origin.X + xs * GridSquareSize), CInt(origin.Y + ys * GridSize + GridSquareRise - xs * GridSquareRise))
             Case 0
-                Return New Point(CInt(origin.X + xs * ok + ys * ok), CInt(origin.Y + om - xs * om + ys * om))
+                Return New Point(CInt(origin.X + xs * GridSquareSize + ys * GridSquareSize), CInt(origin.Y + GridSquareRise - xs * GridSquareRise + ys * GridSquareRise))
         End Select
     End Function
 
     ''' <summary>
     ''' Draws one small candidate marker for candidate 1 to 9 in a 3x3 layout inside the cell. The
-    ''' offsets are fixed pixels that follow each face's slant, and they do not scale with ok, ol
-    ''' and om. A candidate outside 1 to 9 leaves both offsets at 0.
+    ''' offsets are fixed pixels that follow each face's slant, and they do not scale with GridSquareSize, GridSize
+    ''' and GridSquareRise. A candidate outside 1 to 9 leaves both offsets at 0.
     ''' </summary>
     Private Sub DrawCandidateOnCube(ByVal boxOrientation As Integer, ByVal row As Integer, ByVal col As Integer, ByVal rownumber As Integer, ByVal Change As Boolean)
         rownumber -= 1
@@ -645,8 +626,8 @@ Partial Public Class SuDokuC
                 yOffset1 += 4
             End If
             destRect = New Rectangle(origin1.X + xOffset1 + 1, origin1.Y + yOffset1 - 1, 2, 4)
-            ' Face 1 markers come from the 2x4 strip at x = 0 of pd.
-            rj.DrawImage(pd, destRect, 0, 0, 2, 4, GraphicsUnit.Pixel, pc)
+            ' Face 1 markers come from the 2x4 strip at x = 0 of MarkerStrip.
+            g.DrawImage(MarkerStrip, destRect, 0, 0, 2, 4, GraphicsUnit.Pixel, MarkerAttributes)
             Return
         End If
 
@@ -685,8 +666,8 @@ Partial Public Class SuDokuC
                 yOffset2 += 4
             End If
             destRect = New Rectangle(origin2.X + xOffset2, origin2.Y + yOffset2 + 5, 2, 4)
-            ' Face 2 markers come from the 2x4 strip at x = 5 of pd.
-            rj.DrawImage(pd, destRect, 5, 0, 2, 4, GraphicsUnit.Pixel, pc)
+            ' Face 2 markers come from the 2x4 strip at x = 5 of MarkerStrip.
+            g.DrawImage(MarkerStrip, destRect, 5, 0, 2, 4, GraphicsUnit.Pixel, MarkerAttributes)
             Return
         End If
 
@@ -725,8 +706,8 @@ Partial Public Class SuDokuC
                 yOffset0 += 4
             End If
             destRect = New Rectangle(origin0.X + xOffset0 + 6, origin0.Y + yOffset0 + 4, 3, 2)
-            ' Face 0 markers are 3x2 pixels taken from x = 10 of pd.
-            rj.DrawImage(pd, destRect, 10, 0, 3, 2, GraphicsUnit.Pixel, pc)
+            ' Face 0 markers are 3x2 pixels taken from x = 10 of MarkerStrip.
+            g.DrawImage(MarkerStrip, destRect, 10, 0, 3, 2, GraphicsUnit.Pixel, MarkerAttributes)
             Return
         End If
     End Sub

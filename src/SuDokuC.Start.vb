@@ -11,7 +11,10 @@ Partial Public Class SuDokuC
 
 #Region "One state, many names"
 
-    Private XuGridStartY As Integer                     ' cube origin Y, beside ok/ol/om/oo
+    Private XuGridStartX As Integer                     ' cube origin X
+    Private XuGridStartY As Integer                     ' cube origin Y
+    Private GridSquareSize As Integer                   ' a cube cell's step across
+    Private GridSquareRise As Integer                   ' and its slant per step
     Private ConvertedDateArray() As String
     Private cSQL As String
     Private KeypadLocation As Integer
@@ -96,24 +99,6 @@ Partial Public Class SuDokuC
         End Get
     End Property
 
-    Private ReadOnly Property GridSquareSize As Integer
-        Get
-            Return ok
-        End Get
-    End Property
-
-    Private ReadOnly Property GridSquareRise As Integer
-        Get
-            Return om
-        End Get
-    End Property
-
-    Private ReadOnly Property XuGridStartX As Integer
-        Get
-            Return oo
-        End Get
-    End Property
-
     Private ReadOnly Property BitmapSuDokuGrid As Bitmap
         Get
             Return bmPicSuDokuGrid
@@ -126,7 +111,6 @@ Partial Public Class SuDokuC
         End Get
         Set(ByVal value As Graphics)
             g = value
-            rj = value
             imgGraphics = value
             GridGraphics = value
         End Set
@@ -233,11 +217,11 @@ Partial Public Class SuDokuC
         Dim boxX As Integer = ((x - 1) \ 3) * 3 + 1
         Dim boxY As Integer = ((y - 1) \ 3) * 3 + 1
         For i As Integer = 1 To 9
-            If i <> y Then Deadnumber(na(face, x, i)) = True
-            If i <> x Then Deadnumber(na(face, i, y)) = True
+            If i <> y Then Deadnumber(gnCell(face, x, i)) = True
+            If i <> x Then Deadnumber(gnCell(face, i, y)) = True
             Dim bx As Integer = boxX + (i - 1) Mod 3
             Dim by As Integer = boxY + (i - 1) \ 3
-            If bx <> x Or by <> y Then Deadnumber(na(face, bx, by)) = True
+            If bx <> x Or by <> y Then Deadnumber(gnCell(face, bx, by)) = True
         Next
     End Sub
 
@@ -340,11 +324,11 @@ Partial Public Class SuDokuC
         aa_ArrayValue = New Byte(3, 9, 9) {}
         cn_Scribble = New Integer(3, 9, 9) {}
         dx_SubGridValues = New Byte(3, 9, 9) {}
-        gnCell = cn_Scribble : na = cn_Scribble : MainNrMatches = cn_Scribble : AdvancedStats = cn_Scribble
-        gbCellColor = A_GridView : mw = A_GridView : MainValue = A_GridView : SuDokuGridCells = A_GridView
-        gbCandidateColor = am_BitmapValue : mx = am_BitmapValue : Cells = am_BitmapValue : MemoGrid = am_BitmapValue
-        gbCaOriginalNumber = aa_ArrayValue : mz = aa_ArrayValue : MainFixed = aa_ArrayValue : SolutionGrid = aa_ArrayValue
-        gbCaFixedNumber = dx_SubGridValues : nb = dx_SubGridValues : MainDisplay = dx_SubGridValues : CellColours = dx_SubGridValues
+        gnCell = cn_Scribble : MainNrMatches = cn_Scribble : AdvancedStats = cn_Scribble
+        gbCellColor = A_GridView : MainValue = A_GridView : SuDokuGridCells = A_GridView
+        gbCandidateColor = am_BitmapValue : Cells = am_BitmapValue : MemoGrid = am_BitmapValue
+        gbCaOriginalNumber = aa_ArrayValue : MainFixed = aa_ArrayValue : SolutionGrid = aa_ArrayValue
+        gbCaFixedNumber = dx_SubGridValues : MainDisplay = dx_SubGridValues : CellColours = dx_SubGridValues
     End Sub
 
     ''' <summary>The flat-grid sizes under their other names.</summary>
@@ -672,7 +656,7 @@ Partial Public Class SuDokuC
 
         ' ONE PROGRAMFLAGS, ONE ORIENT, ONE CONNECTION, ONE SET OF GRIDS UNDER ALL THEIR NAMES
         ProgramSettings = New ProgramFlags
-        ProgFlags = ProgramSettings : ug = ProgramSettings : gSudoku3 = ProgramSettings
+        ProgFlags = ProgramSettings : gSudoku3 = ProgramSettings
         ProgramState = ProgramSettings : grefProgramFlags = ProgramSettings
         HigherLevel1 = mi_OrientationDimensions : oP = mi_OrientationDimensions : oOrientation = mi_OrientationDimensions
         ScreenOrient = mi_OrientationDimensions : goOrient = mi_OrientationDimensions
@@ -684,20 +668,19 @@ Partial Public Class SuDokuC
             ft_SubGridIndex(face) = New ArrayList
         Next
         gqUndoCell = ft_SubGridIndex : alUndoList = ft_SubGridIndex : UndoLists = ft_SubGridIndex
-        jc = MenuSetMain
         mnuSkinMenus = MenuSet1 : mnuNumberSubMenus = MenuSet2 : mnuBackgroundSubMenus = MenuSet3 : mnuSoundSubMenus = MenuSet4
 
         ' GEOMETRY: FLAT CELLS AND THE CUBE
         CellSize = 26
         SetGridEntryValues()
-        ok = 12 : om = 6 : ol = GridSize
-        oo = picSuDokuGrid.Width \ 2 : XuGridStartY = 131
+        GridSquareSize = 12 : GridSquareRise = 6
+        XuGridStartX = picSuDokuGrid.Width \ 2 : XuGridStartY = 131
         bmPicSuDokuGrid = New Bitmap(picSuDokuGrid.Width, picSuDokuGrid.Height)
         GridBitmap = bmPicSuDokuGrid : imgSuDokuGridCopy = bmPicSuDokuGrid
         GraphicToDrawOn = Graphics.FromImage(bmPicSuDokuGrid)
-        pd = New Bitmap(13, 4)
-        Graphics.FromImage(pd).Clear(Color.Black)
-        pc = New ImageAttributes
+        MarkerStrip = New Bitmap(13, 4)
+        Graphics.FromImage(MarkerStrip).Clear(Color.Black)
+        MarkerAttributes = New ImageAttributes
         penHighlight = New Pen(Color.Red)
         HighlightPen = penHighlight
 
@@ -709,7 +692,7 @@ Partial Public Class SuDokuC
 
         LoadHintMenu()
         For Each index As Integer In New Integer() {2, 3, 4, 5, 6, 7, 8, 9, 36, 37, 38, 39, 40, 41, 42, 43, 44}
-            cmContextMenu.MenuItems.Add(jc(index))
+            cmContextMenu.MenuItems.Add(MenuSetMain(index))
         Next
         picSuDokuGrid.ContextMenu = cmContextMenu
         SetUpMenu()
@@ -733,7 +716,7 @@ Partial Public Class SuDokuC
         ConnStr = "Data Source=" & DBName
         SuDokuConnection = New SqlCeConnection(ConnStr)
         SuDokuConnection.Open()
-        cn = SuDokuConnection : ka = SuDokuConnection
+        cn = SuDokuConnection
         If firstRun Then
             For Each statement As String In File.ReadAllText(gsCurrentDirectory & "/SuDokuC.sql").Split(";"c)
                 If statement.Trim() <> "" Then ExecuteSQLCommand(statement)

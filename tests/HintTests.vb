@@ -20,7 +20,7 @@ Public Class HintTests
     End Function
 
     Private Shared Sub Choose(ByVal form As SuDokuC, ByVal item As Integer)
-        CType(GetValue(form, "jc")(item), MenuItem).PerformClick()
+        CType(GetValue(form, "MenuSetMain")(item), MenuItem).PerformClick()
     End Sub
 
     Private Shared Function Steps(ByVal form As SuDokuC) As Flash()
