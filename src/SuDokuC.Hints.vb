@@ -302,23 +302,23 @@ Partial Public Class SuDokuC
     End Sub
 
     ''' <summary>Possible Values: the selected cell's row, column, box and open digits.</summary>
-    Private Sub wh(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PossibleValues_Click(ByVal sender As Object, ByVal e As EventArgs)
         picNewKeypad.Visible = False
         HighlightCell(gnGridx, gnGridy)
         DrawFlatContents(False)
         HintResult(True, "")
     End Sub
 
-    Private Sub xa(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DuplicateBoxRowCol_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowDuplicates(True)
     End Sub
 
-    Private Sub xr(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DuplicateValues_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowDuplicates(False)
     End Sub
 
     ''' <summary>Wrong Values: the numbers entered that differ from the face's solution, crossed.</summary>
-    Private Sub xd(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub WrongValues_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim solution() As Integer = FaceSolution(gnGridNumber)
         Dim found As Boolean
         RedrawGrid()
@@ -332,7 +332,7 @@ Partial Public Class SuDokuC
     End Sub
 
     ''' <summary>Suggest a Cell: the empty cell with the fewest digits open, outlined.</summary>
-    Private Sub xb(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SuggestACell_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim cell As Point = SuggestedCell()
         RedrawGrid()
         If cell.X > 0 Then DrawCubeCellOutline(gnGridNumber, cell.X, cell.Y, cell.X, cell.Y, penHighlight, False)
@@ -340,7 +340,7 @@ Partial Public Class SuDokuC
     End Sub
 
     ''' <summary>Suggest a Value: the number the suggested cell takes in the face's solution.</summary>
-    Private Sub xc(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SuggestAValue_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim cell As Point = SuggestedCell()
         HintResult(cell.X > 0, "empty cell")
         If cell.X = 0 Then Exit Sub
@@ -350,7 +350,7 @@ Partial Public Class SuDokuC
     End Sub
 
     ''' <summary>Show Candidates: the digits open in each empty cell, drawn without changing the marks.</summary>
-    Private Sub xe(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ShowCandidates_Click(ByVal sender As Object, ByVal e As EventArgs)
         RedrawGrid()
         For x As Integer = 1 To 9
             For y As Integer = 1 To 9
@@ -363,7 +363,7 @@ Partial Public Class SuDokuC
     End Sub
 
     ''' <summary>Calculate Candidates: the marks written, after an undo snapshot.</summary>
-    Private Sub aci(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CalculateCandidates_Click(ByVal sender As Object, ByVal e As EventArgs)
         UndoSet("CANDIDATE")
         CheckAutocompleteCandidates()
         FlagMake()
@@ -372,7 +372,7 @@ Partial Public Class SuDokuC
     End Sub
 
     ''' <summary>Auto Candidates: while checked, the marks are kept current.</summary>
-    Private Sub agd(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub AutoCandidates_Click(ByVal sender As Object, ByVal e As EventArgs)
         MenuSetMain(44).Checked = Not MenuSetMain(44).Checked
         ProgramSettings.AutocompleteCandidates = MenuSetMain(44).Checked
         If MenuSetMain(44).Checked Then
@@ -383,123 +383,123 @@ Partial Public Class SuDokuC
         HintResult(True, "")
     End Sub
 
-    Private Sub acs(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SuggestATechnique_Click(ByVal sender As Object, ByVal e As EventArgs)
         SuggestTechnique()
     End Sub
 
-    Private Sub acr(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightSingles_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowTechnique(0)
     End Sub
 
-    Private Sub xf(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightHiddenSingles_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowTechnique(1)
     End Sub
 
-    Private Sub acp(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightTwins_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowTechnique(2)
     End Sub
 
-    Private Sub xg(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightHiddenTwins_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowTechnique(3)
     End Sub
 
-    Private Sub acj(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightTriplets_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowTechnique(4)
     End Sub
 
-    Private Sub acl(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightHiddenTriplets_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowTechnique(5)
     End Sub
 
-    Private Sub ack(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightQuadruplets_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowTechnique(6)
     End Sub
 
-    Private Sub acm(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightHiddenQuadruplets_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowTechnique(7)
     End Sub
 
-    Private Sub acn(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightXWings_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowTechnique(8)
     End Sub
 
-    Private Sub aco(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightSwordfish_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowTechnique(9)
     End Sub
 
-    Private Sub acq(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HighlightJellyfish_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowTechnique(10)
     End Sub
 
-    Private Sub wi(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PossibleCells1_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(1, True)
     End Sub
 
-    Private Sub wj(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ImpossibleCells1_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(1, False)
     End Sub
 
-    Private Sub wk(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PossibleCells2_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(2, True)
     End Sub
 
-    Private Sub wl(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ImpossibleCells2_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(2, False)
     End Sub
 
-    Private Sub wm(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PossibleCells3_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(3, True)
     End Sub
 
-    Private Sub wn(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ImpossibleCells3_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(3, False)
     End Sub
 
-    Private Sub wo(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PossibleCells4_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(4, True)
     End Sub
 
-    Private Sub wp(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ImpossibleCells4_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(4, False)
     End Sub
 
-    Private Sub wq(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PossibleCells5_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(5, True)
     End Sub
 
-    Private Sub wr(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ImpossibleCells5_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(5, False)
     End Sub
 
-    Private Sub ws(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PossibleCells6_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(6, True)
     End Sub
 
-    Private Sub wt(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ImpossibleCells6_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(6, False)
     End Sub
 
-    Private Sub wu(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PossibleCells7_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(7, True)
     End Sub
 
-    Private Sub wv(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ImpossibleCells7_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(7, False)
     End Sub
 
-    Private Sub ww(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PossibleCells8_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(8, True)
     End Sub
 
-    Private Sub wx(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ImpossibleCells8_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(8, False)
     End Sub
 
-    Private Sub wy(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PossibleCells9_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(9, True)
     End Sub
 
-    Private Sub wz(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ImpossibleCells9_Click(ByVal sender As Object, ByVal e As EventArgs)
         ShowCellsOfDigit(9, False)
     End Sub
 

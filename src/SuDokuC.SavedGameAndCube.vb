@@ -171,48 +171,48 @@ Partial Public Class SuDokuC
         MenuSetMain(39).MenuItems.Add(MenuSetMain(46))
 
         ' Define Menu item events and associated functions
-        AddHandler MenuSetMain(2).Click, AddressOf wh
-        AddHandler MenuSetMain(5).Click, AddressOf xa
-        AddHandler MenuSetMain(6).Click, AddressOf xr
-        AddHandler MenuSetMain(7).Click, AddressOf xd
-        AddHandler MenuSetMain(8).Click, AddressOf xb
-        AddHandler MenuSetMain(9).Click, AddressOf xc
-        AddHandler MenuSetMain(36).Click, AddressOf xe
-        AddHandler MenuSetMain(37).Click, AddressOf aci
+        AddHandler MenuSetMain(2).Click, AddressOf PossibleValues_Click
+        AddHandler MenuSetMain(5).Click, AddressOf DuplicateBoxRowCol_Click
+        AddHandler MenuSetMain(6).Click, AddressOf DuplicateValues_Click
+        AddHandler MenuSetMain(7).Click, AddressOf WrongValues_Click
+        AddHandler MenuSetMain(8).Click, AddressOf SuggestACell_Click
+        AddHandler MenuSetMain(9).Click, AddressOf SuggestAValue_Click
+        AddHandler MenuSetMain(36).Click, AddressOf ShowCandidates_Click
+        AddHandler MenuSetMain(37).Click, AddressOf CalculateCandidates_Click
 
-        AddHandler MenuSetMain(30).Click, AddressOf acr
-        AddHandler MenuSetMain(31).Click, AddressOf xf
-        AddHandler MenuSetMain(32).Click, AddressOf acp
-        AddHandler MenuSetMain(33).Click, AddressOf xg
-        AddHandler MenuSetMain(34).Click, AddressOf acj
-        AddHandler MenuSetMain(35).Click, AddressOf acl
-        AddHandler MenuSetMain(45).Click, AddressOf ack
-        AddHandler MenuSetMain(46).Click, AddressOf acm
+        AddHandler MenuSetMain(30).Click, AddressOf HighlightSingles_Click
+        AddHandler MenuSetMain(31).Click, AddressOf HighlightHiddenSingles_Click
+        AddHandler MenuSetMain(32).Click, AddressOf HighlightTwins_Click
+        AddHandler MenuSetMain(33).Click, AddressOf HighlightHiddenTwins_Click
+        AddHandler MenuSetMain(34).Click, AddressOf HighlightTriplets_Click
+        AddHandler MenuSetMain(35).Click, AddressOf HighlightHiddenTriplets_Click
+        AddHandler MenuSetMain(45).Click, AddressOf HighlightQuadruplets_Click
+        AddHandler MenuSetMain(46).Click, AddressOf HighlightHiddenQuadruplets_Click
 
-        AddHandler MenuSetMain(40).Click, AddressOf acn
-        AddHandler MenuSetMain(41).Click, AddressOf aco
-        AddHandler MenuSetMain(42).Click, AddressOf acq
-        AddHandler MenuSetMain(43).Click, AddressOf acs
-        AddHandler MenuSetMain(44).Click, AddressOf agd
+        AddHandler MenuSetMain(40).Click, AddressOf HighlightXWings_Click
+        AddHandler MenuSetMain(41).Click, AddressOf HighlightSwordfish_Click
+        AddHandler MenuSetMain(42).Click, AddressOf HighlightJellyfish_Click
+        AddHandler MenuSetMain(43).Click, AddressOf SuggestATechnique_Click
+        AddHandler MenuSetMain(44).Click, AddressOf AutoCandidates_Click
 
-        AddHandler MenuSetMain(10).Click, AddressOf wi
-        AddHandler MenuSetMain(20).Click, AddressOf wj
-        AddHandler MenuSetMain(11).Click, AddressOf wk
-        AddHandler MenuSetMain(21).Click, AddressOf wl
-        AddHandler MenuSetMain(12).Click, AddressOf wm
-        AddHandler MenuSetMain(22).Click, AddressOf wn
-        AddHandler MenuSetMain(13).Click, AddressOf wo
-        AddHandler MenuSetMain(23).Click, AddressOf wp
-        AddHandler MenuSetMain(14).Click, AddressOf wq
-        AddHandler MenuSetMain(24).Click, AddressOf wr
-        AddHandler MenuSetMain(15).Click, AddressOf ws
-        AddHandler MenuSetMain(25).Click, AddressOf wt
-        AddHandler MenuSetMain(16).Click, AddressOf wu
-        AddHandler MenuSetMain(26).Click, AddressOf wv
-        AddHandler MenuSetMain(17).Click, AddressOf ww
-        AddHandler MenuSetMain(27).Click, AddressOf wx
-        AddHandler MenuSetMain(18).Click, AddressOf wy
-        AddHandler MenuSetMain(28).Click, AddressOf wz
+        AddHandler MenuSetMain(10).Click, AddressOf PossibleCells1_Click
+        AddHandler MenuSetMain(20).Click, AddressOf ImpossibleCells1_Click
+        AddHandler MenuSetMain(11).Click, AddressOf PossibleCells2_Click
+        AddHandler MenuSetMain(21).Click, AddressOf ImpossibleCells2_Click
+        AddHandler MenuSetMain(12).Click, AddressOf PossibleCells3_Click
+        AddHandler MenuSetMain(22).Click, AddressOf ImpossibleCells3_Click
+        AddHandler MenuSetMain(13).Click, AddressOf PossibleCells4_Click
+        AddHandler MenuSetMain(23).Click, AddressOf ImpossibleCells4_Click
+        AddHandler MenuSetMain(14).Click, AddressOf PossibleCells5_Click
+        AddHandler MenuSetMain(24).Click, AddressOf ImpossibleCells5_Click
+        AddHandler MenuSetMain(15).Click, AddressOf PossibleCells6_Click
+        AddHandler MenuSetMain(25).Click, AddressOf ImpossibleCells6_Click
+        AddHandler MenuSetMain(16).Click, AddressOf PossibleCells7_Click
+        AddHandler MenuSetMain(26).Click, AddressOf ImpossibleCells7_Click
+        AddHandler MenuSetMain(17).Click, AddressOf PossibleCells8_Click
+        AddHandler MenuSetMain(27).Click, AddressOf ImpossibleCells8_Click
+        AddHandler MenuSetMain(18).Click, AddressOf PossibleCells9_Click
+        AddHandler MenuSetMain(28).Click, AddressOf ImpossibleCells9_Click
     End Sub
 
 #Region "Database Processes"
