@@ -106,19 +106,7 @@ Partial Public Class SuDokuC
     Dim m_SubGridBitmap As Bitmap(,) = New Bitmap(9, 6) {}
     Dim m_SubGridHalo As Bitmap(,) = New Bitmap(9, 6) {}
     Dim m_SubGridValue As Integer = 1
-    ''' <summary>
-    ''' This is 4 by 10 by 10, so 400 bytes, all zero until filled. The other three-dimensional Byte
-    ''' and Integer grids below have the same shape.
-    ''' </summary>
-    Dim A_GridView(,,) As Byte = New Byte(3, 9, 9) {}
-    ''' <summary>
-    ''' This is 4 by 10 by 10 by 10, so 4000 bytes, all zero at start.
-    ''' </summary>
-    Dim am_BitmapValue(,,,) As Byte = New Byte(3, 9, 9, 9) {}
     Dim strV As String = "v"
-    Dim aa_ArrayValue(,,) As Byte = New Byte(3, 9, 9) {}
-    Dim cn_Scribble(,,) As Integer = New Integer(3, 9, 9) {}
-    Dim dx_SubGridValues(,,) As Byte = New Byte(3, 9, 9) {}
     Dim strJ As String = "j"
     Dim strK As String = "k"
     Dim strL As String = "l"
@@ -148,10 +136,6 @@ Partial Public Class SuDokuC
     ''' an unset entry fails.
     ''' </summary>
     Dim fs_ColorIndex As SolidBrush(,) = New SolidBrush(2, 2) {}
-    ''' <summary>
-    ''' This holds three slots, and no ArrayList exists in any of them until one is assigned.
-    ''' </summary>
-    Dim ft_SubGridIndex As ArrayList() = New ArrayList(2) {}
     Dim fx_HintCount As Integer = 8
     Dim gx_Check As Integer = 1
     Dim gY_Check As Integer = 1
@@ -205,6 +189,5 @@ Partial Public Class SuDokuC
     Dim strZ As String = "z"
     Dim strUpperZ As String = "Z"
     Dim mh_HighlightDimension As High = New High
-    Dim mi_OrientationDimensions As Orient = New Orient
 #End Region
 End Class

@@ -43,7 +43,7 @@ Partial Public Class SuDokuC
     ''' Handles a tap on the status bar. Every tap first stops hint playback and hides the
     ''' view-mode, flag and keypad pictures, even if it lands outside every zone.
     ''' </summary>
-    Private Sub picSuDokuGrid_MouseUp(ByVal intX As Integer, ByVal intY As Integer)
+    Private Sub StatusBarTap(ByVal intX As Integer, ByVal intY As Integer)
 
 
         timFlashHint.Enabled = False
@@ -188,7 +188,7 @@ Partial Public Class SuDokuC
     ''' bounds inclusive. A tap in a gap between buttons, or outside the band, leaves strTapped
     ''' empty and does nothing.
     ''' </summary>
-    Private Sub picSuDokuGrid_MouseDown(ByVal intX As Integer, ByVal intY As Integer)
+    Private Sub HintToolbarTap(ByVal intX As Integer, ByVal intY As Integer)
 
         Dim strTapped As String = ""
 

@@ -93,9 +93,9 @@ Partial Public Class SuDokuC
     ''' <summary>One handler for the bar: the hint toolbar while a hint is loaded, else the status bar.</summary>
     Private Sub picInfo_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picInfo.MouseDown
         If strCustomHint = "PLAY" Or strCustomHint = "PAUSE" Then
-            picSuDokuGrid_MouseDown(e.X, e.Y)
+            HintToolbarTap(e.X, e.Y)
         Else
-            picSuDokuGrid_MouseUp(e.X, e.Y)
+            StatusBarTap(e.X, e.Y)
         End If
         UpdateStatusDisplay()
     End Sub
@@ -127,7 +127,7 @@ Partial Public Class SuDokuC
         ' THE TIMER BUTTON COUNTS ONLY WHILE THE TIMER IS SHOWN; THE PAUSE PICTURE RESUMES WHATEVER THE BAR SHOWS
         Dim timerShown As Boolean = ProgramSettings.ShowTimer
         ProgramSettings.ShowTimer = True
-        picSuDokuGrid_MouseUp(3, 3)
+        StatusBarTap(3, 3)
         ProgramSettings.ShowTimer = timerShown
         UpdateStatusDisplay()
     End Sub

@@ -24,19 +24,6 @@ Partial Public Class SuDokuC
             gnGridy = value
         End Set
     End Property
-    ''' <summary>
-    ''' MainValue, MainFixed, MainNrMatches and MainDisplay are indexed as (buffer, column, row)
-    ''' with 1 to 9 positions.
-    ''' </summary>
-    Private MainValue(,,) As Byte
-    ''' <summary>
-    ''' Indexed as (buffer, column, row, candidate), with columns, rows and candidates read from 1
-    ''' to 9. A value of 1 marks the candidate.
-    ''' </summary>
-    Private Cells(,,,) As Byte
-    Private MainFixed(,,) As Byte
-    Private MainNrMatches(,,) As Integer
-    Private MainDisplay(,,) As Byte
     Private NewCol As Integer
     Private NewRow As Integer
     ''' <summary>
@@ -75,40 +62,40 @@ Partial Public Class SuDokuC
             If oP.Square Then
                 ' A candidate is drawn only when its flag is exactly 1. Any other value leaves it
                 ' blank.
-                If Cells(CurBuffer, Col_P, Row_P, 1) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 2, 5, 5), 0, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 2) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 8, NewRow + 2, 5, 5), 6, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 3) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 14, NewRow + 2, 5, 5), 12, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 4) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 8, 5, 5), 18, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 5) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 8, NewRow + 8, 5, 5), 24, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 6) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 14, NewRow + 8, 5, 5), 30, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 7) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 14, 5, 5), 36, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 8) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 8, NewRow + 14, 5, 5), 42, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 9) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 14, NewRow + 14, 5, 5), 48, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 1) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 2, 5, 5), 0, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 2) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 8, NewRow + 2, 5, 5), 6, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 3) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 14, NewRow + 2, 5, 5), 12, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 4) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 8, 5, 5), 18, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 5) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 8, NewRow + 8, 5, 5), 24, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 6) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 14, NewRow + 8, 5, 5), 30, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 7) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 14, 5, 5), 36, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 8) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 8, NewRow + 14, 5, 5), 42, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 9) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 14, NewRow + 14, 5, 5), 48, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
             Else
                 ' Non-square QVGA uses 7 px glyphs at an 8 px step on both the sprite strip and
                 ' the screen. For n=9 the source x is 64, drawn at +18, +18.
-                If Cells(CurBuffer, Col_P, Row_P, 1) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 2, 7, 7), 0, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 2) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 10, NewRow + 2, 7, 7), 8, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 3) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 18, NewRow + 2, 7, 7), 16, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 4) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 10, 7, 7), 24, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 5) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 10, NewRow + 10, 7, 7), 32, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 6) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 18, NewRow + 10, 7, 7), 40, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 7) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 18, 7, 7), 48, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 8) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 10, NewRow + 18, 7, 7), 56, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
-                If Cells(CurBuffer, Col_P, Row_P, 9) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 18, NewRow + 18, 7, 7), 64, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 1) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 2, 7, 7), 0, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 2) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 10, NewRow + 2, 7, 7), 8, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 3) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 18, NewRow + 2, 7, 7), 16, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 4) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 10, 7, 7), 24, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 5) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 10, NewRow + 10, 7, 7), 32, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 6) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 18, NewRow + 10, 7, 7), 40, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 7) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 18, 7, 7), 48, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 8) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 10, NewRow + 18, 7, 7), 56, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
+                If gbCandidateColor(CurBuffer, Col_P, Row_P, 9) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 18, NewRow + 18, 7, 7), 64, 0, 7, 7, GraphicsUnit.Pixel, ImageAttrib)
             End If
         Else          'Drawing for VGA
             ' In VGA the sprite strip steps 13 px per glyph but the screen steps 16 px. For n=6
             ' the source x is 65, drawn at +40, +24.
-            If Cells(CurBuffer, Col_P, Row_P, 1) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 8, NewRow + 8, 12, 12), 0, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
-            If Cells(CurBuffer, Col_P, Row_P, 2) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 24, NewRow + 8, 12, 12), 13, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
-            If Cells(CurBuffer, Col_P, Row_P, 3) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 40, NewRow + 8, 12, 12), 26, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
-            If Cells(CurBuffer, Col_P, Row_P, 4) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 8, NewRow + 24, 12, 12), 39, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
-            If Cells(CurBuffer, Col_P, Row_P, 5) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 24, NewRow + 24, 12, 12), 52, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
-            If Cells(CurBuffer, Col_P, Row_P, 6) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 40, NewRow + 24, 12, 12), 65, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
-            If Cells(CurBuffer, Col_P, Row_P, 7) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 8, NewRow + 40, 12, 12), 78, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
-            If Cells(CurBuffer, Col_P, Row_P, 8) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 24, NewRow + 40, 12, 12), 91, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
-            If Cells(CurBuffer, Col_P, Row_P, 9) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 40, NewRow + 40, 12, 12), 104, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
+            If gbCandidateColor(CurBuffer, Col_P, Row_P, 1) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 8, NewRow + 8, 12, 12), 0, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
+            If gbCandidateColor(CurBuffer, Col_P, Row_P, 2) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 24, NewRow + 8, 12, 12), 13, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
+            If gbCandidateColor(CurBuffer, Col_P, Row_P, 3) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 40, NewRow + 8, 12, 12), 26, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
+            If gbCandidateColor(CurBuffer, Col_P, Row_P, 4) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 8, NewRow + 24, 12, 12), 39, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
+            If gbCandidateColor(CurBuffer, Col_P, Row_P, 5) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 24, NewRow + 24, 12, 12), 52, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
+            If gbCandidateColor(CurBuffer, Col_P, Row_P, 6) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 40, NewRow + 24, 12, 12), 65, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
+            If gbCandidateColor(CurBuffer, Col_P, Row_P, 7) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 8, NewRow + 40, 12, 12), 78, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
+            If gbCandidateColor(CurBuffer, Col_P, Row_P, 8) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 24, NewRow + 40, 12, 12), 91, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
+            If gbCandidateColor(CurBuffer, Col_P, Row_P, 9) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 40, NewRow + 40, 12, 12), 104, 0, 12, 12, GraphicsUnit.Pixel, ImageAttrib)
         End If
     End Sub
 
@@ -133,39 +120,39 @@ Partial Public Class SuDokuC
             If oP.Square Then
                 ' Square QVGA cells are 13 px at a 14 px step, leaving a 1 px gap between squares.
                 ' Candidate n's square starts at 1 + 14 * ((n - 1) Mod 3).
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 1) = 1 Then gfx.FillRectangle(SBrush, 1, 1, 13, 13)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 2) = 1 Then gfx.FillRectangle(SBrush, 15, 1, 13, 13)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 3) = 1 Then gfx.FillRectangle(SBrush, 29, 1, 13, 13)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 4) = 1 Then gfx.FillRectangle(SBrush, 1, 15, 13, 13)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 5) = 1 Then gfx.FillRectangle(SBrush, 15, 15, 13, 13)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 6) = 1 Then gfx.FillRectangle(SBrush, 29, 15, 13, 13)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 7) = 1 Then gfx.FillRectangle(SBrush, 1, 29, 13, 13)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 8) = 1 Then gfx.FillRectangle(SBrush, 15, 29, 13, 13)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 9) = 1 Then gfx.FillRectangle(SBrush, 29, 29, 13, 13)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 1) = 1 Then gfx.FillRectangle(SBrush, 1, 1, 13, 13)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 2) = 1 Then gfx.FillRectangle(SBrush, 15, 1, 13, 13)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 3) = 1 Then gfx.FillRectangle(SBrush, 29, 1, 13, 13)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 4) = 1 Then gfx.FillRectangle(SBrush, 1, 15, 13, 13)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 5) = 1 Then gfx.FillRectangle(SBrush, 15, 15, 13, 13)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 6) = 1 Then gfx.FillRectangle(SBrush, 29, 15, 13, 13)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 7) = 1 Then gfx.FillRectangle(SBrush, 1, 29, 13, 13)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 8) = 1 Then gfx.FillRectangle(SBrush, 15, 29, 13, 13)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 9) = 1 Then gfx.FillRectangle(SBrush, 29, 29, 13, 13)
             Else
                 ' Non-square cells are 17 px at a 20 px step, starting 2 px in.
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 1) = 1 Then gfx.FillRectangle(SBrush, 2, 2, 17, 17)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 2) = 1 Then gfx.FillRectangle(SBrush, 22, 2, 17, 17)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 3) = 1 Then gfx.FillRectangle(SBrush, 42, 2, 17, 17)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 4) = 1 Then gfx.FillRectangle(SBrush, 2, 22, 17, 17)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 5) = 1 Then gfx.FillRectangle(SBrush, 22, 22, 17, 17)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 6) = 1 Then gfx.FillRectangle(SBrush, 42, 22, 17, 17)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 7) = 1 Then gfx.FillRectangle(SBrush, 2, 42, 17, 17)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 8) = 1 Then gfx.FillRectangle(SBrush, 22, 42, 17, 17)
-                If Cells(CurBuffer, PlayGridX, PlayGridY, 9) = 1 Then gfx.FillRectangle(SBrush, 42, 42, 17, 17)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 1) = 1 Then gfx.FillRectangle(SBrush, 2, 2, 17, 17)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 2) = 1 Then gfx.FillRectangle(SBrush, 22, 2, 17, 17)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 3) = 1 Then gfx.FillRectangle(SBrush, 42, 2, 17, 17)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 4) = 1 Then gfx.FillRectangle(SBrush, 2, 22, 17, 17)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 5) = 1 Then gfx.FillRectangle(SBrush, 22, 22, 17, 17)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 6) = 1 Then gfx.FillRectangle(SBrush, 42, 22, 17, 17)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 7) = 1 Then gfx.FillRectangle(SBrush, 2, 42, 17, 17)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 8) = 1 Then gfx.FillRectangle(SBrush, 22, 42, 17, 17)
+                If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 9) = 1 Then gfx.FillRectangle(SBrush, 42, 42, 17, 17)
             End If
         Else          'Drawing for VGA
             ' VGA cells are 34 px at a 40 px step, starting 4 px in. This is twice the non-square
             ' layout.
-            If Cells(CurBuffer, PlayGridX, PlayGridY, 1) = 1 Then gfx.FillRectangle(SBrush, 4, 4, 34, 34)
-            If Cells(CurBuffer, PlayGridX, PlayGridY, 2) = 1 Then gfx.FillRectangle(SBrush, 44, 4, 34, 34)
-            If Cells(CurBuffer, PlayGridX, PlayGridY, 3) = 1 Then gfx.FillRectangle(SBrush, 84, 4, 34, 34)
-            If Cells(CurBuffer, PlayGridX, PlayGridY, 4) = 1 Then gfx.FillRectangle(SBrush, 4, 44, 34, 34)
-            If Cells(CurBuffer, PlayGridX, PlayGridY, 5) = 1 Then gfx.FillRectangle(SBrush, 44, 44, 34, 34)
-            If Cells(CurBuffer, PlayGridX, PlayGridY, 6) = 1 Then gfx.FillRectangle(SBrush, 84, 44, 34, 34)
-            If Cells(CurBuffer, PlayGridX, PlayGridY, 7) = 1 Then gfx.FillRectangle(SBrush, 4, 84, 34, 34)
-            If Cells(CurBuffer, PlayGridX, PlayGridY, 8) = 1 Then gfx.FillRectangle(SBrush, 44, 84, 34, 34)
-            If Cells(CurBuffer, PlayGridX, PlayGridY, 9) = 1 Then gfx.FillRectangle(SBrush, 84, 84, 34, 34)
+            If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 1) = 1 Then gfx.FillRectangle(SBrush, 4, 4, 34, 34)
+            If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 2) = 1 Then gfx.FillRectangle(SBrush, 44, 4, 34, 34)
+            If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 3) = 1 Then gfx.FillRectangle(SBrush, 84, 4, 34, 34)
+            If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 4) = 1 Then gfx.FillRectangle(SBrush, 4, 44, 34, 34)
+            If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 5) = 1 Then gfx.FillRectangle(SBrush, 44, 44, 34, 34)
+            If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 6) = 1 Then gfx.FillRectangle(SBrush, 84, 44, 34, 34)
+            If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 7) = 1 Then gfx.FillRectangle(SBrush, 4, 84, 34, 34)
+            If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 8) = 1 Then gfx.FillRectangle(SBrush, 44, 84, 34, 34)
+            If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 9) = 1 Then gfx.FillRectangle(SBrush, 84, 84, 34, 34)
         End If
         ' All nine digits are drawn whether marked or not. Only the fill behind them shows which
         ' numbers are marked.
@@ -228,29 +215,29 @@ Partial Public Class SuDokuC
         ' so y=1 goes to 9, y=3 to 7, and y=5 stays at 5.
         For x = 1 To 9
             For y = 1 To 9
-                CellCase(x, 10 - y) = MainNrMatches(CurBuffer, x, y)
-                CellDisplay(x, 10 - y) = MainDisplay(CurBuffer, x, y)
-                CellFixed(x, 10 - y) = MainFixed(CurBuffer, x, y)
-                CellValue(x, 10 - y) = MainValue(CurBuffer, x, y)
+                CellCase(x, 10 - y) = gnCell(CurBuffer, x, y)
+                CellDisplay(x, 10 - y) = gbCaFixedNumber(CurBuffer, x, y)
+                CellFixed(x, 10 - y) = gbCaOriginalNumber(CurBuffer, x, y)
+                CellValue(x, 10 - y) = gbCellColor(CurBuffer, x, y)
                 ' Every candidate flag is copied, whether or not it is 1, so the marks in each
                 ' moved cell stay exactly as they were.
                 For i As Integer = 1 To 9
-                    CellPosib(x, 10 - y, i) = Cells(CurBuffer, x, y, i)
+                    CellPosib(x, 10 - y, i) = gbCandidateColor(CurBuffer, x, y, i)
                 Next
             Next
         Next
 
         ' Values are written back as Byte with CByte. They were read from Byte arrays, so they
-        ' stay within 0 to 255 and CByte does not overflow. MainNrMatches is Integer throughout,
+        ' stay within 0 to 255 and CByte does not overflow. gnCell is Integer throughout,
         ' so it goes back without conversion.
         For x = 1 To 9
             For y = 1 To 9
-                MainNrMatches(CurBuffer, x, y) = CellCase(x, y)
-                MainDisplay(CurBuffer, x, y) = CByte(CellDisplay(x, y))
-                MainFixed(CurBuffer, x, y) = CByte(CellFixed(x, y))
-                MainValue(CurBuffer, x, y) = CByte(CellValue(x, y))
+                gnCell(CurBuffer, x, y) = CellCase(x, y)
+                gbCaFixedNumber(CurBuffer, x, y) = CByte(CellDisplay(x, y))
+                gbCaOriginalNumber(CurBuffer, x, y) = CByte(CellFixed(x, y))
+                gbCellColor(CurBuffer, x, y) = CByte(CellValue(x, y))
                 For i As Integer = 1 To 9
-                    Cells(CurBuffer, x, y, i) = CellPosib(x, y, i)
+                    gbCandidateColor(CurBuffer, x, y, i) = CellPosib(x, y, i)
                 Next
             Next
         Next

@@ -47,13 +47,13 @@ Partial Public Class SuDokuC
 
     Private ReadOnly Property QVGA As Boolean
         Get
-            Return mi_OrientationDimensions.QVGA
+            Return goOrient.QVGA
         End Get
     End Property
 
     Private ReadOnly Property Square As Boolean
         Get
-            Return mi_OrientationDimensions.Square
+            Return goOrient.Square
         End Get
     End Property
 
@@ -317,18 +317,13 @@ Partial Public Class SuDokuC
         ToggleCandidateAtPoint(pnButton, pnClicks, pnX, pnY)
     End Sub
 
-    ''' <summary>Allocates the grid arrays and points every name of them at the new ones.</summary>
+    ''' <summary>Allocates the grid arrays.</summary>
     Private Sub ReDimGridArrays()
-        A_GridView = New Byte(3, 9, 9) {}
-        am_BitmapValue = New Byte(3, 9, 9, 9) {}
-        aa_ArrayValue = New Byte(3, 9, 9) {}
-        cn_Scribble = New Integer(3, 9, 9) {}
-        dx_SubGridValues = New Byte(3, 9, 9) {}
-        gnCell = cn_Scribble : MainNrMatches = cn_Scribble : AdvancedStats = cn_Scribble
-        gbCellColor = A_GridView : MainValue = A_GridView : SuDokuGridCells = A_GridView
-        gbCandidateColor = am_BitmapValue : Cells = am_BitmapValue : MemoGrid = am_BitmapValue
-        gbCaOriginalNumber = aa_ArrayValue : MainFixed = aa_ArrayValue : SolutionGrid = aa_ArrayValue
-        gbCaFixedNumber = dx_SubGridValues : MainDisplay = dx_SubGridValues : CellColours = dx_SubGridValues
+        gbCellColor = New Byte(3, 9, 9) {}
+        gbCandidateColor = New Byte(3, 9, 9, 9) {}
+        gbCaOriginalNumber = New Byte(3, 9, 9) {}
+        gnCell = New Integer(3, 9, 9) {}
+        gbCaFixedNumber = New Byte(3, 9, 9) {}
     End Sub
 
     ''' <summary>The flat-grid sizes under their other names.</summary>
@@ -446,13 +441,13 @@ Partial Public Class SuDokuC
 
     Private ReadOnly Property ScreenInfo As Orient
         Get
-            Return mi_OrientationDimensions
+            Return goOrient
         End Get
     End Property
 
     Private ReadOnly Property Display As Orient
         Get
-            Return mi_OrientationDimensions
+            Return goOrient
         End Get
     End Property
 
@@ -658,16 +653,17 @@ Partial Public Class SuDokuC
         ProgramSettings = New ProgramFlags
         ProgFlags = ProgramSettings : gSudoku3 = ProgramSettings
         ProgramState = ProgramSettings : grefProgramFlags = ProgramSettings
-        HigherLevel1 = mi_OrientationDimensions : oP = mi_OrientationDimensions : oOrientation = mi_OrientationDimensions
-        ScreenOrient = mi_OrientationDimensions : goOrient = mi_OrientationDimensions
+        goOrient = New Orient
+        oP = goOrient : oOrientation = goOrient : ScreenOrient = goOrient
         HigherLevel = mh_HighlightDimension
         ReDimGridArrays()
         gnHistoryTotalThisGrid = New Integer(2) {}
         iaUndoPosition = gnHistoryTotalThisGrid
+        gqUndoCell = New ArrayList(2) {}
         For face As Integer = 0 To 2
-            ft_SubGridIndex(face) = New ArrayList
+            gqUndoCell(face) = New ArrayList
         Next
-        gqUndoCell = ft_SubGridIndex : alUndoList = ft_SubGridIndex : UndoLists = ft_SubGridIndex
+        alUndoList = gqUndoCell : UndoLists = gqUndoCell
         mnuSkinMenus = MenuSet1 : mnuNumberSubMenus = MenuSet2 : mnuBackgroundSubMenus = MenuSet3 : mnuSoundSubMenus = MenuSet4
 
         ' GEOMETRY: FLAT CELLS AND THE CUBE

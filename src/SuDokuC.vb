@@ -400,17 +400,7 @@ Partial Public Class SuDokuC
     Dim TotalNumbersEntered As Integer
     Dim IcorrecEntriesInLast1000 As Integer
     Dim RatingOfSuDokuNow As Integer
-    ''' <summary>
-    ''' Byte cells hold 0 to 255. Under VB's default overflow checking, assigning a negative or
-    ''' larger value raises OverflowException instead of wrapping. The same limit applies to
-    ''' MemoGrid, SolutionGrid and CellColours.
-    ''' </summary>
-    Dim SuDokuGridCells(,,) As Byte
-    Dim MemoGrid(,,,) As Byte
     Dim PopulationList As String
-    Dim SolutionGrid(,,) As Byte
-    Dim AdvancedStats(,,) As Integer
-    Dim CellColours(,,) As Byte
     Dim DifficultyInternal As String
     Dim DesiredPenaltyTime As String
     Dim DesiredNumberStyle As String
@@ -618,6 +608,5 @@ Partial Public Class SuDokuC
     Dim ConfirmBeforeDelete As Boolean
     Dim ProgramSettings As ProgramFlags
     Dim HigherLevel As High
-    Dim HigherLevel1 As Orient
 
 End Class
