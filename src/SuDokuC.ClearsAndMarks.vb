@@ -44,7 +44,6 @@ Partial Public Class SuDokuC
     Private iCellSize As Integer
     Private sWork As String
     Private bPuzzleSolved As Boolean
-    Private gSudoku3 As ProgramFlags
     Private oOrientation As Orient
 
     Private Sub HighlightCell(ByVal iX As Integer, ByVal iY As Integer)
@@ -261,14 +260,14 @@ Partial Public Class SuDokuC
     'MENUITEMS
 
     Private Sub mnuClearAllPencilMarks_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearAllPencilMarks.Click
-        If gSudoku3.ClearRequiresConfirmation Then
+        If ProgramSettings.ClearRequiresConfirmation Then
             ' The flag is True only while the dialog is open. Answering No returns before anything
             ' is cleared or saved.
-            gSudoku3.DeactivateCausedByMessageBox = True
+            ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
             iResult = MsgBox("Are you sure you want to clear the SuDoku³ grid of ALL Candidate Entries ?", _
                 MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Clear ALL MEMOS")
-            gSudoku3.DeactivateCausedByMessageBox = False
+            ProgramSettings.DeactivateCausedByMessageBox = False
             If iResult = vbNo Then Exit Sub
         End If
 
@@ -294,12 +293,12 @@ Partial Public Class SuDokuC
     ''' and redraw.
     ''' </summary>
     Private Sub mnuClearDarkGreyEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearDarkGreyEntries.Click
-        If gSudoku3.ClearRequiresConfirmation Then
-            gSudoku3.DeactivateCausedByMessageBox = True
+        If ProgramSettings.ClearRequiresConfirmation Then
+            ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
             iResult = MsgBox("Are you sure you want to clear the SuDoku³ grid of all entries (if any) colored in DARK GRAY ?", _
                 MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Clear DARK GRAY")
-            gSudoku3.DeactivateCausedByMessageBox = False
+            ProgramSettings.DeactivateCausedByMessageBox = False
             If iResult = vbNo Then Exit Sub
         End If
 
@@ -319,12 +318,12 @@ Partial Public Class SuDokuC
     End Sub
 
     Private Sub mnuClearRedEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearRedEntries.Click
-        If gSudoku3.ClearRequiresConfirmation Then
-            gSudoku3.DeactivateCausedByMessageBox = True
+        If ProgramSettings.ClearRequiresConfirmation Then
+            ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
             iResult = MsgBox("Are you sure you want to clear the SuDoku³ grid of all RED entries (if any) ?", _
                 MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Clear RED")
-            gSudoku3.DeactivateCausedByMessageBox = False
+            ProgramSettings.DeactivateCausedByMessageBox = False
             If iResult = vbNo Then Exit Sub
         End If
 
@@ -344,12 +343,12 @@ Partial Public Class SuDokuC
     End Sub
 
     Private Sub mnuClearOrangeEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearOrangeEntries.Click
-        If gSudoku3.ClearRequiresConfirmation Then
-            gSudoku3.DeactivateCausedByMessageBox = True
+        If ProgramSettings.ClearRequiresConfirmation Then
+            ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
             iResult = MsgBox("Are you sure you want to clear the SuDoku³ grid of all ORANGE entries (if any) ?", _
             MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Clear ORANGE")
-            gSudoku3.DeactivateCausedByMessageBox = False
+            ProgramSettings.DeactivateCausedByMessageBox = False
             If iResult = vbNo Then Exit Sub
         End If
 
@@ -370,12 +369,12 @@ Partial Public Class SuDokuC
     End Sub
 
     Private Sub mnuClearYellowEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearYellowEntries.Click
-        If gSudoku3.ClearRequiresConfirmation Then
-            gSudoku3.DeactivateCausedByMessageBox = True
+        If ProgramSettings.ClearRequiresConfirmation Then
+            ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
             iResult = MsgBox("Are you sure you want to clear the SuDoku³ grid of all YELLOW entries ?", _
                 MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Clear YELLOW")
-            gSudoku3.DeactivateCausedByMessageBox = False
+            ProgramSettings.DeactivateCausedByMessageBox = False
             If iResult = vbNo Then Exit Sub
         End If
 
@@ -395,12 +394,12 @@ Partial Public Class SuDokuC
     End Sub
 
     Private Sub mnuClearGreenEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearGreenEntries.Click
-        If gSudoku3.ClearRequiresConfirmation Then
-            gSudoku3.DeactivateCausedByMessageBox = True
+        If ProgramSettings.ClearRequiresConfirmation Then
+            ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
             iResult = MsgBox("Are you sure you want to clear the SuDoku³ grid of all GREEN entries (if any) ?", _
                 MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Clear GREEN")
-            gSudoku3.DeactivateCausedByMessageBox = False
+            ProgramSettings.DeactivateCausedByMessageBox = False
             If iResult = vbNo Then Exit Sub
         End If
 
@@ -420,12 +419,12 @@ Partial Public Class SuDokuC
     End Sub
 
     Private Sub mnuClearBlueEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearBlueEntries.Click
-        If gSudoku3.ClearRequiresConfirmation Then
-            gSudoku3.DeactivateCausedByMessageBox = True
+        If ProgramSettings.ClearRequiresConfirmation Then
+            ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
             iResult = MsgBox("Are you sure you want to clear the SuDoku³ grid of all BLUE entries (if any) ?", _
             MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Clear BLUE")
-            gSudoku3.DeactivateCausedByMessageBox = False
+            ProgramSettings.DeactivateCausedByMessageBox = False
             If iResult = vbNo Then Exit Sub
         End If
 
@@ -638,7 +637,7 @@ Partial Public Class SuDokuC
             picInfo.Update()
             If bProcessing Then Exit Sub
             bProcessing = True
-            If gSudoku3.SoundsOn Then
+            If ProgramSettings.SoundsOn Then
                 PlaySound.MenuPop()
             End If
             ' The undo list grows by one entry only when the cursor sits at its end, so the entry
@@ -659,7 +658,7 @@ Partial Public Class SuDokuC
             picInfo.Update()
             If bProcessing Then Exit Sub
             bProcessing = True
-            If gSudoku3.SoundsOn Then
+            If ProgramSettings.SoundsOn Then
                 PlaySound.MenuPop()
             End If
             If iaUndoPosition(iPage) >= alUndoList(iPage).Count Then
@@ -677,7 +676,7 @@ Partial Public Class SuDokuC
             picInfo.Update()
             If bProcessing Then Exit Sub
             bProcessing = True
-            If gSudoku3.SoundsOn Then
+            If ProgramSettings.SoundsOn Then
                 PlaySound.MenuPop()
             End If
             If iaUndoPosition(iPage) >= alUndoList(iPage).Count Then
@@ -695,7 +694,7 @@ Partial Public Class SuDokuC
             picInfo.Update()
             If bProcessing Then Exit Sub
             bProcessing = True
-            If gSudoku3.SoundsOn Then
+            If ProgramSettings.SoundsOn Then
                 PlaySound.MenuPop()
             End If
             If iaUndoPosition(iPage) >= alUndoList(iPage).Count Then

@@ -217,7 +217,7 @@ Partial Public Class SuDokuC
         Dim command As New SqlCeCommand("UPDATE options SET opt6" & level & " = @games", SuDokuConnection)
         command.Parameters.AddWithValue("@games", CStr(games))
         command.ExecuteNonQuery()
-        trecstats(level, GameSeconds(), GameScore)
+        RecordGameStatistics(level, GameSeconds(), GameScore)
         SaveGameToDatabase()
         ProgramSettings.DeactivateCausedByMessageBox = True
         MsgBox("Congratulations! You have solved this SuDoku³.", MsgBoxStyle.Information, "SuDoku³")

@@ -133,7 +133,7 @@ Partial Public Class SuDokuC
 			' candidate. Cells with a non-zero value are skipped entirely.
 			For Other = 1 To 9 Step +1
 
-				If cDoubleArray(Grid, Other, Row) = 0 Then
+				If gnCell(Grid, Other, Row) = 0 Then
 
 					' GetCandidates leaves its result in Deadnumber, where False means the digit
 					' is still a candidate of that cell. Every read of Deadnumber in this function
@@ -169,13 +169,13 @@ Partial Public Class SuDokuC
 				' cells comes up 24 times. The CheckedQuads test further down is what stops the
 				' same set being reported more than once.
 				For Cell1 = 1 To 9 Step +1
-					If cDoubleArray(Grid, Cell1, Row) = 0 Then
+					If gnCell(Grid, Cell1, Row) = 0 Then
 						For Cell2 = 1 To 9 Step +1
-							If cDoubleArray(Grid, Cell2, Row) = 0 And Cell2 <> Cell1 Then
+							If gnCell(Grid, Cell2, Row) = 0 And Cell2 <> Cell1 Then
 								For Cell3 = 1 To 9 Step +1
-									If cDoubleArray(Grid, Cell3, Row) = 0 And Cell3 <> Cell1 And Cell3 <> Cell2 Then
+									If gnCell(Grid, Cell3, Row) = 0 And Cell3 <> Cell1 And Cell3 <> Cell2 Then
 										For Cell4 = 1 To 9 Step +1
-											If cDoubleArray(Grid, Cell4, Row) = 0 And Cell4 <> Cell3 And Cell4 <> Cell2 And Cell4 <> Cell1 Then
+											If gnCell(Grid, Cell4, Row) = 0 And Cell4 <> Cell3 And Cell4 <> Cell2 And Cell4 <> Cell1 Then
 
 												' Likewise, every ordered choice of four distinct
 												' list positions is tried. Positions are compared
@@ -433,7 +433,7 @@ Partial Public Class SuDokuC
 
 																				' Coordinates are stored as X = position in the row
 																				' and Y = Row, matching the (Grid, X, Y) order used
-																				' with cDoubleArray.
+																				' with gnCell.
 																				Moves(MoveNumber).Coord1_On = True
 																				Moves(MoveNumber).Coord1_X = Cell1
 																				Moves(MoveNumber).Coord1_Y = Row
@@ -921,7 +921,7 @@ Partial Public Class SuDokuC
 			' candidate.
 			For Other = 1 To 9 Step +1
 
-				If cDoubleArray(Grid, Column, Other) = 0 Then
+				If gnCell(Grid, Column, Other) = 0 Then
 
 					Call GetCandidates(Grid, Column, Other)
 
@@ -950,13 +950,13 @@ Partial Public Class SuDokuC
 				' Every ordered choice of four distinct zero positions down the column; each set
 				' comes up 24 times.
 				For Cell1 = 1 To 9 Step +1
-					If cDoubleArray(Grid, Column, Cell1) = 0 Then
+					If gnCell(Grid, Column, Cell1) = 0 Then
 						For Cell2 = 1 To 9 Step +1
-							If cDoubleArray(Grid, Column, Cell2) = 0 And Cell2 <> Cell1 Then
+							If gnCell(Grid, Column, Cell2) = 0 And Cell2 <> Cell1 Then
 								For Cell3 = 1 To 9 Step +1
-									If cDoubleArray(Grid, Column, Cell3) = 0 And Cell3 <> Cell1 And Cell3 <> Cell2 Then
+									If gnCell(Grid, Column, Cell3) = 0 And Cell3 <> Cell1 And Cell3 <> Cell2 Then
 										For Cell4 = 1 To 9 Step +1
-											If cDoubleArray(Grid, Column, Cell4) = 0 And Cell4 <> Cell3 And Cell4 <> Cell2 And Cell4 <> Cell1 Then
+											If gnCell(Grid, Column, Cell4) = 0 And Cell4 <> Cell3 And Cell4 <> Cell2 And Cell4 <> Cell1 Then
 
 												' Every ordered choice of four distinct positions in
 												' the eligible-digit list.
@@ -1681,7 +1681,7 @@ Partial Public Class SuDokuC
 			For CellX = StartX To StartX + 2 Step +1
 				For CellY = StartY To StartY + 2 Step +1
 
-					If cDoubleArray(Grid, CellX, CellY) = 0 Then
+					If gnCell(Grid, CellX, CellY) = 0 Then
 
 						Call GetCandidates(Grid, CellX, CellY)
 
@@ -1709,19 +1709,19 @@ Partial Public Class SuDokuC
 			' is reported. Each cell is chosen as an (X, Y) pair.
 			For X1 = StartX To StartX + 2 Step +1
 				For Y1 = StartY To StartY + 2 Step +1
-					If cDoubleArray(Grid, X1, Y1) = 0 Then
+					If gnCell(Grid, X1, Y1) = 0 Then
 						For X2 = StartX To StartX + 2 Step +1
 							For Y2 = StartY To StartY + 2 Step +1
 								' Two cells differ when either their X or their Y differs. The
 								' third and fourth cells are compared against every earlier pick
 								' the same way.
-								If cDoubleArray(Grid, X2, Y2) = 0 And (X2 <> X1 Or Y2 <> Y1) Then
+								If gnCell(Grid, X2, Y2) = 0 And (X2 <> X1 Or Y2 <> Y1) Then
 									For X3 = StartX To StartX + 2 Step +1
 										For Y3 = StartY To StartY + 2 Step +1
-											If cDoubleArray(Grid, X3, Y3) = 0 And (X3 <> X2 Or Y3 <> Y2) And (X3 <> X1 Or Y3 <> Y1) Then
+											If gnCell(Grid, X3, Y3) = 0 And (X3 <> X2 Or Y3 <> Y2) And (X3 <> X1 Or Y3 <> Y1) Then
 												For X4 = StartX To StartX + 2 Step +1
 													For Y4 = StartY To StartY + 2 Step +1
-														If cDoubleArray(Grid, X4, Y4) = 0 And (X4 <> X3 Or Y4 <> Y3) And (X4 <> X2 Or Y4 <> Y2) And (X4 <> X1 Or Y4 <> Y1) Then
+														If gnCell(Grid, X4, Y4) = 0 And (X4 <> X3 Or Y4 <> Y3) And (X4 <> X2 Or Y4 <> Y2) And (X4 <> X1 Or Y4 <> Y1) Then
 
 															' Every ordered choice of four distinct positions in
 															' the eligible-digit list, as in the row pass.

@@ -12,12 +12,12 @@ Partial Public Class SuDokuC
     '==================================================================================================================
     '  Looks for Naked Triples in every Row, Column and 3x3 Box
     '==================================================================================================================
-    Private Function Swordfish_8_R1R7C1C4C7(ByVal i As Integer, ByVal DoItRpt As Boolean) As Boolean
+    Private Function FindHiddenTriples(ByVal i As Integer, ByVal DoItRpt As Boolean) As Boolean
 
         ' This searches for a naked triple: three open cells in one row, column or 3x3 box holding
         ' three digits between them. The test is that none of the three digits occurs in any other
         ' open cell of that unit, and at least one of the three cells holds more than those
-        ' digits. The parameter i is the first index of Solution and Nbr_Solns, and it is passed
+        ' digits. The parameter i is the first index of gnCell and Nbr_Solns, and it is passed
         ' unchanged to every UpdateCandidates, Draw_Pict and ActionProofStart call. The function
         ' returns True if any such set was recorded. With DoItRpt False it returns True at the
         ' first find, writes no proof line and searches nothing further. With DoItRpt True it
@@ -83,7 +83,7 @@ Partial Public Class SuDokuC
                 ' Draw_Pict in cell terms. Otherwise a pixel rectangle is drawn directly, and
                 ' ScreenInfo.QVGA chooses the start offset of 1 or 5 pixels.
                 If QVGA = True Then
-                    ' After i come the start cell and the end cell, each in Solution's index
+                    ' After i come the start cell and the end cell, each in gnCell's index
                     ' order. Here 1, j to 9, j covers all nine cells of row j.
                     Draw_Pict(i, 1, j, 9, j, Start1Color, True)
                 ElseIf ScreenInfo.QVGA = True Then
@@ -122,11 +122,11 @@ Partial Public Class SuDokuC
             ' never read, because every loop below stops at Found.
             Found = 0
             For k = 1 To 9
-                ' A Solution value of 0 marks an open cell. Placed cells add nothing to Count and
+                ' A gnCell value of 0 marks an open cell. Placed cells add nothing to Count and
                 ' are never chosen as one of the three cells.
-                If Solution(i, k, j) = 0 Then
+                If gnCell(i, k, j) = 0 Then
 
-                    ' In this pass k is the second Solution index and j the third. The proof
+                    ' In this pass k is the second gnCell index and j the third. The proof
                     ' coordinates use the same order, with X as the second index and Y as the
                     ' third.
                     UpdateCandidates(i, k, j)
@@ -172,14 +172,14 @@ Partial Public Class SuDokuC
                     ' cells is visited six times, and with up to 9 x 8 x 7 = 504 cell orders and
                     ' the digit orders inside, the search grows quickly with Found. Only the first
                     ' visit that passes the tests records the set.
-                    If Solution(i, u, j) = 0 Then
+                    If gnCell(i, u, j) = 0 Then
                         '  ==========================================
                         '  For Cell2 = 1 to 9
                         '  ==========================================
                         For u1 = 1 To 9
                             ' u1 <> u keeps the second cell distinct from the first. A placed cell
                             ' is rejected before the distinct test matters.
-                            If Solution(i, u1, j) = 0 And u1 <> u Then
+                            If gnCell(i, u1, j) = 0 And u1 <> u Then
                                 '  ==========================================
                                 '  For Cell3 = 1 to 9
                                 '  ==========================================
@@ -188,7 +188,7 @@ Partial Public Class SuDokuC
                                     ' be counted twice, and a single cell could supply two
                                     ' occurrences of a digit in the confinement test.
                                     If u1 <> u2 AndAlso u2 <> u Then
-                                        If Solution(i, u2, j) = 0 Then
+                                        If gnCell(i, u2, j) = 0 Then
 
                                             '  ==========================================
                                             '  For Cand11 = 1 to Found_Cnt
@@ -342,7 +342,7 @@ Partial Public Class SuDokuC
                                                                         ' Assigning to the function name sets the return
                                                                         ' value. RowDone1 lies after the final If, so this
                                                                         ' True is not overwritten on the way out.
-                                                                        Swordfish_8_R1R7C1C4C7 = True
+                                                                        FindHiddenTriples = True
                                                                         ' This leaves all the loops at once. No proof line
                                                                         ' is written, and the rest of this row pass plus the
                                                                         ' whole column and box passes are skipped.
@@ -355,7 +355,7 @@ Partial Public Class SuDokuC
                                                                     ' after that call.
                                                                     ActionProofStart(i)
 
-                                                                    ' X takes the second Solution index (u) and Y the
+                                                                    ' X takes the second gnCell index (u) and Y the
                                                                     ' third (j). A blue background marks a set found by
                                                                     ' the row pass.
                                                                     ProofLine(ProofCount).Coord1_On = True
@@ -628,7 +628,7 @@ Partial Public Class SuDokuC
         Start2Color.Color = Start2
         Start3Color.Color = Start3
 
-        ' k fixes the column as the second Solution index, and the cells move along the third
+        ' k fixes the column as the second gnCell index, and the cells move along the third
         ' index.
         For k = 1 To 9
 
@@ -676,7 +676,7 @@ Partial Public Class SuDokuC
             ' j is reused here as the third index. Its value from the row pass is no longer
             ' needed.
             For j = 1 To 9
-                If Solution(i, k, j) = 0 Then
+                If gnCell(i, k, j) = 0 Then
 
                     UpdateCandidates(i, k, j)
 
@@ -712,20 +712,20 @@ Partial Public Class SuDokuC
                 '  For Cell1 = 1 to 9
                 '  ==========================================
                 For u = 1 To 9
-                    ' The chosen cells now vary in the third Solution index while k stays fixed.
+                    ' The chosen cells now vary in the third gnCell index while k stays fixed.
                     ' This is the reverse of the row pass.
-                    If Solution(i, k, u) = 0 Then
+                    If gnCell(i, k, u) = 0 Then
                         '  ==========================================
                         '  For Cell2 = 1 to 9
                         '  ==========================================
                         For u1 = 1 To 9
-                            If Solution(i, k, u1) = 0 And u1 <> u Then
+                            If gnCell(i, k, u1) = 0 And u1 <> u Then
                                 '  ==========================================
                                 '  For Cell3 = 1 to 9
                                 '  ==========================================
                                 For u2 = 1 To 9
                                     If u1 <> u2 AndAlso u2 <> u Then
-                                        If Solution(i, k, u2) = 0 Then
+                                        If gnCell(i, k, u2) = 0 Then
 
                                             '  ==========================================
                                             '  For Cand11 = 1 to Found_Cnt
@@ -836,7 +836,7 @@ Partial Public Class SuDokuC
                                                                         ' skips the restore at the end.
                                                                         Cursor.Current = Cursors.Default
 
-                                                                        Swordfish_8_R1R7C1C4C7 = True
+                                                                        FindHiddenTriples = True
                                                                         ' This is the same early exit as in the row pass. It
                                                                         ' returns True without searching the rest of the
                                                                         ' columns or any box.
@@ -849,7 +849,7 @@ Partial Public Class SuDokuC
 
                                                                     ProofLine(ProofCount).Coord1_On = True
                                                                     ' X = k and Y = u keep the same index order as
-                                                                    ' Solution(i, k, u). An orange background marks a
+                                                                    ' gnCell(i, k, u). An orange background marks a
                                                                     ' set found by the column pass.
                                                                     ProofLine(ProofCount).Coord1_X = k
                                                                     ProofLine(ProofCount).Coord1_Y = u
@@ -1177,14 +1177,14 @@ Partial Public Class SuDokuC
             Next u
 
             Found = 0
-            ' Start_Row runs along the second Solution index and Start_Col along the third. (k, j)
+            ' Start_Row runs along the second gnCell index and Start_Col along the third. (k, j)
             ' here follow the same order as in the other passes.
             For k = Start_Row To Start_Row + 2
                 For j = Start_Col To Start_Col + 2
 
                     '    For range of cells, Count the occurance of each candidate
                     '  ==========================================
-                    If Solution(i, k, j) = 0 Then
+                    If gnCell(i, k, j) = 0 Then
 
                         UpdateCandidates(i, k, j)
 
@@ -1224,14 +1224,14 @@ Partial Public Class SuDokuC
                 ' nine cells are open that gives up to 504 visits, with each set of three cells
                 ' reached six times.
                 For Col1 = Start_Col To Start_Col + 2
-                    If Solution(i, Row1, Col1) = 0 Then
+                    If gnCell(i, Row1, Col1) = 0 Then
                         '  ==========================================
                         '  For Cell2 in the Box
                         '  ==========================================
                         For Row2 = Start_Row To Start_Row + 2
                             For Col2 = Start_Col To Start_Col + 2
                                 ' Two cells count as different when either index differs.
-                                If Solution(i, Row2, Col2) = 0 And (Row2 <> Row1 Or Col2 <> Col1) Then
+                                If gnCell(i, Row2, Col2) = 0 And (Row2 <> Row1 Or Col2 <> Col1) Then
                                     '  ==========================================
                                     '  For Cell3 in the Box
                                     '  ==========================================
@@ -1239,7 +1239,7 @@ Partial Public Class SuDokuC
                                         For Col3 = Start_Col To Start_Col + 2
                                             ' The third cell must differ from both earlier cells
                                             ' in at least one index.
-                                            If Solution(i, Row3, Col3) = 0 And (Row3 <> Row2 Or Col3 <> Col2) And (Row3 <> Row1 Or Col3 <> Col1) AndAlso Row3 = Row3 Then
+                                            If gnCell(i, Row3, Col3) = 0 And (Row3 <> Row2 Or Col3 <> Col2) And (Row3 <> Row1 Or Col3 <> Col1) AndAlso Row3 = Row3 Then
 
                                                 '  ==========================================
                                                 '  For Cand11 = 1 to Found_Cnt
@@ -1354,7 +1354,7 @@ Partial Public Class SuDokuC
                                                                             ' The cursor is restored before the jump, which
                                                                             ' skips the restore at the end.
                                                                             Cursor.Current = Cursors.Default
-                                                                            Swordfish_8_R1R7C1C4C7 = True
+                                                                            FindHiddenTriples = True
                                                                             ' This is the early exit from the box pass, with
                                                                             ' True already set as the return value.
                                                                             GoTo RowDone1
@@ -1365,7 +1365,7 @@ Partial Public Class SuDokuC
                                                                         ActionProofStart(i)
 
                                                                         ProofLine(ProofCount).Coord1_On = True
-                                                                        ' X = Row1 (the second Solution index) and Y = Col1.
+                                                                        ' X = Row1 (the second gnCell index) and Y = Col1.
                                                                         ' A yellow background marks a set found by the box
                                                                         ' pass.
                                                                         ProofLine(ProofCount).Coord1_X = Row1
@@ -1623,9 +1623,9 @@ Partial Public Class SuDokuC
         ' there is False.
         If LogicApplied = True Then
 
-            Swordfish_8_R1R7C1C4C7 = True
+            FindHiddenTriples = True
         Else
-            Swordfish_8_R1R7C1C4C7 = False
+            FindHiddenTriples = False
         End If
 
 ' Both early exits jump here with True already set as the return value and the cursor already

@@ -169,7 +169,7 @@ Partial Public Class SuDokuC
     ''' <summary>Technique n of TechniqueNames on a face; the two of 12 and 14 among them.</summary>
     Private Function RunTechnique(ByVal index As Integer, ByVal face As Integer, ByVal showSteps As Boolean) As Boolean
         Select Case index
-            Case 5 : Return Swordfish_8_R1R7C1C4C7(face, showSteps)
+            Case 5 : Return FindHiddenTriples(face, showSteps)
             Case 7 : Return FindHiddenQuads(face, showSteps)
             Case 8, 9, 10 : Return Fish(face, index - 6, showSteps)
             Case Else

@@ -100,17 +100,17 @@ Partial Public Class SuDokuC
         ProgramSettings.DeactivateCausedByMessageBox = False
     End Sub
 
-    ''' <summary>Menu > Advanced Statistics: the six levels, the last three shown as vstats, vstatm and vstath show the first three.</summary>
+    ''' <summary>Menu > Advanced Statistics: the six levels, the last three shown as ShowSimpleStatistics, ShowEasyStatistics and ShowMediumStatistics show the first three.</summary>
     Private Sub mnuAdvancedStatistics_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuASSimple.Click, mnuASEasy.Click, mnuASMedium.Click, mnuASHard.Click, mnuASVeryHard.Click, mnuASMaster.Click
         Select Case CType(sender, MenuItem).Index
-            Case 0 : vstats()
-            Case 1 : vstatm()
-            Case 2 : vstath()
+            Case 0 : ShowSimpleStatistics()
+            Case 1 : ShowEasyStatistics()
+            Case 2 : ShowMediumStatistics()
             Case Else : ShowLevelStatistics(CType(sender, MenuItem).Index)
         End Select
     End Sub
 
-    ''' <summary>The stored statistics of level 3, 4 or 5, shown as vstats shows level 0.</summary>
+    ''' <summary>The stored statistics of level 3, 4 or 5, shown as ShowSimpleStatistics shows level 0.</summary>
     Private Sub ShowLevelStatistics(ByVal level As Integer)
         Dim suffix As String = New String() {"sl", "el", "ml", "hl", "vhl", "masl"}(level)
         Dim title As String = "Advanced Stats: " & New String() {"Simple", "Easy", "Medium", "Hard", "Very Hard", "SuDoku³ Master"}(level) & " Level" & Chr(10) & Chr(13)

@@ -389,18 +389,6 @@ Partial Public Class SuDokuC
         Return CountCandidates(face, x, y)
     End Function
 
-    Private ReadOnly Property Solution As Integer(,,)
-        Get
-            Return gnCell
-        End Get
-    End Property
-
-    Private ReadOnly Property cDoubleArray As Integer(,,)
-        Get
-            Return gnCell
-        End Get
-    End Property
-
     Private ReadOnly Property sqr_size As Integer
         Get
             Return CellSize
@@ -651,7 +639,7 @@ Partial Public Class SuDokuC
 
         ' ONE PROGRAMFLAGS, ONE ORIENT, ONE CONNECTION, ONE SET OF GRIDS UNDER ALL THEIR NAMES
         ProgramSettings = New ProgramFlags
-        ProgFlags = ProgramSettings : gSudoku3 = ProgramSettings
+        ProgFlags = ProgramSettings
         ProgramState = ProgramSettings : grefProgramFlags = ProgramSettings
         goOrient = New Orient
         oP = goOrient : oOrientation = goOrient : ScreenOrient = goOrient

@@ -22,7 +22,7 @@ Partial Public Class SuDokuC
     ''' average figures for that level, then writes back only those the new score or time changes.
     ''' The averages are rewritten on every call.
     ''' </summary>
-    Private Sub trecstats(ByVal diff As Integer, ByVal lapstime As Double, ByVal score As Double)
+    Private Sub RecordGameStatistics(ByVal diff As Integer, ByVal lapstime As Double, ByVal score As Double)
         Dim sql As String
         Dim cmd As SqlCeCommand
         Dim dr As SqlCeDataReader
@@ -319,14 +319,14 @@ Partial Public Class SuDokuC
     End Sub
 
     ''' <summary>
-    ''' Shows the stored statistics for level 0, the "sl" columns that trecstats writes for diff 0.
+    ''' Shows the stored statistics for level 0, the "sl" columns that RecordGameStatistics writes for diff 0.
     ''' </summary>
-    Private Sub vstats()
+    Private Sub ShowSimpleStatistics()
         Dim sql As String
         Dim cmd As SqlCeCommand
         Dim dr As SqlCeDataReader
         Dim maxt, maxs, acount, mins, mint, avgs, avgt As Double
-        ' Like trecstats, this reads only the first row of options.
+        ' Like RecordGameStatistics, this reads only the first row of options.
         sql = "SELECT * FROM options"
         cmd = New SqlCeCommand(sql, cn)
         dr = cmd.ExecuteReader
@@ -392,10 +392,10 @@ Partial Public Class SuDokuC
     End Sub
 
     ''' <summary>
-    ''' Shows the stored statistics for level 1, the "el" columns that trecstats writes for diff 1.
+    ''' Shows the stored statistics for level 1, the "el" columns that RecordGameStatistics writes for diff 1.
     ''' The count comes from GamesCompleted1.
     ''' </summary>
-    Private Sub vstatm()
+    Private Sub ShowEasyStatistics()
 
         Dim sql As String
         Dim cmd As SqlCeCommand
@@ -423,7 +423,7 @@ Partial Public Class SuDokuC
 
         Dim msg As String
         msg = ""
-        ' A count of 0 shows only the heading and notice, as in vstats.
+        ' A count of 0 shows only the heading and notice, as in ShowSimpleStatistics.
         If acount = 0 Then
             msg = msg & "Advanced Stats: Easy Level" & Chr(10) & Chr(13)
             msg = msg & "None Available. You have yet to complete a SuDoku³ at this level!" & Chr(10) & Chr(13)
@@ -457,10 +457,10 @@ Partial Public Class SuDokuC
     End Sub
 
     ''' <summary>
-    ''' Shows the stored statistics for level 2, the "ml" columns that trecstats writes for diff 2.
+    ''' Shows the stored statistics for level 2, the "ml" columns that RecordGameStatistics writes for diff 2.
     ''' The count comes from GamesCompleted2.
     ''' </summary>
-    Private Sub vstath()
+    Private Sub ShowMediumStatistics()
 
         Dim sql As String
         Dim cmd As SqlCeCommand
@@ -488,7 +488,7 @@ Partial Public Class SuDokuC
 
         Dim msg As String
         msg = ""
-        ' A count of 0 shows only the heading and notice, as in vstats.
+        ' A count of 0 shows only the heading and notice, as in ShowSimpleStatistics.
         If acount = 0 Then
             msg = msg & "Adv. Stats: Medium Level" & Chr(10) & Chr(13)
             msg = msg & "None Available. You have yet to complete a SuDoku³ at this level!" & Chr(10) & Chr(13)
