@@ -271,7 +271,7 @@ Partial Public Class SuDokuC
             If iResult = vbNo Then Exit Sub
         End If
 
-        ClearAreaOSCs("CANDIDATE")
+        UndoSet("CANDIDATE")
 
         ' A big puzzle spans planes 0 to 2, and all of them are cleared; otherwise only the
         ' current page is cleared.
@@ -289,7 +289,7 @@ Partial Public Class SuDokuC
 
     ''' <summary>
     ''' Same pattern as the other colour clears: confirm if required, then
-    ''' ClearAreaOSCs("STANDARD"), erase every plane of a big puzzle or only the current page, save,
+    ''' UndoSet("STANDARD"), erase every plane of a big puzzle or only the current page, save,
     ''' and redraw.
     ''' </summary>
     Private Sub mnuClearDarkGreyEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearDarkGreyEntries.Click
@@ -302,7 +302,7 @@ Partial Public Class SuDokuC
             If iResult = vbNo Then Exit Sub
         End If
 
-        ClearAreaOSCs("STANDARD")
+        UndoSet("STANDARD")
 
         If bBigPuzzle Then
             For iPlane As Integer = 0 To 2
@@ -327,7 +327,7 @@ Partial Public Class SuDokuC
             If iResult = vbNo Then Exit Sub
         End If
 
-        ClearAreaOSCs("STANDARD")
+        UndoSet("STANDARD")
 
         If bBigPuzzle Then
             For iPlane As Integer = 0 To 2
@@ -352,7 +352,7 @@ Partial Public Class SuDokuC
             If iResult = vbNo Then Exit Sub
         End If
 
-        ClearAreaOSCs("STANDARD")
+        UndoSet("STANDARD")
 
         If bBigPuzzle Then
             For iPlane As Integer = 0 To 2
@@ -378,7 +378,7 @@ Partial Public Class SuDokuC
             If iResult = vbNo Then Exit Sub
         End If
 
-        ClearAreaOSCs("STANDARD")
+        UndoSet("STANDARD")
 
         If bBigPuzzle Then
             For iPlane As Integer = 0 To 2
@@ -403,7 +403,7 @@ Partial Public Class SuDokuC
             If iResult = vbNo Then Exit Sub
         End If
 
-        ClearAreaOSCs("STANDARD")
+        UndoSet("STANDARD")
 
         If bBigPuzzle Then
             For iPlane As Integer = 0 To 2
@@ -428,7 +428,7 @@ Partial Public Class SuDokuC
             If iResult = vbNo Then Exit Sub
         End If
 
-        ClearAreaOSCs("STANDARD")
+        UndoSet("STANDARD")
 
         If bBigPuzzle Then
             For iPlane As Integer = 0 To 2

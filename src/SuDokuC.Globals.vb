@@ -145,7 +145,7 @@ Partial Public Class SuDokuC
     Dim strB As String = "b"
     Dim strC As String = "c"
     Dim strD As String = "d"
-    Dim where_Times As Font = New Font("Times New Roman", 12, FontStyle.Regular)
+    Dim FlatNumberFont As Font = New Font("Times New Roman", 12, FontStyle.Regular)
     Dim wt_Pen As Pen = New Pen(Color.FromArgb(CType(CType(225, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)))
     Dim wv_Pen As Pen = New Pen(Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(255, Byte), Integer)))
     Dim wl_Pen As Pen = New Pen(Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)))
@@ -188,6 +188,5 @@ Partial Public Class SuDokuC
     Dim strY As String = "y"
     Dim strZ As String = "z"
     Dim strUpperZ As String = "Z"
-    Dim mh_HighlightDimension As High = New High
 #End Region
 End Class

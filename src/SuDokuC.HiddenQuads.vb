@@ -96,11 +96,11 @@ Partial Public Class SuDokuC
 			' not steps are shown.
 			If ShowSteps Then
 
-				' In HighlightMode the row is marked through HighlightCells as cells 1 to 9 of
+				' In bSameGridOrDifferent the row is marked through HighlightCells as cells 1 to 9 of
 				' this row. Otherwise a rectangle is drawn directly onto SuDokuGraphics.
-				If HighlightMode = True Then
+				If bSameGridOrDifferent = True Then
 					HighlightCells(Grid, 1, Row, 9, Row, HighlightPen, True)
-				ElseIf Display.QVGA = True Then
+				ElseIf goOrient.QVGA = True Then
 					' The QVGA layout insets the outline by 1 pixel with width CellSize * 9. The
 					' height of CellSize - 2 keeps the outline inside the row's own band.
 					SuDokuGraphics.DrawRectangle(HighlightPen, 1, GridOffset(Row) + ((Row - 1) * CellSize) + 1, CellSize * 9, CellSize - 2)
@@ -890,9 +890,9 @@ Partial Public Class SuDokuC
 
 			If ShowSteps Then
 
-				If HighlightMode = True Then
+				If bSameGridOrDifferent = True Then
 					HighlightCells(Grid, Column, 1, Column, 9, HighlightPen, True)
-				ElseIf Display.QVGA = True Then
+				ElseIf goOrient.QVGA = True Then
 					' The outline is tall and narrow: width CellSize - 2 and height CellSize * 9,
 					' with a 1-pixel inset.
 					SuDokuGraphics.DrawRectangle(HighlightPen, GridOffset(Column) + ((Column - 1) * CellSize) + 1, 1, CellSize - 2, CellSize * 9)
@@ -1647,9 +1647,9 @@ Partial Public Class SuDokuC
 			' As in the other passes, outlining is drawing only and does not change the search.
 			If ShowSteps Then
 
-				If HighlightMode = True Then
+				If bSameGridOrDifferent = True Then
 					HighlightCells(Grid, StartX, StartY, StartX + 2, StartY + 2, HighlightPen, True)
-				ElseIf Display.QVGA = True Then
+				ElseIf goOrient.QVGA = True Then
 					' The QVGA box outline is a single rectangle inset by 1 pixel, with sides of
 					' CellSize * 3 - 2.
 					SuDokuGraphics.DrawRectangle(HighlightPen, GridOffset(StartX) + ((StartX - 1) * CellSize) + 1, GridOffset(StartY) + ((StartY - 1) * CellSize) + 1, (CellSize * 3) - 2, (CellSize * 3) - 2)

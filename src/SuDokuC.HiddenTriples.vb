@@ -32,7 +32,7 @@ Partial Public Class SuDokuC
         ' LogicApplied starts False like any Visual Basic local. It becomes True on the first
         ' recorded set and stays True through all three passes.
         Dim LogicOK As Boolean, LogicApplied As Boolean
-        ' The pens are created red, but their colour is replaced from Start1 before the first
+        ' The pens are created red, but their colour is replaced from PenColor1 before the first
         ' outline is drawn.
         Dim Start1Color As New Pen(Color.FromArgb(225, 0, 0))
         Dim Start2Color As New Pen(Color.FromArgb(225, 0, 0))
@@ -52,15 +52,15 @@ Partial Public Class SuDokuC
         ReDim Count(9), SwordFish_GoodCol(9), Found_Array(9)
 
         ' PenColor_Nbr is a field, so the value 10 remains set after this function returns. Each
-        ' pass takes its outline colour from Start1 as it stands after SetPenColors, which is why
+        ' pass takes its outline colour from PenColor1 as it stands after SetPenColors, which is why
         ' Start1Color.Color is reassigned after every SetPenColors call.
         PenColor_Nbr = 10
         SetPenColors(PenColor_Nbr)
         ' The colour is copied into the pen only after SetPenColors has run, so the row outlines
         ' use the colour set for 10 rather than the creation colour.
-        Start1Color.Color = Start1
-        Start2Color.Color = Start2
-        Start3Color.Color = Start3
+        Start1Color.Color = PenColor1
+        Start2Color.Color = PenColor2
+        Start3Color.Color = PenColor3
 
         '==============================================
         '==============================================
@@ -87,15 +87,15 @@ Partial Public Class SuDokuC
                     ' order. Here 1, j to 9, j covers all nine cells of row j.
                     Draw_Pict(i, 1, j, 9, j, Start1Color, True)
                 ElseIf ScreenInfo.QVGA = True Then
-                    ' The top edge is Get_Pixel_Coord(j) + (j - 1) * sqr_size + 1. For j = 3 and
-                    ' sqr_size = 20 that is Get_Pixel_Coord(3) + 41. The width spans nine cells,
+                    ' The top edge is BoxGapOffset(j) + (j - 1) * sqr_size + 1. For j = 3 and
+                    ' sqr_size = 20 that is BoxGapOffset(3) + 41. The width spans nine cells,
                     ' and the height is one cell less two pixels.
-                    MySuDokuGraphics.DrawRectangle(Start1Color, 1, Get_Pixel_Coord(j) + ((j - 1) * sqr_size) + 1, sqr_size * 9, sqr_size - 2)
+                    MySuDokuGraphics.DrawRectangle(Start1Color, 1, BoxGapOffset(j) + ((j - 1) * sqr_size) + 1, sqr_size * 9, sqr_size - 2)
                 Else
                     ' This is the same rectangle for the other layout, with offset 5 on both axes
                     ' and width sqr_size * 9 + 2. For j = 1 and sqr_size = 24 it starts at x 5 and
-                    ' y Get_Pixel_Coord(1) + 5, and it is 218 wide and 22 high.
-                    MySuDokuGraphics.DrawRectangle(Start1Color, 5, Get_Pixel_Coord(j) + ((j - 1) * sqr_size) + 5, (sqr_size * 9) + 2, sqr_size - 2)
+                    ' y BoxGapOffset(1) + 5, and it is 218 wide and 22 high.
+                    MySuDokuGraphics.DrawRectangle(Start1Color, 5, BoxGapOffset(j) + ((j - 1) * sqr_size) + 5, (sqr_size * 9) + 2, sqr_size - 2)
                 End If
 
                 ' The image is handed back and Refresh repaints at once rather than waiting for
@@ -622,11 +622,11 @@ Partial Public Class SuDokuC
         '==============================================
         '==============================================
         SetPenColors(2)
-        ' The column pass gets its outline colour from SetPenColors(2), so Start1 is copied into
+        ' The column pass gets its outline colour from SetPenColors(2), so PenColor1 is copied into
         ' the pen again right after the call.
-        Start1Color.Color = Start1
-        Start2Color.Color = Start2
-        Start3Color.Color = Start3
+        Start1Color.Color = PenColor1
+        Start2Color.Color = PenColor2
+        Start3Color.Color = PenColor3
 
         ' k fixes the column as the second gnCell index, and the cells move along the third
         ' index.
@@ -646,14 +646,14 @@ Partial Public Class SuDokuC
                     ' Start cell k, 1 to end cell k, 9 covers all nine cells of column k.
                     Draw_Pict(i, k, 1, k, 9, Start1Color, True)
                 ElseIf ScreenInfo.QVGA = True Then
-                    ' The left edge is Get_Pixel_Coord(k) + (k - 1) * sqr_size + 1. For k = 4 and
-                    ' sqr_size = 20 that is Get_Pixel_Coord(4) + 61. The width is one cell less
+                    ' The left edge is BoxGapOffset(k) + (k - 1) * sqr_size + 1. For k = 4 and
+                    ' sqr_size = 20 that is BoxGapOffset(4) + 61. The width is one cell less
                     ' two pixels, and the height spans nine cells.
-                    MySuDokuGraphics.DrawRectangle(Start1Color, Get_Pixel_Coord(k) + ((k - 1) * sqr_size) + 1, 1, sqr_size - 2, sqr_size * 9)
+                    MySuDokuGraphics.DrawRectangle(Start1Color, BoxGapOffset(k) + ((k - 1) * sqr_size) + 1, 1, sqr_size - 2, sqr_size * 9)
                 Else
                     ' This is the column version of the other layout's row rectangle, with offset
                     ' 5 and a height of sqr_size * 9 + 2. For sqr_size = 24 the height is 218.
-                    MySuDokuGraphics.DrawRectangle(Start1Color, Get_Pixel_Coord(k) + ((k - 1) * sqr_size) + 5, 5, sqr_size - 2, (sqr_size * 9) + 2)
+                    MySuDokuGraphics.DrawRectangle(Start1Color, BoxGapOffset(k) + ((k - 1) * sqr_size) + 5, 5, sqr_size - 2, (sqr_size * 9) + 2)
                 End If
 
                 ' The column outline is repainted now, before the long search of the column
@@ -1099,9 +1099,9 @@ Partial Public Class SuDokuC
         SetPenColors(3)
         ' The box pass does the same with SetPenColors(3). Without this copy, the boxes would be
         ' outlined in the column colour.
-        Start1Color.Color = Start1
-        Start2Color.Color = Start2
-        Start3Color.Color = Start3
+        Start1Color.Color = PenColor1
+        Start2Color.Color = PenColor2
+        Start3Color.Color = PenColor3
 
         ' i1 numbers the nine boxes, and each box is searched independently of the others.
         For i1 = 1 To 9
@@ -1145,20 +1145,20 @@ Partial Public Class SuDokuC
                     ' each index.
                     Draw_Pict(i, Start_Row, Start_Col, Start_Row + 2, Start_Col + 2, Start1Color, True)
                 ElseIf ScreenInfo.QVGA = True Then
-                    ' The square starts at Get_Pixel_Coord(Start_Row) + (Start_Row - 1) * sqr_size
+                    ' The square starts at BoxGapOffset(Start_Row) + (Start_Row - 1) * sqr_size
                     ' + 1 on the first axis, with the same form for Start_Col on the second. It is
                     ' 3 * sqr_size - 2 on a side. For Start_Row = 4 and sqr_size = 20 the first
-                    ' axis is Get_Pixel_Coord(4) + 61, and the side is 58.
-                    MySuDokuGraphics.DrawRectangle(Start1Color, Get_Pixel_Coord(Start_Row) + ((Start_Row - 1) * sqr_size) + 1, Get_Pixel_Coord(Start_Col) + ((Start_Col - 1) * sqr_size) + 1, (sqr_size * 3) - 2, (sqr_size * 3) - 2)
+                    ' axis is BoxGapOffset(4) + 61, and the side is 58.
+                    MySuDokuGraphics.DrawRectangle(Start1Color, BoxGapOffset(Start_Row) + ((Start_Row - 1) * sqr_size) + 1, BoxGapOffset(Start_Col) + ((Start_Col - 1) * sqr_size) + 1, (sqr_size * 3) - 2, (sqr_size * 3) - 2)
                 Else
                     ' The other layout draws two squares. This first one uses offset 5 and a side
                     ' of 3 * sqr_size - 2.
-                    MySuDokuGraphics.DrawRectangle(Start1Color, Get_Pixel_Coord(Start_Row) + ((Start_Row - 1) * sqr_size) + 5, Get_Pixel_Coord(Start_Col) + ((Start_Col - 1) * sqr_size) + 5, (sqr_size * 3) - 2, (sqr_size * 3) - 2)
+                    MySuDokuGraphics.DrawRectangle(Start1Color, BoxGapOffset(Start_Row) + ((Start_Row - 1) * sqr_size) + 5, BoxGapOffset(Start_Col) + ((Start_Col - 1) * sqr_size) + 5, (sqr_size * 3) - 2, (sqr_size * 3) - 2)
                     ' The second square starts one pixel further in on both axes and is two pixels
                     ' smaller on both sides. It therefore sits one pixel inside the first square
                     ' on every edge, so the box outline is two pixels thick. With sqr_size = 24
                     ' the two squares are 70 and 68 pixels on a side.
-                    MySuDokuGraphics.DrawRectangle(Start1Color, Get_Pixel_Coord(Start_Row) + ((Start_Row - 1) * sqr_size) + 6, Get_Pixel_Coord(Start_Col) + ((Start_Col - 1) * sqr_size) + 6, (sqr_size * 3) - 4, (sqr_size * 3) - 4)
+                    MySuDokuGraphics.DrawRectangle(Start1Color, BoxGapOffset(Start_Row) + ((Start_Row - 1) * sqr_size) + 6, BoxGapOffset(Start_Col) + ((Start_Col - 1) * sqr_size) + 6, (sqr_size * 3) - 4, (sqr_size * 3) - 4)
                 End If
 
                 ' The box outline is repainted now, before the search of the box begins.

@@ -35,7 +35,6 @@ Partial Public Class SuDokuC
     Private myPen As System.Drawing.Pen
     Private imgGraphics As System.Drawing.Graphics
     Private imgSuDokuGridCopy As System.Drawing.Bitmap
-    Private iGridWidth As Integer
     Private ProgramState As ProgramFlags
     Private ScreenOrient As Orient
 
@@ -444,7 +443,7 @@ Partial Public Class SuDokuC
         If HintArray(intPointerNum).IsAnXWing = True Then
 
             ' This branch draws the lines through cell centres, corner 1 to corner 4 and corner 2
-            ' to corner 3, before this step's cell highlights. For example, with iGridWidth 20 on
+            ' to corner 3, before this step's cell highlights. For example, with CellSize 20 on
             ' QVGA and x1 = 3: 40 + 10 + 1 = 51. "/" divides in floating point, so with an odd
             ' width CInt rounds a .5 to even: width 25 on VGA with x = 1 gives 0 + 12.5 + 5 =
             ' 17.5, which becomes 18.
@@ -452,12 +451,12 @@ Partial Public Class SuDokuC
 
                 If ScreenOrient.QVGA = True Then
 
-                    imgGraphics.DrawLine(myPen, CInt(((x1 - 1) * iGridWidth) + (iGridWidth / 2) + 1), CInt(((y1 - 1) * iGridWidth) + (iGridWidth / 2) + 1), CInt(((x4 - 1) * iGridWidth) + (iGridWidth / 2) + 1), CInt(((y4 - 1) * iGridWidth) + (iGridWidth / 2) + 1))
-                    imgGraphics.DrawLine(myPen, CInt(((x2 - 1) * iGridWidth) + (iGridWidth / 2) + 1), CInt(((y2 - 1) * iGridWidth) + (iGridWidth / 2) + 1), CInt(((x3 - 1) * iGridWidth) + (iGridWidth / 2) + 1), CInt(((y3 - 1) * iGridWidth) + (iGridWidth / 2) + 1))
+                    imgGraphics.DrawLine(myPen, CInt(((x1 - 1) * CellSize) + (CellSize / 2) + 1), CInt(((y1 - 1) * CellSize) + (CellSize / 2) + 1), CInt(((x4 - 1) * CellSize) + (CellSize / 2) + 1), CInt(((y4 - 1) * CellSize) + (CellSize / 2) + 1))
+                    imgGraphics.DrawLine(myPen, CInt(((x2 - 1) * CellSize) + (CellSize / 2) + 1), CInt(((y2 - 1) * CellSize) + (CellSize / 2) + 1), CInt(((x3 - 1) * CellSize) + (CellSize / 2) + 1), CInt(((y3 - 1) * CellSize) + (CellSize / 2) + 1))
                 Else
 
-                    imgGraphics.DrawLine(myPen, CInt(((x1 - 1) * iGridWidth) + (iGridWidth / 2) + 5), CInt(((y1 - 1) * iGridWidth) + (iGridWidth / 2) + 5), CInt(((x4 - 1) * iGridWidth) + (iGridWidth / 2) + 5), CInt(((y4 - 1) * iGridWidth) + (iGridWidth / 2) + 5))
-                    imgGraphics.DrawLine(myPen, CInt(((x2 - 1) * iGridWidth) + (iGridWidth / 2) + 5), CInt(((y2 - 1) * iGridWidth) + (iGridWidth / 2) + 5), CInt(((x3 - 1) * iGridWidth) + (iGridWidth / 2) + 5), CInt(((y3 - 1) * iGridWidth) + (iGridWidth / 2) + 5))
+                    imgGraphics.DrawLine(myPen, CInt(((x1 - 1) * CellSize) + (CellSize / 2) + 5), CInt(((y1 - 1) * CellSize) + (CellSize / 2) + 5), CInt(((x4 - 1) * CellSize) + (CellSize / 2) + 5), CInt(((y4 - 1) * CellSize) + (CellSize / 2) + 5))
+                    imgGraphics.DrawLine(myPen, CInt(((x2 - 1) * CellSize) + (CellSize / 2) + 5), CInt(((y2 - 1) * CellSize) + (CellSize / 2) + 5), CInt(((x3 - 1) * CellSize) + (CellSize / 2) + 5), CInt(((y3 - 1) * CellSize) + (CellSize / 2) + 5))
 
                 End If
 

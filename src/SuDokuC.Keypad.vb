@@ -40,7 +40,6 @@ Partial Public Class SuDokuC
     Private gfxNewKeypad As Graphics
     Private KeypadBrush As SolidBrush
     Private NewCell As Integer
-    Private oP As Orient
 #End Region
 
 
@@ -58,8 +57,8 @@ Partial Public Class SuDokuC
         ' Candidate n sits in column (n - 1) Mod 3 and row (n - 1) \ 3 of a 3 by 3 block. Square
         ' QVGA uses 5 px glyphs at a 6 px step, taken from sprite x = (n - 1) * 6. For n=5 that is
         ' 24, drawn at +8, +8.
-        If oP.QVGA Then      'Drawing for QVGA
-            If oP.Square Then
+        If goOrient.QVGA Then      'Drawing for QVGA
+            If goOrient.Square Then
                 ' A candidate is drawn only when its flag is exactly 1. Any other value leaves it
                 ' blank.
                 If gbCandidateColor(CurBuffer, Col_P, Row_P, 1) = 1 Then gfxNewKeypad.DrawImage(Sprites, New Rectangle(NewCol + 2, NewRow + 2, 5, 5), 0, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)
@@ -105,8 +104,8 @@ Partial Public Class SuDokuC
     ''' </summary>
     Private Sub Keypad()
         ' This creates a keypad for the cell under the cursor, highlighting its marked numbers.
-        If oP.QVGA Then    'Drawing for QVGA
-            If oP.Square Then
+        If goOrient.QVGA Then    'Drawing for QVGA
+            If goOrient.Square Then
                 gfx.DrawImage(ImageGrid, 43, 43) 'Redraw the background initially
             Else
                 gfx.DrawImage(ImageGrid, 61, 61)
@@ -116,8 +115,8 @@ Partial Public Class SuDokuC
         End If
         ' Highlights must come before the digits. Drawing them after would paint over the digits
         ' of the marked numbers.
-        If oP.QVGA Then    'Drawing for QVGA
-            If oP.Square Then
+        If goOrient.QVGA Then    'Drawing for QVGA
+            If goOrient.Square Then
                 ' Square QVGA cells are 13 px at a 14 px step, leaving a 1 px gap between squares.
                 ' Candidate n's square starts at 1 + 14 * ((n - 1) Mod 3).
                 If gbCandidateColor(CurBuffer, PlayGridX, PlayGridY, 1) = 1 Then gfx.FillRectangle(SBrush, 1, 1, 13, 13)
@@ -156,8 +155,8 @@ Partial Public Class SuDokuC
         End If
         ' All nine digits are drawn whether marked or not. Only the fill behind them shows which
         ' numbers are marked.
-        If oP.QVGA Then      'Drawing for QVGA
-            If oP.Square Then
+        If goOrient.QVGA Then      'Drawing for QVGA
+            If goOrient.Square Then
                 ' Each glyph is placed near the middle of its square. In square QVGA, 1 + (13 - 5)
                 ' / 2 gives 5, so each digit sits 4 px inside its square.
                 gfx.DrawImage(Sprites, New Rectangle(5, 5, 5, 5), 0, 0, 5, 5, GraphicsUnit.Pixel, ImageAttrib)

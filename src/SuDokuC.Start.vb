@@ -57,24 +57,6 @@ Partial Public Class SuDokuC
         End Get
     End Property
 
-    Private ReadOnly Property XuGrid As Byte(,,)
-        Get
-            Return gbCaFixedNumber
-        End Get
-    End Property
-
-    Private ReadOnly Property cBaseSuDoku As Integer
-        Get
-            Return gnGridNumber
-        End Get
-    End Property
-
-    Private ReadOnly Property bBaseSuDokuFinished As Boolean
-        Get
-            Return bSameGridOrDifferent
-        End Get
-    End Property
-
     Private Property SelectedX As Integer
         Get
             Return gnGridx
@@ -91,12 +73,6 @@ Partial Public Class SuDokuC
         Set(ByVal value As Integer)
             gnGridy = value
         End Set
-    End Property
-
-    Private ReadOnly Property BorderThickness As Integer
-        Get
-            Return CellSize
-        End Get
     End Property
 
     Private ReadOnly Property BitmapSuDokuGrid As Bitmap
@@ -131,10 +107,6 @@ Partial Public Class SuDokuC
     ''' <summary>The pixels the box gaps add before flat cell n (1 to 9): one more for each box.</summary>
     Private Function BoxGapOffset(ByVal n As Integer) As Integer
         Return 1 + (n - 1) \ 3
-    End Function
-
-    Private Function BigDivision(ByVal n As Integer) As Integer
-        Return BoxGapOffset(n)
     End Function
 
     Private Function NewCellAdd(ByVal n As Integer) As Integer
@@ -275,10 +247,6 @@ Partial Public Class SuDokuC
         gnHistoryTotalThisGrid(gnGridNumber) = count + 1
     End Sub
 
-    Private Sub ClearAreaOSCs(ByVal uType As String)
-        UndoSet(uType)
-    End Sub
-
     Private Sub EraseAllDarkGreyEntriesOnAPlane(ByVal plane As Integer)
         ClearCellsOfColor1(plane)
     End Sub
@@ -329,7 +297,6 @@ Partial Public Class SuDokuC
     ''' <summary>The flat-grid sizes under their other names.</summary>
     Private Sub SetGridEntryValues()
         iCellSize = CellSize
-        iGridWidth = CellSize
         NewCell = CellSize
     End Sub
 
@@ -395,10 +362,6 @@ Partial Public Class SuDokuC
         End Get
     End Property
 
-    Private Function Get_Pixel_Coord(ByVal n As Integer) As Integer
-        Return BoxGapOffset(n)
-    End Function
-
     Private Function GridOffset(ByVal n As Integer) As Integer
         Return BoxGapOffset(n)
     End Function
@@ -430,18 +393,6 @@ Partial Public Class SuDokuC
     Private ReadOnly Property ScreenInfo As Orient
         Get
             Return goOrient
-        End Get
-    End Property
-
-    Private ReadOnly Property Display As Orient
-        Get
-            Return goOrient
-        End Get
-    End Property
-
-    Private ReadOnly Property HighlightMode As Boolean
-        Get
-            Return bSameGridOrDifferent
         End Get
     End Property
 
@@ -511,24 +462,6 @@ Partial Public Class SuDokuC
         PenColor3 = colours((n + 2) Mod 5)
     End Sub
 
-    Private ReadOnly Property Start1 As Color
-        Get
-            Return PenColor1
-        End Get
-    End Property
-
-    Private ReadOnly Property Start2 As Color
-        Get
-            Return PenColor2
-        End Get
-    End Property
-
-    Private ReadOnly Property Start3 As Color
-        Get
-            Return PenColor3
-        End Get
-    End Property
-
 #End Region
 
 #Region "Drawing"
@@ -568,7 +501,7 @@ Partial Public Class SuDokuC
         For x As Integer = 1 To 9
             For y As Integer = 1 To 9
                 If gnCell(gnGridNumber, x, y) > 0 Then
-                    g.DrawString(CStr(gnCell(gnGridNumber, x, y)), where_Times, CellBrush(gnGridNumber, x, y), (x - 1) * CellSize + BoxGapOffset(x) + 6, (y - 1) * CellSize + BoxGapOffset(y) + 4)
+                    g.DrawString(CStr(gnCell(gnGridNumber, x, y)), FlatNumberFont, CellBrush(gnGridNumber, x, y), (x - 1) * CellSize + BoxGapOffset(x) + 6, (y - 1) * CellSize + BoxGapOffset(y) + 4)
                 ElseIf marks Then
                     For digit As Integer = 1 To 9
                         If gbCandidateColor(gnGridNumber, x, y, digit) = 1 Then DrawCandidate(gnGridNumber, digit, x, y, "Black")
@@ -642,8 +575,8 @@ Partial Public Class SuDokuC
         ProgFlags = ProgramSettings
         ProgramState = ProgramSettings : grefProgramFlags = ProgramSettings
         goOrient = New Orient
-        oP = goOrient : oOrientation = goOrient : ScreenOrient = goOrient
-        HigherLevel = mh_HighlightDimension
+        oOrientation = goOrient : ScreenOrient = goOrient
+        HigherLevel = New High
         ReDimGridArrays()
         gnHistoryTotalThisGrid = New Integer(2) {}
         iaUndoPosition = gnHistoryTotalThisGrid

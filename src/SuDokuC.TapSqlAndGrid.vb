@@ -51,17 +51,17 @@ Partial Public Class SuDokuC
         Dim i, j As Integer
         For i = 1 To 9
             For j = 1 To 9
-                ' Cell i spans from (i-1)*BorderThickness + BigDivision(i) to
-                ' i*BorderThickness + BigDivision(i). Both ends are excluded, so a tap on a
+                ' Cell i spans from (i-1)*CellSize + BoxGapOffset(i) to
+                ' i*CellSize + BoxGapOffset(i). Both ends are excluded, so a tap on a
                 ' boundary pixel matches no cell.
-                If (XPos > (((i - 1) * BorderThickness) + BigDivision(i)) And XPos < (((i) * BorderThickness) + BigDivision(i))) _
-                    AndAlso (YPos > (((j - 1) * BorderThickness) + BigDivision(j)) And YPos < (((j) * BorderThickness) + BigDivision(j))) Then
+                If (XPos > (((i - 1) * CellSize) + BoxGapOffset(i)) And XPos < (((i) * CellSize) + BoxGapOffset(i))) _
+                    AndAlso (YPos > (((j - 1) * CellSize) + BoxGapOffset(j)) And YPos < (((j) * CellSize) + BoxGapOffset(j))) Then
                     ColumnThatWasClickedOn = i
                     RowThatWasClickedOn = j
                     ' XInGrid and YInGrid are the tap's offset inside the cell, counted from
                     ' the cell's top-left corner. The tap-and-hold path needs them.
-                    XInGrid = XPos - (((i - 1) * BorderThickness) + BigDivision(i))
-                    YInGrid = YPos - (((j - 1) * BorderThickness) + BigDivision(j))
+                    XInGrid = XPos - (((i - 1) * CellSize) + BoxGapOffset(i))
+                    YInGrid = YPos - (((j - 1) * CellSize) + BoxGapOffset(j))
                     Exit For 'Get out
                 End If
             Next j
@@ -72,7 +72,7 @@ Partial Public Class SuDokuC
             Exit Sub 'Did not click within the grid boundaries.
         End If
 
-        If XuGrid(cBaseSuDoku, ColumnThatWasClickedOn, RowThatWasClickedOn) = 1 Then
+        If gbCaFixedNumber(gnGridNumber, ColumnThatWasClickedOn, RowThatWasClickedOn) = 1 Then
             TappedItem = False
             Exit Sub
         End If
@@ -100,9 +100,9 @@ Partial Public Class SuDokuC
             Exit Sub
         End If
         ' The keypad goes beside the 3x3 block that was tapped, and KeypadLocation numbers the
-        ' blocks 1 to 9 row by row. Each block step adds 3*BorderThickness plus one extra
+        ' blocks 1 to 9 row by row. Each block step adds 3*CellSize plus one extra
         ' pixel. Square QVGA uses margins 2, 3 and 4, other QVGA uses 1, 2 and 3, and larger
-        ' screens use 4, 6 and 8. Example: with BorderThickness 20 on a large screen, block
+        ' screens use 4, 6 and 8. Example: with CellSize 20 on a large screen, block
         ' column 2 gets Left = 6 + 60 = 66.
         Select Case RowThatWasClickedOn
             Case 1, 2, 3
@@ -135,18 +135,18 @@ Partial Public Class SuDokuC
                         If QVGA = True Then
                             If Square = True Then
                                 If SQLTrialApp.KeypadIsSticky = False Then
-                                    picNewKeypad.Left = (3 + (BorderThickness * 3))
+                                    picNewKeypad.Left = (3 + (CellSize * 3))
                                     picNewKeypad.Top = (2)
                                 End If
                             Else
                                 If SQLTrialApp.KeypadIsSticky = False Then
-                                    picNewKeypad.Left = (2 + (BorderThickness * 3))
+                                    picNewKeypad.Left = (2 + (CellSize * 3))
                                     picNewKeypad.Top = (1)
                                 End If
                             End If
                         Else
                             If SQLTrialApp.KeypadIsSticky = False Then
-                                picNewKeypad.Left = (6 + (BorderThickness * 3))
+                                picNewKeypad.Left = (6 + (CellSize * 3))
                                 picNewKeypad.Top = (4)
                             End If
                         End If
@@ -156,18 +156,18 @@ Partial Public Class SuDokuC
                         If QVGA = True Then
                             If Square = True Then
                                 If SQLTrialApp.KeypadIsSticky = False Then
-                                    picNewKeypad.Left = (4 + (BorderThickness * 6))
+                                    picNewKeypad.Left = (4 + (CellSize * 6))
                                     picNewKeypad.Top = (2)
                                 End If
                             Else
                                 If SQLTrialApp.KeypadIsSticky = False Then
-                                    picNewKeypad.Left = (3 + (BorderThickness * 6))
+                                    picNewKeypad.Left = (3 + (CellSize * 6))
                                     picNewKeypad.Top = (1)
                                 End If
                             End If
                         Else
                             If SQLTrialApp.KeypadIsSticky = False Then
-                                picNewKeypad.Left = (8 + (BorderThickness * 6))
+                                picNewKeypad.Left = (8 + (CellSize * 6))
                                 picNewKeypad.Top = (4)
                             End If
                         End If
@@ -181,18 +181,18 @@ Partial Public Class SuDokuC
                             If Square = True Then
                                 If SQLTrialApp.KeypadIsSticky = False Then
                                     picNewKeypad.Left = (2)
-                                    picNewKeypad.Top = (3 + (BorderThickness * 3))
+                                    picNewKeypad.Top = (3 + (CellSize * 3))
                                 End If
                             Else
                                 If SQLTrialApp.KeypadIsSticky = False Then
                                     picNewKeypad.Left = (1)
-                                    picNewKeypad.Top = (2 + (BorderThickness * 3))
+                                    picNewKeypad.Top = (2 + (CellSize * 3))
                                 End If
                             End If
                         Else
                             If SQLTrialApp.KeypadIsSticky = False Then
                                 picNewKeypad.Left = (4)
-                                picNewKeypad.Top = (6 + (BorderThickness * 3))
+                                picNewKeypad.Top = (6 + (CellSize * 3))
                             End If
                         End If
                         LoadKeyPad()
@@ -201,19 +201,19 @@ Partial Public Class SuDokuC
                         If QVGA = True Then
                             If Square = True Then
                                 If SQLTrialApp.KeypadIsSticky = False Then
-                                    picNewKeypad.Left = (3 + (BorderThickness * 3))
-                                    picNewKeypad.Top = (3 + (BorderThickness * 3))
+                                    picNewKeypad.Left = (3 + (CellSize * 3))
+                                    picNewKeypad.Top = (3 + (CellSize * 3))
                                 End If
                             Else
                                 If SQLTrialApp.KeypadIsSticky = False Then
-                                    picNewKeypad.Left = (2 + (BorderThickness * 3))
-                                    picNewKeypad.Top = (2 + (BorderThickness * 3))
+                                    picNewKeypad.Left = (2 + (CellSize * 3))
+                                    picNewKeypad.Top = (2 + (CellSize * 3))
                                 End If
                             End If
                         Else
                             If SQLTrialApp.KeypadIsSticky = False Then
-                                picNewKeypad.Left = (6 + (BorderThickness * 3))
-                                picNewKeypad.Top = (6 + (BorderThickness * 3))
+                                picNewKeypad.Left = (6 + (CellSize * 3))
+                                picNewKeypad.Top = (6 + (CellSize * 3))
                             End If
                         End If
                         LoadKeyPad()
@@ -222,19 +222,19 @@ Partial Public Class SuDokuC
                         If QVGA = True Then
                             If Square = True Then
                                 If SQLTrialApp.KeypadIsSticky = False Then
-                                    picNewKeypad.Left = (4 + (BorderThickness * 6))
-                                    picNewKeypad.Top = (3 + (BorderThickness * 3))
+                                    picNewKeypad.Left = (4 + (CellSize * 6))
+                                    picNewKeypad.Top = (3 + (CellSize * 3))
                                 End If
                             Else
                                 If SQLTrialApp.KeypadIsSticky = False Then
-                                    picNewKeypad.Left = (3 + (BorderThickness * 6))
-                                    picNewKeypad.Top = (2 + (BorderThickness * 3))
+                                    picNewKeypad.Left = (3 + (CellSize * 6))
+                                    picNewKeypad.Top = (2 + (CellSize * 3))
                                 End If
                             End If
                         Else
                             If SQLTrialApp.KeypadIsSticky = False Then
-                                picNewKeypad.Left = (8 + (BorderThickness * 6))
-                                picNewKeypad.Top = (6 + (BorderThickness * 3))
+                                picNewKeypad.Left = (8 + (CellSize * 6))
+                                picNewKeypad.Top = (6 + (CellSize * 3))
                             End If
                         End If
                         LoadKeyPad()
@@ -247,18 +247,18 @@ Partial Public Class SuDokuC
                             If Square = True Then
                                 If SQLTrialApp.KeypadIsSticky = False Then
                                     picNewKeypad.Left = (2)
-                                    picNewKeypad.Top = (4 + (BorderThickness * 6))
+                                    picNewKeypad.Top = (4 + (CellSize * 6))
                                 End If
                             Else
                                 If SQLTrialApp.KeypadIsSticky = False Then
                                     picNewKeypad.Left = (1)
-                                    picNewKeypad.Top = (3 + (BorderThickness * 6))
+                                    picNewKeypad.Top = (3 + (CellSize * 6))
                                 End If
                             End If
                         Else
                             If SQLTrialApp.KeypadIsSticky = False Then
                                 picNewKeypad.Left = (4)
-                                picNewKeypad.Top = (8 + (BorderThickness * 6))
+                                picNewKeypad.Top = (8 + (CellSize * 6))
                             End If
                         End If
                         LoadKeyPad()
@@ -267,19 +267,19 @@ Partial Public Class SuDokuC
                         If QVGA = True Then
                             If Square = True Then
                                 If SQLTrialApp.KeypadIsSticky = False Then
-                                    picNewKeypad.Left = (3 + (BorderThickness * 3))
-                                    picNewKeypad.Top = (4 + (BorderThickness * 6))
+                                    picNewKeypad.Left = (3 + (CellSize * 3))
+                                    picNewKeypad.Top = (4 + (CellSize * 6))
                                 End If
                             Else
                                 If SQLTrialApp.KeypadIsSticky = False Then
-                                    picNewKeypad.Left = (2 + (BorderThickness * 3))
-                                    picNewKeypad.Top = (3 + (BorderThickness * 6))
+                                    picNewKeypad.Left = (2 + (CellSize * 3))
+                                    picNewKeypad.Top = (3 + (CellSize * 6))
                                 End If
                             End If
                         Else
                             If SQLTrialApp.KeypadIsSticky = False Then
-                                picNewKeypad.Left = (6 + (BorderThickness * 3))
-                                picNewKeypad.Top = (8 + (BorderThickness * 6))
+                                picNewKeypad.Left = (6 + (CellSize * 3))
+                                picNewKeypad.Top = (8 + (CellSize * 6))
                             End If
                         End If
                         LoadKeyPad()
@@ -288,19 +288,19 @@ Partial Public Class SuDokuC
                         If QVGA = True Then
                             If Square = True Then
                                 If SQLTrialApp.KeypadIsSticky = False Then
-                                    picNewKeypad.Left = (4 + (BorderThickness * 6))
-                                    picNewKeypad.Top = (4 + (BorderThickness * 6))
+                                    picNewKeypad.Left = (4 + (CellSize * 6))
+                                    picNewKeypad.Top = (4 + (CellSize * 6))
                                 End If
                             Else
                                 If SQLTrialApp.KeypadIsSticky = False Then
-                                    picNewKeypad.Left = (3 + (BorderThickness * 6))
-                                    picNewKeypad.Top = (3 + (BorderThickness * 6))
+                                    picNewKeypad.Left = (3 + (CellSize * 6))
+                                    picNewKeypad.Top = (3 + (CellSize * 6))
                                 End If
                             End If
                         Else
                             If SQLTrialApp.KeypadIsSticky = False Then
-                                picNewKeypad.Left = (8 + (BorderThickness * 6))
-                                picNewKeypad.Top = (8 + (BorderThickness * 6))
+                                picNewKeypad.Left = (8 + (CellSize * 6))
+                                picNewKeypad.Top = (8 + (CellSize * 6))
                             End If
                         End If
                         LoadKeyPad()
@@ -581,7 +581,7 @@ Partial Public Class SuDokuC
         GraphicToDrawOn.FillRectangle(GameBackGroundBrush, 0, 0, 480, 480)
         Dim SmallSquareNumber, BigSquareRowNumber, BigSquareColumnNumber As Integer
         Dim ASmallerSquaresBrush As SolidBrush
-        If bBaseSuDokuFinished = True Then
+        If bSameGridOrDifferent = True Then
             For BigSquareColumnNumber = 0 To 2
                 For BigSquareRowNumber = 0 To 2
                     ' A big square whose brush is Nothing gets no fill. Each filled one is
@@ -606,10 +606,10 @@ Partial Public Class SuDokuC
             GraphicToDrawOn.DrawImage(bmpBaseGrid, 0, 0)
             Dim BaseBigSquareRowNumber As Integer
             Dim BaseBigSquareColumnNumber As Integer
-            ' cBaseSuDoku picks the highlighted block by its top-left cell: 1 gives (7,1), 2
+            ' gnGridNumber picks the highlighted block by its top-left cell: 1 gives (7,1), 2
             ' gives (1,1) and 0 gives (1,7). Any other value leaves both at 0. Here the Row
             ' value sets X and the Column value sets Y.
-            Select Case cBaseSuDoku
+            Select Case gnGridNumber
                 Case 1
                     BaseBigSquareRowNumber = 7
                     BaseBigSquareColumnNumber = 1
@@ -625,28 +625,28 @@ Partial Public Class SuDokuC
             ' positions do for each screen type.
             If QVGA = True Then
                 If Square = True Then
-                    XStart = (BaseBigSquareRowNumber - 1) * BorderThickness + 2 + BigDivision(BaseBigSquareRowNumber)
-                    Ystart = (BaseBigSquareColumnNumber - 1) * BorderThickness + 2 + BigDivision(BaseBigSquareColumnNumber)
+                    XStart = (BaseBigSquareRowNumber - 1) * CellSize + 2 + BoxGapOffset(BaseBigSquareRowNumber)
+                    Ystart = (BaseBigSquareColumnNumber - 1) * CellSize + 2 + BoxGapOffset(BaseBigSquareColumnNumber)
                 Else
-                    XStart = (BaseBigSquareRowNumber - 1) * BorderThickness + 1 + BigDivision(BaseBigSquareRowNumber)
-                    Ystart = (BaseBigSquareColumnNumber - 1) * BorderThickness + 1 + BigDivision(BaseBigSquareColumnNumber)
+                    XStart = (BaseBigSquareRowNumber - 1) * CellSize + 1 + BoxGapOffset(BaseBigSquareRowNumber)
+                    Ystart = (BaseBigSquareColumnNumber - 1) * CellSize + 1 + BoxGapOffset(BaseBigSquareColumnNumber)
                 End If
             Else
-                XStart = (BaseBigSquareRowNumber - 1) * BorderThickness + 5 + BigDivision(BaseBigSquareRowNumber)
-                Ystart = (BaseBigSquareColumnNumber - 1) * BorderThickness + 5 + BigDivision(BaseBigSquareColumnNumber)
+                XStart = (BaseBigSquareRowNumber - 1) * CellSize + 5 + BoxGapOffset(BaseBigSquareRowNumber)
+                Ystart = (BaseBigSquareColumnNumber - 1) * CellSize + 5 + BoxGapOffset(BaseBigSquareColumnNumber)
             End If
             'Start with the base SuDoku. Find rows and columns (BigSquareRowNumber,BigSquareColumnNumber)
-            GraphicToDrawOn.FillRectangle(TriangleBrush, XStart, Ystart, 3 * BorderThickness, 3 * BorderThickness)
+            GraphicToDrawOn.FillRectangle(TriangleBrush, XStart, Ystart, 3 * CellSize, 3 * CellSize)
             ' Stacked rectangles one pixel apart make a thicker frame, three pixels wide on
             ' larger screens and two on QVGA. The four lines split the block into 3x3 cells,
             ' one pixel left of or above each cell edge.
-            GraphicToDrawOn.DrawRectangle(SmallGridPenWithoutMarks, XStart - 1, Ystart - 1, 3 * BorderThickness, 3 * BorderThickness)
-            GraphicToDrawOn.DrawRectangle(SmallGridPenWithoutMarks, XStart - 2, Ystart - 2, (3 * BorderThickness) + 2, (3 * BorderThickness) + 2)
-            If QVGA = False Then GraphicToDrawOn.DrawRectangle(SmallGridPenWithoutMarks, XStart - 3, Ystart - 3, (3 * BorderThickness) + 4, (3 * BorderThickness) + 4)
-            GraphicToDrawOn.DrawLine(SmallGridPenWithoutMarks, XStart, Ystart + (BorderThickness * 1) - 1, XStart + (3 * BorderThickness) - 1, Ystart + (BorderThickness * 1) - 1)
-            GraphicToDrawOn.DrawLine(SmallGridPenWithoutMarks, XStart, Ystart + (BorderThickness * 2) - 1, XStart + (3 * BorderThickness) - 1, Ystart + (BorderThickness * 2) - 1)
-            GraphicToDrawOn.DrawLine(SmallGridPenWithoutMarks, XStart + (BorderThickness * 1) - 1, Ystart, XStart + (BorderThickness * 1) - 1, Ystart + (3 * BorderThickness) - 1)
-            GraphicToDrawOn.DrawLine(SmallGridPenWithoutMarks, XStart + (BorderThickness * 2) - 1, Ystart, XStart + (BorderThickness * 2) - 1, Ystart + (3 * BorderThickness) - 1)
+            GraphicToDrawOn.DrawRectangle(SmallGridPenWithoutMarks, XStart - 1, Ystart - 1, 3 * CellSize, 3 * CellSize)
+            GraphicToDrawOn.DrawRectangle(SmallGridPenWithoutMarks, XStart - 2, Ystart - 2, (3 * CellSize) + 2, (3 * CellSize) + 2)
+            If QVGA = False Then GraphicToDrawOn.DrawRectangle(SmallGridPenWithoutMarks, XStart - 3, Ystart - 3, (3 * CellSize) + 4, (3 * CellSize) + 4)
+            GraphicToDrawOn.DrawLine(SmallGridPenWithoutMarks, XStart, Ystart + (CellSize * 1) - 1, XStart + (3 * CellSize) - 1, Ystart + (CellSize * 1) - 1)
+            GraphicToDrawOn.DrawLine(SmallGridPenWithoutMarks, XStart, Ystart + (CellSize * 2) - 1, XStart + (3 * CellSize) - 1, Ystart + (CellSize * 2) - 1)
+            GraphicToDrawOn.DrawLine(SmallGridPenWithoutMarks, XStart + (CellSize * 1) - 1, Ystart, XStart + (CellSize * 1) - 1, Ystart + (3 * CellSize) - 1)
+            GraphicToDrawOn.DrawLine(SmallGridPenWithoutMarks, XStart + (CellSize * 2) - 1, Ystart, XStart + (CellSize * 2) - 1, Ystart + (3 * CellSize) - 1)
 
         End If
 
