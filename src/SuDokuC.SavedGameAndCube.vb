@@ -403,11 +403,11 @@ Partial Public Class SuDokuC
                     ' 81. For example, face 1, row 2, col 3 reads character 2 + 18 + 81 = 101. SaveGameToDatabase
                     ' writes in exactly this order, so both methods must change together.
                     SetCell(face, row, col, CInt(Mid(gameValues, row + (col - 1) * 9 + face * 81, 1)))
-                    gbCaFixedNumber(face, row, col) = CByte(CInt(Mid(opt9Values, row + (col - 1) * 9 + face * 81, 1)))
-                    gbCaOriginalNumber(face, row, col) = CByte(CInt(Mid(opt13Values, row + (col - 1) * 9 + face * 81, 1)))
-                    SetColor(face, row, col, CByte(CInt(Mid(opt5Values, row + (col - 1) * 9 + face * 81, 1))))
+                    gbCaFixedNumber(face, row, col) = CByte(Mid(opt9Values, row + (col - 1) * 9 + face * 81, 1))
+                    gbCaOriginalNumber(face, row, col) = CByte(Mid(opt13Values, row + (col - 1) * 9 + face * 81, 1))
+                    SetColor(face, row, col, CByte(Mid(opt5Values, row + (col - 1) * 9 + face * 81, 1)))
                     For i = 1 To 9
-                        SetCandidateColor(face, row, col, i, CByte(CInt(Mid(pencilValues(i), row + (col - 1) * 9 + face * 81, 1))))
+                        SetCandidateColor(face, row, col, i, CByte(Mid(pencilValues(i), row + (col - 1) * 9 + face * 81, 1)))
                     Next i
                 Next col
             Next row
@@ -514,16 +514,13 @@ Partial Public Class SuDokuC
         Select Case (boxOrientation)
             ' BoxOrientation 1
             Case 1
-                CubeCellOrigin = New Point(XuGridStartX - (GridSquareSize * 9) + (row - 1) * GridSquareSize, XuGridStartY - (GridSquareRise * 9) + (col - 1) * GridSize + (row - 1) * GridSquareRise)
-                Return CubeCellOrigin
+                Return New Point(XuGridStartX - (GridSquareSize * 9) + (row - 1) * GridSquareSize, XuGridStartY - (GridSquareRise * 9) + (col - 1) * GridSize + (row - 1) * GridSquareRise)
                 ' BoxOrientation 2
             Case 2
-                CubeCellOrigin = New Point(XuGridStartX + ((row - 1) * GridSquareSize), XuGridStartY - GridSquareRise + (col - 1) * GridSize - (row - 1) * GridSquareRise)
-                Return CubeCellOrigin
-                ' BoxOrientation 3
+                Return New Point(XuGridStartX + ((row - 1) * GridSquareSize), XuGridStartY - GridSquareRise + (col - 1) * GridSize - (row - 1) * GridSquareRise)
+                ' BoxOrientation 0
             Case 0
-                CubeCellOrigin = New Point(XuGridStartX - (GridSquareSize * 9) + (row - 1) * GridSquareSize + (col - 1) * GridSquareSize, XuGridStartY - (GridSquareRise * 2) - (9 - col) * GridSquareRise - (row - 1) * GridSquareRise)
-                Return CubeCellOrigin
+                Return New Point(XuGridStartX - (GridSquareSize * 9) + (row - 1) * GridSquareSize + (col - 1) * GridSquareSize, XuGridStartY - (GridSquareRise * 2) - (9 - col) * GridSquareRise - (row - 1) * GridSquareRise)
         End Select
 
     End Function

@@ -173,18 +173,18 @@ Partial Public Class SuDokuC
                         ' Mid is 1-based: cell (xx, yy) reads position yy+(xx-1)*9, so (2,3) reads
                         ' position 12. That is the same slot AutoSolvePart2 writes at 0-based 11.
                         SetCell(gnGridNumber, xx, yy, CInt(Mid(qCellChange.Cells, yy + ((xx - 1) * 9), 1)))
-                        SetColor(gnGridNumber, xx, yy, CByte(CInt(Mid(qCellChange.Colors, yy + ((xx - 1) * 9), 1))))
-                        gbCaOriginalNumber(gnGridNumber, xx, yy) = CByte(CInt(Mid(qCellChange.Original, yy + ((xx - 1) * 9), 1)))
-                        gbCaFixedNumber(gnGridNumber, xx, yy) = CByte(CInt(Mid(qCellChange.Fixed, yy + ((xx - 1) * 9), 1)))
-                        SetCandidateColor(gnGridNumber, xx, yy, 1, CByte(CInt(Mid(qCellChange.Work1, yy + ((xx - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, xx, yy, 2, CByte(CInt(Mid(qCellChange.Work2, yy + ((xx - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, xx, yy, 3, CByte(CInt(Mid(qCellChange.Work3, yy + ((xx - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, xx, yy, 4, CByte(CInt(Mid(qCellChange.Work4, yy + ((xx - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, xx, yy, 5, CByte(CInt(Mid(qCellChange.Work5, yy + ((xx - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, xx, yy, 6, CByte(CInt(Mid(qCellChange.Work6, yy + ((xx - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, xx, yy, 7, CByte(CInt(Mid(qCellChange.Work7, yy + ((xx - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, xx, yy, 8, CByte(CInt(Mid(qCellChange.Work8, yy + ((xx - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, xx, yy, 9, CByte(CInt(Mid(qCellChange.Work9, yy + ((xx - 1) * 9), 1))))
+                        SetColor(gnGridNumber, xx, yy, CByte(Mid(qCellChange.Colors, yy + ((xx - 1) * 9), 1)))
+                        gbCaOriginalNumber(gnGridNumber, xx, yy) = CByte(Mid(qCellChange.Original, yy + ((xx - 1) * 9), 1))
+                        gbCaFixedNumber(gnGridNumber, xx, yy) = CByte(Mid(qCellChange.Fixed, yy + ((xx - 1) * 9), 1))
+                        SetCandidateColor(gnGridNumber, xx, yy, 1, CByte(Mid(qCellChange.Work1, yy + ((xx - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, xx, yy, 2, CByte(Mid(qCellChange.Work2, yy + ((xx - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, xx, yy, 3, CByte(Mid(qCellChange.Work3, yy + ((xx - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, xx, yy, 4, CByte(Mid(qCellChange.Work4, yy + ((xx - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, xx, yy, 5, CByte(Mid(qCellChange.Work5, yy + ((xx - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, xx, yy, 6, CByte(Mid(qCellChange.Work6, yy + ((xx - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, xx, yy, 7, CByte(Mid(qCellChange.Work7, yy + ((xx - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, xx, yy, 8, CByte(Mid(qCellChange.Work8, yy + ((xx - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, xx, yy, 9, CByte(Mid(qCellChange.Work9, yy + ((xx - 1) * 9), 1)))
                     Next
                 Next
 
@@ -197,7 +197,7 @@ Partial Public Class SuDokuC
                 For lnX As Integer = 1 To 9
                     For lnY As Integer = 1 To 9
                         SetCell(gnGridNumber, lnX, lnY, CInt(Mid(qCellChange.Cells, lnY + ((lnX - 1) * 9), 1)))
-                        SetColor(gnGridNumber, lnX, lnY, CByte(CInt(Mid(qCellChange.Colors, lnY + ((lnX - 1) * 9), 1))))
+                        SetColor(gnGridNumber, lnX, lnY, CByte(Mid(qCellChange.Colors, lnY + ((lnX - 1) * 9), 1)))
                     Next
                 Next
 
@@ -208,15 +208,15 @@ Partial Public Class SuDokuC
 
                 For lnX As Integer = 1 To 9
                     For lnY As Integer = 1 To 9
-                        SetCandidateColor(gnGridNumber, lnX, lnY, 1, CByte(CInt(Mid(qCellChange.Work1, lnY + ((lnX - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, lnX, lnY, 2, CByte(CInt(Mid(qCellChange.Work2, lnY + ((lnX - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, lnX, lnY, 3, CByte(CInt(Mid(qCellChange.Work3, lnY + ((lnX - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, lnX, lnY, 4, CByte(CInt(Mid(qCellChange.Work4, lnY + ((lnX - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, lnX, lnY, 5, CByte(CInt(Mid(qCellChange.Work5, lnY + ((lnX - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, lnX, lnY, 6, CByte(CInt(Mid(qCellChange.Work6, lnY + ((lnX - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, lnX, lnY, 7, CByte(CInt(Mid(qCellChange.Work7, lnY + ((lnX - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, lnX, lnY, 8, CByte(CInt(Mid(qCellChange.Work8, lnY + ((lnX - 1) * 9), 1))))
-                        SetCandidateColor(gnGridNumber, lnX, lnY, 9, CByte(CInt(Mid(qCellChange.Work9, lnY + ((lnX - 1) * 9), 1))))
+                        SetCandidateColor(gnGridNumber, lnX, lnY, 1, CByte(Mid(qCellChange.Work1, lnY + ((lnX - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, lnX, lnY, 2, CByte(Mid(qCellChange.Work2, lnY + ((lnX - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, lnX, lnY, 3, CByte(Mid(qCellChange.Work3, lnY + ((lnX - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, lnX, lnY, 4, CByte(Mid(qCellChange.Work4, lnY + ((lnX - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, lnX, lnY, 5, CByte(Mid(qCellChange.Work5, lnY + ((lnX - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, lnX, lnY, 6, CByte(Mid(qCellChange.Work6, lnY + ((lnX - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, lnX, lnY, 7, CByte(Mid(qCellChange.Work7, lnY + ((lnX - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, lnX, lnY, 8, CByte(Mid(qCellChange.Work8, lnY + ((lnX - 1) * 9), 1)))
+                        SetCandidateColor(gnGridNumber, lnX, lnY, 9, CByte(Mid(qCellChange.Work9, lnY + ((lnX - 1) * 9), 1)))
                     Next
                 Next
 
