@@ -259,7 +259,7 @@ Partial Public Class SuDokuC
 #Region "Menu Items"
     'MENUITEMS
 
-    Private Sub mnuClearAllPencilMarks_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearAllPencilMarks.Click
+    Private Sub mnuClearAllPencilMarks_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClearAllPencilMarks.Click
         If ProgramSettings.ClearRequiresConfirmation Then
             ' The flag is True only while the dialog is open. Answering No returns before anything
             ' is cleared or saved.
@@ -292,7 +292,7 @@ Partial Public Class SuDokuC
     ''' UndoSet("STANDARD"), erase every plane of a big puzzle or only the current page, save,
     ''' and redraw.
     ''' </summary>
-    Private Sub mnuClearDarkGreyEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearDarkGreyEntries.Click
+    Private Sub mnuClearDarkGreyEntries_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClearDarkGreyEntries.Click
         If ProgramSettings.ClearRequiresConfirmation Then
             ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
@@ -317,7 +317,7 @@ Partial Public Class SuDokuC
         RedrawGrid()
     End Sub
 
-    Private Sub mnuClearRedEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearRedEntries.Click
+    Private Sub mnuClearRedEntries_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClearRedEntries.Click
         If ProgramSettings.ClearRequiresConfirmation Then
             ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
@@ -342,7 +342,7 @@ Partial Public Class SuDokuC
         RedrawGrid()
     End Sub
 
-    Private Sub mnuClearOrangeEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearOrangeEntries.Click
+    Private Sub mnuClearOrangeEntries_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClearOrangeEntries.Click
         If ProgramSettings.ClearRequiresConfirmation Then
             ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
@@ -368,7 +368,7 @@ Partial Public Class SuDokuC
 
     End Sub
 
-    Private Sub mnuClearYellowEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearYellowEntries.Click
+    Private Sub mnuClearYellowEntries_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClearYellowEntries.Click
         If ProgramSettings.ClearRequiresConfirmation Then
             ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
@@ -393,7 +393,7 @@ Partial Public Class SuDokuC
         RedrawGrid()
     End Sub
 
-    Private Sub mnuClearGreenEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearGreenEntries.Click
+    Private Sub mnuClearGreenEntries_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClearGreenEntries.Click
         If ProgramSettings.ClearRequiresConfirmation Then
             ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
@@ -418,7 +418,7 @@ Partial Public Class SuDokuC
         RedrawGrid()
     End Sub
 
-    Private Sub mnuClearBlueEntries_Click(ByVal i As Object, ByVal ab As System.EventArgs) Handles mnuClearBlueEntries.Click
+    Private Sub mnuClearBlueEntries_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuClearBlueEntries.Click
         If ProgramSettings.ClearRequiresConfirmation Then
             ProgramSettings.DeactivateCausedByMessageBox = True
             Dim iResult As Integer
@@ -595,7 +595,7 @@ Partial Public Class SuDokuC
         End If
     End Sub
 
-    Private Sub RefreshCurrentPuzzle(ByVal i As Object, ByVal ab As System.EventArgs)
+    Private Sub RefreshCurrentPuzzle(ByVal sender As Object, ByVal e As System.EventArgs)
         ' A solved puzzle is never reloaded. bProcessing blocks re-entry while a refresh or a flag
         ' pick is under way.
         If bPuzzleSolved Then Exit Sub
@@ -612,7 +612,7 @@ Partial Public Class SuDokuC
         ResetTapnHold()
     End Sub
 
-    Private Sub picFlagChoices_MouseDown(ByVal i As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picFlagChoices.MouseDown
+    Private Sub picFlagChoices_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picFlagChoices.MouseDown
         Dim iBounds(3) As Integer
         If oOrientation.QVGA Then
             iBounds(0) = 0
@@ -707,7 +707,7 @@ Partial Public Class SuDokuC
         End If
     End Sub
 
-    Private Sub picViewMode_MouseDown(ByVal i As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picViewMode.MouseDown
+    Private Sub picViewMode_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picViewMode.MouseDown
         Dim iBounds(3) As Integer
         If oOrientation.QVGA Then
             iBounds(0) = 0
