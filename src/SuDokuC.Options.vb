@@ -125,9 +125,9 @@ Partial Public Class SuDokuC
             msg = msg & "Best Score: " & CDbl(dr.Item("maxs" & suffix)) & Chr(10) & Chr(13)
             msg = msg & "Worst Score: " & CDbl(dr.Item("mins" & suffix)) & Chr(10) & Chr(13)
             msg = msg & "Average Score: " & CDbl(dr.Item("as" & suffix)) & Chr(10) & Chr(13) & Chr(10) & Chr(13)
-            msg = msg & "Fastest Time: " & imp_time(CDbl(dr.Item("mint" & suffix))) & Chr(10) & Chr(13)
-            msg = msg & "Slowest Time: " & imp_time(CDbl(dr.Item("maxt" & suffix))) & Chr(10) & Chr(13)
-            msg = msg & "Average Time: " & imp_time(CDbl(dr.Item("at" & suffix))) & Chr(10) & Chr(13)
+            msg = msg & "Fastest Time: " & FormatSeconds(CDbl(dr.Item("mint" & suffix))) & Chr(10) & Chr(13)
+            msg = msg & "Slowest Time: " & FormatSeconds(CDbl(dr.Item("maxt" & suffix))) & Chr(10) & Chr(13)
+            msg = msg & "Average Time: " & FormatSeconds(CDbl(dr.Item("at" & suffix))) & Chr(10) & Chr(13)
             dr.Close()
         End If
         ProgFlags.DeactivateCausedByMessageBox = True

@@ -675,7 +675,7 @@ Partial Public Class SuDokuC
     End Sub
 
     ''' <summary>A time in seconds as hours, minutes and seconds.</summary>
-    Private Function imp_time(ByVal seconds As Double) As String
+    Private Function FormatSeconds(ByVal seconds As Double) As String
         Return TimeSpan.FromSeconds(Math.Round(seconds)).ToString()
     End Function
 

@@ -370,14 +370,14 @@ Partial Public Class SuDokuC
             msg = msg & "Games Played: " & acount & Chr(10) & Chr(13)
             msg = msg & "" & Chr(10) & Chr(13)
             ' Score and count figures are Doubles and are shown as they convert to text. Times go
-            ' through imp_time.
+            ' through FormatSeconds.
             msg = msg & "Best Score: " & maxs & Chr(10) & Chr(13)
             msg = msg & "Worst Score: " & mins & Chr(10) & Chr(13)
             msg = msg & "Average Score: " & avgs & Chr(10) & Chr(13)
             msg = msg & "" & Chr(10) & Chr(13)
-            msg = msg & "Fastest Time: " & imp_time(mint) & Chr(10) & Chr(13)
-            msg = msg & "Slowest Time: " & imp_time(maxt) & Chr(10) & Chr(13)
-            msg = msg & "Average Time: " & imp_time(avgt) & Chr(10) & Chr(13)
+            msg = msg & "Fastest Time: " & FormatSeconds(mint) & Chr(10) & Chr(13)
+            msg = msg & "Slowest Time: " & FormatSeconds(maxt) & Chr(10) & Chr(13)
+            msg = msg & "Average Time: " & FormatSeconds(avgt) & Chr(10) & Chr(13)
             ProgFlags.DeactivateCausedByMessageBox = True
             MsgBox(msg, MsgBoxStyle.Information, "Advanced Statistics")
             ProgFlags.DeactivateCausedByMessageBox = False
@@ -441,9 +441,9 @@ Partial Public Class SuDokuC
             msg = msg & "Worst Score: " & mins & Chr(10) & Chr(13)
             msg = msg & "Average Score: " & avgs & Chr(10) & Chr(13)
             msg = msg & "" & Chr(10) & Chr(13)
-            msg = msg & "Fastest Time: " & imp_time(mint) & Chr(10) & Chr(13)
-            msg = msg & "Slowest Time: " & imp_time(maxt) & Chr(10) & Chr(13)
-            msg = msg & "Average Time: " & imp_time(avgt) & Chr(10) & Chr(13)
+            msg = msg & "Fastest Time: " & FormatSeconds(mint) & Chr(10) & Chr(13)
+            msg = msg & "Slowest Time: " & FormatSeconds(maxt) & Chr(10) & Chr(13)
+            msg = msg & "Average Time: " & FormatSeconds(avgt) & Chr(10) & Chr(13)
             ProgFlags.DeactivateCausedByMessageBox = True
             MsgBox(msg, MsgBoxStyle.Information, "Advanced Statistics")
             ProgFlags.DeactivateCausedByMessageBox = False
@@ -505,9 +505,9 @@ Partial Public Class SuDokuC
             msg = msg & "Worst Score: " & mins & Chr(10) & Chr(13)
             msg = msg & "Average Score: " & avgs & Chr(10) & Chr(13)
             msg = msg & "" & Chr(10) & Chr(13)
-            msg = msg & "Fastest Time: " & imp_time(mint) & Chr(10) & Chr(13)
-            msg = msg & "Slowest Time: " & imp_time(maxt) & Chr(10) & Chr(13)
-            msg = msg & "Average Time: " & imp_time(avgt) & Chr(10) & Chr(13)
+            msg = msg & "Fastest Time: " & FormatSeconds(mint) & Chr(10) & Chr(13)
+            msg = msg & "Slowest Time: " & FormatSeconds(maxt) & Chr(10) & Chr(13)
+            msg = msg & "Average Time: " & FormatSeconds(avgt) & Chr(10) & Chr(13)
             ProgFlags.DeactivateCausedByMessageBox = True
             MsgBox(msg, MsgBoxStyle.Information, "Advanced Statistics")
             ProgFlags.DeactivateCausedByMessageBox = False
