@@ -1,5 +1,4 @@
-' The types SuDokuC's partial class files use and the first commit left out, with the members
-' those files call.
+' The types SuDokuC's partial class files use, with the members those files call.
 Imports System.IO
 
 ''' <summary>The program's options, one object under several names (ProgramSettings, ProgFlags, …).</summary>
