@@ -18,7 +18,7 @@ Partial Public Class SuDokuC
         ' three digits between them. The test is that none of the three digits occurs in any other
         ' open cell of that unit, and at least one of the three cells holds more than those
         ' digits. The parameter i is the first index of gnCell and Nbr_Solns, and it is passed
-        ' unchanged to every UpdateCandidates, Draw_Pict and ActionProofStart call. The function
+        ' unchanged to every UpdateCandidates, DrawCubeCellOutline and ActionProofStart call. The function
         ' returns True if any such set was recorded. With DoItRpt False it returns True at the
         ' first find, writes no proof line and searches nothing further. With DoItRpt True it
         ' visits all 27 units, outlines each one on the grid and writes one proof line per
@@ -80,12 +80,12 @@ Partial Public Class SuDokuC
             If DoItRpt = True Then
 
                 ' There are three drawing paths. When the QVGA field is set, the outline goes to
-                ' Draw_Pict in cell terms. Otherwise a pixel rectangle is drawn directly, and
+                ' DrawCubeCellOutline in cell terms. Otherwise a pixel rectangle is drawn directly, and
                 ' ScreenInfo.QVGA chooses the start offset of 1 or 5 pixels.
                 If QVGA = True Then
                     ' After i come the start cell and the end cell, each in gnCell's index
                     ' order. Here 1, j to 9, j covers all nine cells of row j.
-                    Draw_Pict(i, 1, j, 9, j, Start1Color, True)
+                    DrawCubeCellOutline(i, 1, j, 9, j, Start1Color, True)
                 ElseIf ScreenInfo.QVGA = True Then
                     ' The top edge is BoxGapOffset(j) + (j - 1) * sqr_size + 1. For j = 3 and
                     ' sqr_size = 20 that is BoxGapOffset(3) + 41. The width spans nine cells,
@@ -644,7 +644,7 @@ Partial Public Class SuDokuC
 
                 If QVGA = True Then
                     ' Start cell k, 1 to end cell k, 9 covers all nine cells of column k.
-                    Draw_Pict(i, k, 1, k, 9, Start1Color, True)
+                    DrawCubeCellOutline(i, k, 1, k, 9, Start1Color, True)
                 ElseIf ScreenInfo.QVGA = True Then
                     ' The left edge is BoxGapOffset(k) + (k - 1) * sqr_size + 1. For k = 4 and
                     ' sqr_size = 20 that is BoxGapOffset(4) + 61. The width is one cell less
@@ -1143,7 +1143,7 @@ Partial Public Class SuDokuC
                 If QVGA = True Then
                     ' The outline runs from the first cell of the box to two cells further along
                     ' each index.
-                    Draw_Pict(i, Start_Row, Start_Col, Start_Row + 2, Start_Col + 2, Start1Color, True)
+                    DrawCubeCellOutline(i, Start_Row, Start_Col, Start_Row + 2, Start_Col + 2, Start1Color, True)
                 ElseIf ScreenInfo.QVGA = True Then
                     ' The square starts at BoxGapOffset(Start_Row) + (Start_Row - 1) * sqr_size
                     ' + 1 on the first axis, with the same form for Start_Col on the second. It is

@@ -39,7 +39,6 @@ Partial Public Class SuDokuC
     End Property
     Private gfxNewKeypad As Graphics
     Private KeypadBrush As SolidBrush
-    Private NewCell As Integer
 #End Region
 
 
@@ -48,10 +47,10 @@ Partial Public Class SuDokuC
     Private Sub NewKeypad(ByVal Col_P As Object, ByVal Row_P As Object)
         ' Draws the candidate numbers marked in the cell at Col_P and Row_P onto the new keypad picture.
         ' The numbers passed should be between 1 and 9 inclusive.
-        NewCol = CInt(((Col_P - 1) * NewCell) + NewCellAdd(Col_P))
+        NewCol = CInt(((Col_P - 1) * CellSize) + BoxGapOffset(Col_P))
         ' NewRow uses the same rule as NewCol. The result is the top-left corner of the cell on
         ' the keypad picture, and every glyph below is offset from it.
-        NewRow = CInt(((Row_P - 1) * NewCell) + NewCellAdd(Row_P))
+        NewRow = CInt(((Row_P - 1) * CellSize) + BoxGapOffset(Row_P))
 
         KeypadBrush.Color = Color.Black
         ' Candidate n sits in column (n - 1) Mod 3 and row (n - 1) \ 3 of a 3 by 3 block. Square

@@ -109,10 +109,6 @@ Partial Public Class SuDokuC
         Return 1 + (n - 1) \ 3
     End Function
 
-    Private Function NewCellAdd(ByVal n As Integer) As Integer
-        Return BoxGapOffset(n)
-    End Function
-
     Private Function RelativeGridLocation(ByVal face As Integer, ByVal row As Integer, ByVal col As Integer, ByVal xs As Double, ByVal ys As Double) As Point
         Return GetCubePoint(face, row, col, xs, ys)
     End Function
@@ -297,7 +293,6 @@ Partial Public Class SuDokuC
     ''' <summary>The flat-grid sizes under their other names.</summary>
     Private Sub SetGridEntryValues()
         iCellSize = CellSize
-        NewCell = CellSize
     End Sub
 
     Private Sub picGridClick(ByVal x As Integer, ByVal y As Integer)
@@ -397,10 +392,6 @@ Partial Public Class SuDokuC
     End Property
 
     Private Sub HighlightCells(ByVal plane As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, ByVal pen As Pen, ByVal fill As Boolean)
-        DrawCubeCellOutline(plane, x1, y1, x2, y2, pen, fill)
-    End Sub
-
-    Private Sub Draw_Pict(ByVal plane As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, ByVal pen As Pen, ByVal fill As Boolean)
         DrawCubeCellOutline(plane, x1, y1, x2, y2, pen, fill)
     End Sub
 
